@@ -1,0 +1,66 @@
+Partial Class AR_IN_POS
+    Inherits System.Windows.Forms.Form
+
+
+    Friend WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_IMP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_EXP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_PRINT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents T_ID As System.Windows.Forms.TextBox
+    Friend WithEvents C_TYPE As System.Windows.Forms.ComboBox
+    Friend WithEvents L_CUS As System.Windows.Forms.Label
+    Friend WithEvents T_CUS As System.Windows.Forms.TextBox
+    Friend WithEvents L_TransType As System.Windows.Forms.Label
+    Friend WithEvents L_LOC As System.Windows.Forms.Label
+    Friend WithEvents T_LOC As System.Windows.Forms.TextBox
+    Friend WithEvents T_LOC_NAME As TextBox
+    Friend WithEvents B_LOC As Button
+    Friend WithEvents T_CUS_NAME As TextBox
+    Friend WithEvents B_CUS As Button
+    Friend WithEvents B_ID As Button
+    Friend WithEvents B_L As Button
+    Friend WithEvents B_F As Button
+    Friend WithEvents B_P As Button
+    Friend WithEvents L_REF As Label
+    Friend WithEvents T_REF As TextBox
+    Friend WithEvents L_TERM As Label
+    Friend WithEvents D_DATE As DateTimePicker
+    Friend WithEvents L_DATE As Label
+    Friend WithEvents L_DUE As Label
+    Friend WithEvents D_FROM As DateTimePicker
+    Friend WithEvents L_Rem As Label
+    Friend WithEvents T_REM As TextBox
+    Friend WithEvents L_STATUS As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents L_DISC As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents B_DISC As Button
+    Public WithEvents MAIN As MenuStrip
+    Public WithEvents B_N As Button
+    Friend WithEvents L_PMT As Label
+    Friend WithEvents M_SAVE As ToolStripMenuItem
+    Friend WithEvents M_COPY_1 As ToolStripMenuItem
+    Friend WithEvents M_COPY_2 As ToolStripMenuItem
+    Friend WithEvents M_ATTACH As ToolStripMenuItem
+    Public WithEvents DGV As CustomClass.CustomDataGridView
+    Friend WithEvents L_VAT As Label
+    Friend WithEvents L_WHT As Label
+    Friend WithEvents B_WHT As Button
+    Friend WithEvents B_VAT As Button
+    Friend WithEvents L_SA As Label
+    Friend WithEvents T_STA_NAME As TextBox
+    Friend WithEvents B_STA As Button
+    Friend WithEvents T_STA As TextBox
+    Friend WithEvents T_TOTAL As CustomClass.CustomTextBox
+    Friend WithEvents T_TOTAL_FUN As CustomClass.CustomTextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents T_SUB As CustomClass.CustomTextBox
+    Friend WithEvents T_DISC As CustomClass.CustomTextBox
+    Friend WithEvents T_VAT As CustomClass.CustomTextBox
+End Class

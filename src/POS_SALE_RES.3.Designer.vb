@@ -1,0 +1,4 @@
+Partial Class POS_SALE_RES
+    Inherits System.Windows.Forms.Form
+
+End Class
