@@ -3,8 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_IN_POS
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
-
     Sub Click_Preview()
         ' A True result from MyPermission ends the action, and every entry point here checks it
         ' first.

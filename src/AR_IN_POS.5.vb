@@ -3,8 +3,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class AR_IN_POS
     Inherits System.Windows.Forms.Form
 
-    Private Property T_CUR As TextBox
-
     ''' <summary>
     ''' Clears the grid and fills the invoice from quotation P1: header, rates and lines, then the
     ''' totals. If anything throws, only the Invalid_Hidden message is shown, and the fields already

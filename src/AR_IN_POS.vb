@@ -61,23 +61,6 @@ Partial Public Class AR_IN_POS
     Dim TableName, Field, OrderBy As String
     Dim Ctr() As Control
 
-    ''' <summary>
-    ''' Both names here are Integer and start at 0 until set.
-    ''' </summary>
-    Dim P_DEC_COST_FUN As Integer
-    Dim P_DEC_AMT_FUN As Double
-    ''' <summary>
-    ''' This is declared As Object, so it starts as Nothing rather than 0. Any arithmetic on it goes
-    ''' through late binding.
-    ''' </summary>
-    Dim P_DEC_PER As Object
-    ''' <summary>
-    ''' Both names are Integer. The For amount and rate below are typed separately as Double and
-    ''' Object.
-    ''' </summary>
-    Dim P_DEC_QTY, P_DEC_COST_FOR As Integer
-    Dim P_DEC_AMT_FOR As Double
-    Dim P_DEC_RATE_FOR As Object
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -61,16 +61,6 @@ Partial Public Class POS_CARD_TRAN
     Private Da() As MySqlDataAdapter
     Private Ds As DataSet
 
-    Private P_DEC_COST_FUN As Integer
-    Private P_DEC_AMT_FUN As Double
-    ''' <summary>
-    ''' P_DEC_PER and P_DEC_RATE_FOR are Object, so every use is late-bound. The runtime type of the
-    ''' stored value decides how arithmetic and comparisons on them behave.
-    ''' </summary>
-    Private P_DEC_PER As Object
-    Private P_DEC_COST_FOR As Integer
-    Private P_DEC_AMT_FOR As Double
-    Private P_DEC_RATE_FOR As Object
 
     Private CTRL As CTRL_KEYPRESS
 

@@ -1,0 +1,4 @@
+Namespace CustomClass
+    Public Module CustomModule
+    End Module
+End Namespace

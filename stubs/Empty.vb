@@ -1,0 +1,2 @@
+Namespace DevComponents.DotNetBar
+End Namespace
