@@ -33,6 +33,9 @@ Namespace CustomClass
         Public Function ToDoubleFormat(Value As Object, Dec As Integer) As String
             Return ToDouble(Value, Dec).ToString("N" & Dec)
         End Function
+        Public Function ToDoubleNoRound(Value As Object) As Double
+            Return Val(Value)
+        End Function
         Public Function NullOK(Value As Object) As String
             Return If(IsDBNull(Value) OrElse Value Is Nothing, "", CStr(Value))
         End Function
