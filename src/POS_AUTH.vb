@@ -10,7 +10,7 @@ Public Class POS_AUTH
         GridHeader(DGV, {"Authorize ID", "Authorize Name", "Authorize Required"}, {0, 80, 20}, {"Authorize Required"}, {ColumnType.CheckBox}, Nothing)
         DGV.Columns("Authorize ID").Visible = False
         GridCellReadOnly(True, DGV, "Authorize Name")
-        Da = MySqlDataAdapter({"pos_sys_auth"}, "POS_AUTH", {"int_id = @int_id"}, Ds)
+        Da = CustomModule.MySqlDataAdapter({"pos_sys_auth"}, "POS_AUTH", {"int_id = @int_id"}, Ds)
         Call Loading()
         Ls = New List(Of DataGridViewRow)
     End Sub
