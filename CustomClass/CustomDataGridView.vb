@@ -1,0 +1,148 @@
+Namespace CustomClass
+    ''' <summary>
+    ''' A DataGridView with an in-cell button (att_Button, its Tag the column name) on the current
+    ''' cell of the ShowButtonIndex columns, numeric-only columns with display formats, row numbers
+    ''' in the row header, Delete clearing cells, and Auto_NewRow.
+    ''' </summary>
+    Public Class CustomDataGridView
+        Inherits DataGridView
+
+        Private _ShowButtonIndex As Integer() = New Integer(-1) {}
+        Private ReadOnly _Button As New Button With {.Visible = False, .TabStop = False, .Text = "...", .ImageAlign = ContentAlignment.MiddleCenter}
+        Public Property IsNumberDoubleIndex As Integer() = New Integer(-1) {}
+        Public Property IsNumberDoubleFormatIndex As String() = New String(-1) {}
+        Public Property IsNumberIntegerIndex As Integer() = New Integer(-1) {}
+        Public Property IsNumberIntegerFormatIndex As String() = New String(-1) {}
+        Public Property IsDisplayRowNumber As Boolean
+        Public Property IsAllowUserToDeleteCells As Boolean
+
+        Public Sub New()
+            Controls.Add(_Button)
+        End Sub
+
+        Public ReadOnly Property att_Button As Button
+            Get
+                Return _Button
+            End Get
+        End Property
+
+        Public Property ShowButtonImage As Image
+            Get
+                Return _Button.Image
+            End Get
+            Set(value As Image)
+                _Button.Image = value
+                _Button.Text = If(value Is Nothing, "...", "")
+            End Set
+        End Property
+
+        Public Property ShowButtonIndex As Integer()
+            Get
+                Return _ShowButtonIndex
+            End Get
+            Set(value As Integer())
+                _ShowButtonIndex = value
+                PlaceButton()
+            End Set
+        End Property
+
+        ''' <summary>Makes the current cell sit on a real row, adding one when it is on the new-row line.</summary>
+        Public Sub Auto_NewRow()
+            Dim col As Integer = If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex)
+            If CurrentRow IsNot Nothing AndAlso Not CurrentRow.IsNewRow Then Exit Sub
+            EndEdit()
+            CurrentCell = Rows(Rows.Add()).Cells(col)
+        End Sub
+
+        Private Sub PlaceButton()
+            Dim c As DataGridViewCell = CurrentCell
+            If c Is Nothing OrElse Not _ShowButtonIndex.Contains(c.ColumnIndex) Then _Button.Visible = False : Exit Sub
+            Dim r As Rectangle = GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, False)
+            If r.Width = 0 Then _Button.Visible = False : Exit Sub
+            _Button.Tag = Columns(c.ColumnIndex).Name
+            _Button.Bounds = New Rectangle(r.Right - r.Height, r.Top, r.Height, r.Height)
+            _Button.Visible = True
+            _Button.BringToFront()
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
+            MyBase.OnCurrentCellChanged(e)
+            PlaceButton()
+        End Sub
+
+        Protected Overrides Sub OnScroll(e As ScrollEventArgs)
+            MyBase.OnScroll(e)
+            PlaceButton()
+        End Sub
+
+        Protected Overrides Sub OnColumnWidthChanged(e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnWidthChanged(e)
+            PlaceButton()
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            PlaceButton()
+        End Sub
+
+        ''' <summary>The display format of a numeric column, or Nothing for other columns.</summary>
+        Private Function NumberFormat(col As Integer) As String
+            Dim i As Integer = Array.IndexOf(IsNumberDoubleIndex, col)
+            If i >= 0 Then Return If(i < IsNumberDoubleFormatIndex.Length, IsNumberDoubleFormatIndex(i), "")
+            i = Array.IndexOf(IsNumberIntegerIndex, col)
+            If i >= 0 Then Return If(i < IsNumberIntegerFormatIndex.Length, IsNumberIntegerFormatIndex(i), "")
+            Return Nothing
+        End Function
+
+        Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
+            Dim fmt As String = NumberFormat(e.ColumnIndex)
+            If fmt IsNot Nothing AndAlso e.RowIndex >= 0 AndAlso IsNumeric(e.Value) Then
+                e.Value = CDbl(e.Value).ToString(fmt)
+                e.FormattingApplied = True
+            End If
+            MyBase.OnCellFormatting(e)
+        End Sub
+
+        Protected Overrides Sub OnCellParsing(e As DataGridViewCellParsingEventArgs)
+            If NumberFormat(e.ColumnIndex) IsNot Nothing AndAlso IsNumeric(e.Value) Then
+                e.Value = CDbl(e.Value)
+                If e.DesiredType IsNot Nothing AndAlso e.DesiredType IsNot GetType(Object) Then e.Value = Convert.ChangeType(e.Value, e.DesiredType)
+                e.ParsingApplied = True
+            End If
+            MyBase.OnCellParsing(e)
+        End Sub
+
+        Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
+            e.Control.Tag = Columns(CurrentCell.ColumnIndex).Name
+            RemoveHandler e.Control.KeyPress, AddressOf EditingControl_KeyPress
+            AddHandler e.Control.KeyPress, AddressOf EditingControl_KeyPress
+            MyBase.OnEditingControlShowing(e)
+        End Sub
+
+        Private Sub EditingControl_KeyPress(sender As Object, e As KeyPressEventArgs)
+            If CurrentCell Is Nothing Then Exit Sub
+            If IsNumberIntegerIndex.Contains(CurrentCell.ColumnIndex) Then
+                IntegerInput(e, sender)
+            ElseIf IsNumberDoubleIndex.Contains(CurrentCell.ColumnIndex) Then
+                DoubleInput(e, sender)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            If e.KeyCode = Keys.Delete AndAlso IsAllowUserToDeleteCells AndAlso Not IsCurrentCellInEditMode Then
+                For Each c As DataGridViewCell In SelectedCells
+                    If Not c.ReadOnly AndAlso Not c.OwningRow.IsNewRow Then c.Value = Nothing
+                Next
+            End If
+            MyBase.OnKeyDown(e)
+        End Sub
+
+        Protected Overrides Sub OnRowPostPaint(e As DataGridViewRowPostPaintEventArgs)
+            MyBase.OnRowPostPaint(e)
+            If IsDisplayRowNumber AndAlso RowHeadersVisible Then
+                Dim r As New Rectangle(e.RowBounds.Left, e.RowBounds.Top, RowHeadersWidth, e.RowBounds.Height)
+                TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString, e.InheritedRowStyle.Font, r, e.InheritedRowStyle.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.Right)
+            End If
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,154 @@
+' Stands in for DevComponents.DotNetBar.Keyboard (the vendor's touch keyboard, which cannot be had
+' here), with only the members the POS files call. Layout sizes are in grid units: a key is 10
+' wide and 10 high unless given. A key's info is SendKeys text (Nothing: its caption; "": nothing);
+' its layout switches Keyboard.Layouts (-1 none, -2 back to the previous one) and its second layout
+' is taken instead on a quick second tap (Shift twice for the caps layout).
+Namespace DevComponents.DotNetBar.Keyboard
+    Public Enum KeyStyle
+        Normal
+        Light
+        Dark
+        Pressed
+        Toggled
+    End Enum
+
+    Public Enum TouchKeyboardStyle
+        [Default] = 0
+        Undock = 1
+        Floating = 2
+        DropDown = 3
+    End Enum
+
+    Public Class Key
+        Public Caption, Info, Hint As String
+        Public X, Y, Width, Height, Layout, Layout2 As Integer
+        Public Style As KeyStyle
+    End Class
+
+    Public Class LinearKeyboardLayout
+        Public ReadOnly Keys As New List(Of Key)
+        Private X, Y As Integer
+
+        Public Sub AddKey(caption As String, Optional info As String = Nothing, Optional hint As String = Nothing, Optional width As Integer = 10, Optional height As Integer = 10, Optional style As KeyStyle = KeyStyle.Normal, Optional layout As Integer = -1, Optional layout2 As Integer = -1)
+            If width <= 0 Then width = 10
+            If height <= 0 Then height = 10
+            Keys.Add(New Key With {.Caption = caption, .Info = If(info, caption), .Hint = hint, .X = X, .Y = Y, .Width = width, .Height = height, .Style = style, .Layout = layout, .Layout2 = layout2})
+            X += width
+        End Sub
+
+        Public Sub AddSpace(width As Integer)
+            X += width
+        End Sub
+
+        Public Sub AddLine()
+            X = 0
+            Y += 10
+        End Sub
+    End Class
+
+    Public Class Keyboard
+        Public ReadOnly Layouts As New List(Of LinearKeyboardLayout)
+    End Class
+
+    ''' <summary>Shows the current layout's keys as buttons and types them into the target.</summary>
+    Public Class KeyboardControl
+        Inherits Control
+
+        Private _Keyboard As Keyboard
+        Private Current, Previous As Integer
+        Private LastKey As Key, LastTime As Date
+        Private ReadOnly Tips As New ToolTip
+        Friend Target As Control
+
+        Public Property Keyboard As Keyboard
+            Get
+                Return _Keyboard
+            End Get
+            Set(value As Keyboard)
+                _Keyboard = value
+                Current = 0 : Previous = 0
+                BuildKeys()
+            End Set
+        End Property
+
+        Private Sub BuildKeys()
+            Controls.Clear()
+            If _Keyboard Is Nothing OrElse _Keyboard.Layouts.Count = 0 Then Exit Sub
+            Dim Keys As List(Of Key) = _Keyboard.Layouts(Current).Keys
+            Dim W As Integer = Math.Max(1, Keys.Max(Function(k) k.X + k.Width))
+            Dim H As Integer = Math.Max(1, Keys.Max(Function(k) k.Y + k.Height))
+            For Each k As Key In Keys
+                Dim B As New Button With {.Text = k.Caption.Replace("&", "&&"), .Tag = k, .TabStop = False, .FlatStyle = FlatStyle.Flat,
+                    .Bounds = New Rectangle(k.X * Width \ W, k.Y * Height \ H, k.Width * Width \ W - 2, k.Height * Height \ H - 2)}
+                Select Case k.Style
+                    Case KeyStyle.Dark : B.BackColor = Color.DimGray : B.ForeColor = Color.White
+                    Case KeyStyle.Light : B.BackColor = Color.White
+                    Case KeyStyle.Pressed, KeyStyle.Toggled : B.BackColor = Color.SteelBlue : B.ForeColor = Color.White
+                    Case Else : B.BackColor = Color.Gainsboro
+                End Select
+                If Not String.IsNullOrEmpty(k.Hint) Then Tips.SetToolTip(B, k.Hint)
+                AddHandler B.Click, AddressOf Key_Click
+                Controls.Add(B)
+            Next
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            BuildKeys()
+        End Sub
+
+        Private Sub Key_Click(sender As Object, e As EventArgs)
+            Dim k As Key = sender.Tag
+            If k.Info <> "" AndAlso Target IsNot Nothing Then
+                Target.FindForm()?.Activate()
+                Target.Focus()
+                SendKeys.SendWait(k.Info)
+            End If
+            Dim NextLayout As Integer = If(k.Layout2 >= 0 AndAlso LastKey IsNot Nothing AndAlso LastKey.Caption = k.Caption AndAlso
+                (Now - LastTime).TotalMilliseconds <= SystemInformation.DoubleClickTime, k.Layout2, k.Layout)
+            LastKey = k : LastTime = Now
+            If NextLayout = -2 Then NextLayout = Previous
+            If NextLayout >= 0 AndAlso NextLayout <> Current AndAlso NextLayout < _Keyboard.Layouts.Count Then
+                Previous = Current
+                Current = NextLayout
+                BuildKeys()
+            End If
+        End Sub
+    End Class
+
+    ''' <summary>The keyboard component of a form: ShowKeyboard floats it at FloatingLocation.</summary>
+    Public Class TouchKeyboard
+        Inherits System.ComponentModel.Component
+
+        Public ReadOnly KeyboardControl As New KeyboardControl With {.Dock = DockStyle.Fill}
+        Public Property FloatingSize As New Size(770, 310)
+        Public Property FloatingLocation As Point
+        Public Property Location As Point
+        Public Property Text As String = ""
+        Private ReadOnly Host As New Form With {.FormBorderStyle = FormBorderStyle.None, .ShowInTaskbar = False, .TopMost = True, .StartPosition = FormStartPosition.Manual}
+
+        Public Sub New()
+            Host.Controls.Add(KeyboardControl)
+        End Sub
+
+        Public Sub ShowKeyboard(target As Control, Optional style As TouchKeyboardStyle = TouchKeyboardStyle.Default)
+            KeyboardControl.Target = target
+            Host.Bounds = New Rectangle(FloatingLocation, FloatingSize)
+            Host.Show()
+            target.FindForm()?.Activate()
+            target.Focus()
+        End Sub
+
+        Public Sub HideKeyboard()
+            Host.Hide()
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then Host.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+End Namespace
+
+Namespace DevComponents.DotNetBar.Controls
+End Namespace
