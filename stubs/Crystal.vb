@@ -4,9 +4,6 @@
 ' the environment variable POS_SPOOL (the temp folder when unset).
 Imports System.IO
 
-Namespace CrystalDecisions.Shared
-End Namespace
-
 Namespace CrystalDecisions.CrystalReports.Engine
     Public Class PrintOptions
         Public Property PrinterName As String = ""
