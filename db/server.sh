@@ -30,7 +30,7 @@ start)
     --lower-case-table-names=1 --skip-test-db >"$D/install.log" 2>&1 || { cat "$D/install.log" >&2; exit 1; }
   setsid mariadbd --no-defaults --user=root --datadir="$D/data" --socket="$SOCK" --pid-file="$D/mysqld.pid" \
     --bind-address=127.0.0.1 --port="$PORT" --lower-case-table-names=1 --log-error="$D/error.log" \
-    --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci </dev/null >/dev/null 2>&1 &
+    --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci --sql-mode=NO_ENGINE_SUBSTITUTION </dev/null >/dev/null 2>&1 &
   for i in $(seq 120); do up && break; sleep 0.5; done
   up || { echo "server did not start, see $D/error.log" >&2; exit 1; }
   sql -e "use \`$DB\`" 2>/dev/null || load
