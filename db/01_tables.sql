@@ -40,7 +40,7 @@ CREATE TABLE pos_ite_type (var_id VARCHAR(50) NOT NULL, int_sort INT, PRIMARY KE
 CREATE TABLE pos_sys_lang (
   LangID VARCHAR(10) NOT NULL, LangName VARCHAR(255), FontName VARCHAR(255), FontSize INT, tin_default TINYINT(1), IsFormLang TINYINT(1),
   PRIMARY KEY (LangID));
-CREATE TABLE pos_sys_form_lang (keyword VARCHAR(100), formname VARCHAR(100));
+CREATE TABLE pos_sys_form_lang (keyword VARCHAR(100), formname VARCHAR(100), var_item VARCHAR(255), var_eng VARCHAR(255), var_kh VARCHAR(255), var_chi VARCHAR(255));
 
 -- POS masters, shifts, cards, invoices, sync
 CREATE TABLE pos_otl_gro (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), int_sort INT, var_desc VARCHAR(500), tin_inactive TINYINT(1), PRIMARY KEY (var_id));

@@ -1,0 +1,53 @@
+Imports System.Windows.Forms
+
+' The start: sign-in against ame_user, and Load_Language's font and captions.
+<Collection("db")>
+Public Class StartTests
+
+    <Fact>
+    Public Sub SignIn_AcceptsTheRightPasswordAndRefusesAWrongOne()
+        Assert.False(POS.Startup.SignIn("ADMIN", "wrong"))
+        Assert.True(POS.Startup.SignIn("ADMIN", "admin"))
+        Assert.Equal("ADMIN", UID)
+    End Sub
+
+    <Fact>
+    Public Sub LoadLanguage_SetsTheFontAndTheCaptions()
+        InsertTable("pos_sys_form_lang", "keyword", "L_USER", "formname", "LANG_FORM", "var_eng", "Cashier")
+        Using Frm As New Form With {.Name = "LANG_FORM"}
+            Dim L_USER As New Label With {.Name = "L_USER", .Text = "User"}
+            Frm.Controls.Add(L_USER)
+            POS.POS_MODULE.Load_Language(Frm)
+            Assert.Equal("Cashier", L_USER.Text)
+            Assert.Equal(10, POS.POS_MODULE.POS_FONT.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachMenuEntry_OpensItsScreen()
+        UID = "ADMIN"
+        Dim Errors As New List(Of String), Opened As New List(Of String), Entries As New List(Of String)
+        Dim OnError As Threading.ThreadExceptionEventHandler = Sub(s, e) Errors.Add(e.Exception.ToString)
+        AddHandler Application.ThreadException, OnError
+        Using Main As Form = POS.Startup.MainWindow(), Tm As New Timer With {.Interval = 300}
+            Main.Show()
+            ' A screen opened as a dialog is closed by the timer once it is up.
+            AddHandler Tm.Tick, Sub()
+                                    For Each Frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                        Opened.Add(Frm.Name) : Frm.Close()
+                                    Next
+                                End Sub
+            Tm.Start()
+            For Each Item As ToolStripItem In CType(Main.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems
+                Entries.Add(Item.Text)
+                Item.PerformClick()
+                Application.DoEvents()
+            Next
+            Opened.AddRange(Main.MdiChildren.Select(Function(x) x.Name))
+        End Using
+        RemoveHandler Application.ThreadException, OnError
+        Assert.Empty(Errors)
+        ' Each entry opened its own screen, and no message box came up.
+        Assert.Equal(Entries.OrderBy(Function(x) x), Opened.OrderBy(Function(x) x))
+    End Sub
+End Class
