@@ -49,7 +49,7 @@ Public Class POS_CHANGE_PRICECODE
     ''' </summary>
     Private Sub MyUom1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MyUom1.Click, MyUom2.Click, MyUom3.Click, MyUom4.Click
         Dim Uom As MyUom = CType(sender, MyUom)
-        UOM = Uom.UomId
+        Me.UOM = Uom.UomId
         Price = Uom.Price
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

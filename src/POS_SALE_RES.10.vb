@@ -7,11 +7,11 @@ Partial Public Class POS_SALE_RES
 #Region "Add_ons"
     Private Sub CLICK_ADD_ON(sender As Object, e As EventArgs)
         If (DGV).SelectedRows.Count > 0 Then
-            ' The main line is the row flagged Is_Selected_dgv, which may differ from the grid's
-            ' selected row.
+            ' The main line is the row whose int_line is the selected row's int_line_main, which
+            ' may differ from the grid's selected row.
             Dim SELECTED_GRD_LATEST = (From DGV_ROW1 As DataGridViewRow In (DGV).Rows
-                                       Where CBool(DGV_ROW1.Cells("Is_Selected_dgv").Value)).FirstOrDefault
-            Dim ADD_ON_ITEM_ID As String = CType(sender, MyAddOn).Name
+                                       Where DGV_ROW1.Cells("int_line").Value = DGV.SelectedRows(0).Cells("int_line_main").Value).FirstOrDefault
+            Dim ADD_ON_ITEM_ID As String = CType(sender, MyAddOn).Tag
             Dim ADD_ON_ITEM_NAME As String = CType(sender, MyAddOn).ItemName
             Dim ADD_ON_ITEM_UOM_ID As String = CType(sender, MyAddOn).UOM
             Dim ADD_ON_ITEM_PRICE As Double = ToDouble(CType(sender, MyAddOn).Price, POS_DEC_AMT)
@@ -54,8 +54,8 @@ Partial Public Class POS_SALE_RES
                 End If
                 If Not IsNothing(ROW_MAIN) Then
                     Dim ROW_DGV = (From DR As DataGridViewRow In (DGV).Rows
-                                   Where CInt(DR.Cells("int_line_dgv_main").Value) = CInt(SELECTED_GRD_LATEST.Cells("int_line_main").Value) AndAlso
-                                       CStr(DR.Cells("var_itemid_dgv").Value) = ADD_ON_ITEM_ID).FirstOrDefault
+                                   Where CInt(DR.Cells("int_line_main").Value) = CInt(SELECTED_GRD_LATEST.Cells("int_line_main").Value) AndAlso
+                                       CStr(DR.Cells("var_itemid").Value) = ADD_ON_ITEM_ID).FirstOrDefault
                     If Not IsNothing(ROW_DGV) Then
                         DGV.CurrentCell = ROW_DGV.Cells("int_line_dgv")
                         IS_ENTER = False
@@ -99,8 +99,8 @@ Partial Public Class POS_SALE_RES
                 TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Add(NEW_ROW)
             End If
             Dim NO_OF_ADD_ON As Integer = (From DGV_ROW As DataGridViewRow In (DGV).Rows
-                                           Where CBool(DGV_ROW.Cells("tin_addon_dgv").Value) = 1 AndAlso
-                                               CInt(DGV_ROW.Cells("int_line_dgv_main").Value) = CInt(SELECTED_GRD_LATEST.Cells("int_line_main").Value)).Count
+                                           Where CBool(DGV_ROW.Cells("tin_addon").Value) = 1 AndAlso
+                                               CInt(DGV_ROW.Cells("int_line_main").Value) = CInt(SELECTED_GRD_LATEST.Cells("int_line_main").Value)).Count
             ' The add-on goes after the add-ons already under the main line. For example, a main
             ' row at index 4 with 2 add-ons puts the new row at index 7. This relies on a line's
             ' add-ons sitting directly below it.

@@ -239,11 +239,10 @@ Partial Public Class POS_SALE_RES
 
             Dim NEW_ITEM As DataRow = Nothing
             If SALE_STATUS = "Dine In" Then
-                ' The grid row is matched to its data row through int_line_mysql, which holds the
-                ' row's int_line.
-                NEW_ITEM = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).FirstOrDefault(Function(n) n("int_line") = ToInteger(ROW1.Cells("int_line_mysql").Value))
+                ' The grid row is matched to its data row through int_line.
+                NEW_ITEM = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).FirstOrDefault(Function(n) n("int_line") = ToInteger(ROW1.Cells("int_line").Value))
             ElseIf SALE_STATUS = "Take Away" Then
-                NEW_ITEM = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).FirstOrDefault(Function(n) n("int_line") = ToInteger(ROW1.Cells("int_line_mysql").Value))
+                NEW_ITEM = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).FirstOrDefault(Function(n) n("int_line") = ToInteger(ROW1.Cells("int_line").Value))
             End If
 
             Dim DOU_PRICE = ToDouble(NEW_ITEM("dou_price"), POS_DEC_PRICE)

@@ -63,12 +63,13 @@ Partial Public Class POS_SALE_RES
 
             If Not IsNothing(TBL_ADD_ON) Then
                 Dim DR As DataRow = Nothing
+                Dim LINE As New GridLineScope With {.dgvrow = ROW, .frm = Me}
                 If SALE_STATUS = "Dine In" Then
-                    ' Rows are matched by var_uniq as text; no match leaves DR as Nothing, which
-                    ' is checked below.
-                    DR = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("var_uniq") = ROW.Cells("UNIQ").Value.ToString).FirstOrDefault
+                    ' The main line of the row, in the selected bill; no match leaves DR as
+                    ' Nothing, which is checked below.
+                    DR = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(AddressOf LINE.IsDineInLine).FirstOrDefault
                 ElseIf SALE_STATUS = "Take Away" Then
-                    DR = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("var_uniq") = ROW.Cells("UNIQ").Value.ToString).FirstOrDefault
+                    DR = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(AddressOf LINE.IsTakeAwayLine).FirstOrDefault
                 End If
                 If Not IsNothing(DR) Then
                     LOAD_ITE_ADD_ON(DR("var_itemid"))

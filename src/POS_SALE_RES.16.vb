@@ -7,7 +7,7 @@ Partial Public Class POS_SALE_RES
     Private Sub B_SEARCH_Click(sender As Object, e As EventArgs) Handles B_SEARCH.Click
         ' This check runs before the blur form is created, so an invalid state leaves nothing
         ' open.
-        If IsValid_OTL_or_TAKE_AWAY() = False Then
+        If IsValid_OTL_or_TAKE_AWAY() Then
             Exit Sub
         End If
         Dim F As New POS_BLUR
@@ -286,7 +286,7 @@ Partial Public Class POS_SALE_RES
         LOAD_DATA_TO_DGV()
         SetTotalToTextbox()
         ' Cast throws InvalidCastException if any control in ITE_GRO.TBL is not a MyGroup.
-        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.ID = "01").FirstOrDefault
+        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.Name = "01").FirstOrDefault
         If IsNothing(GRO) = False Then
             GRO = ITE_GRO.TBL.Controls(0)
             GRO.Performclick()
@@ -316,7 +316,7 @@ Partial Public Class POS_SALE_RES
         TBL_TYPE.Visible = False
         LOAD_DATA_TO_DGV()
         SetTotalToTextbox()
-        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.ID = "01").FirstOrDefault
+        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.Name = "01").FirstOrDefault
         If IsNothing(GRO) = False Then
             GRO = ITE_GRO.TBL.Controls(0)
             GRO.Performclick()
@@ -335,7 +335,7 @@ Partial Public Class POS_SALE_RES
             ' current sale type is.
             UpdateTable("pos_bill", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED}, New Object() {"int_cus_count", ToDouble(T_COUNT.Text.Trim, 0)})
             ' Cast throws if TBL_OTL holds any control that is not a MyOtl.
-            Dim OTL_UI As MyOtl = TBL_OTL.Controls.Cast(Of MyOtl).Where(Function(x) x.ID = OTL.OTL_SELECTED.Name).FirstOrDefault
+            Dim OTL_UI As MyOtl = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(x) x.Name = OTL.OTL_SELECTED.Name).FirstOrDefault
             If IsNothing(OTL_UI) = False Then
                 Dim COUNT As Integer = 0
                 ' The outlet tile shows the guest total over all header rows of that outlet. For

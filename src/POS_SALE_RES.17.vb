@@ -77,7 +77,7 @@ Partial Public Class POS_SALE_RES
                                 UpdateTable("pos_bill", {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED}, {"var_cusid", myRow!var_cusid, "var_cusname", myRow!var_cusname, "var_pricecode", myRow!var_pricecode, "var_cur", myRow!var_cur, "var_cardid", "", "var_tel", myRow!var_tel, "var_addr", myRow!var_addr})
                             End If
                         End If
-                        REFRESH_PRICE()
+                        ITE.REFRESH_PRICE()
 
 
                     End If

@@ -11,179 +11,204 @@ Partial Public Class POS_SALE_RES
 
 #Region "Dis/Tax/Svc Fnc"
 
-    Partial Friend Class ck
+    Partial Friend Class TOTAL_CALC
+        ''' <summary>
+        ''' The base the bill-level amount is checked and converted against: the lines' subtotal for
+        ''' a discount, their after-discount amount for ST and service, plus ST for VAT.
+        ''' </summary>
+        Public TOTAL_DIS_PER As Double
 
-        Partial Friend Class cl
+        Public Sub GET_TOTAL_DISPER(ByVal r As DataRow)
+            TOTAL_DIS_PER += ToDouble(r("dou_sub"), POS_DEC_AMT)
+        End Sub
 
-            Partial Friend Class cm
-                Public amw As Double
-                Public amx As cl
+        Public Sub GET_TOTAL_TAXPER1(ByVal r As DataRow)
+            TOTAL_DIS_PER += ToDouble(r("dou_afterdis"), POS_DEC_AMT)
+        End Sub
 
-                Public Sub ApplyDiscount(ByVal r As DataRow)
+        Public Sub GET_TOTAL_TAXPER(ByVal r As DataRow)
+            TOTAL_DIS_PER += ToDouble(r("dou_afterdis"), POS_DEC_AMT) + ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
+        End Sub
 
-                    amx.amo = ToDouble(r("dou_sub"), POS_DEC_AMT)
-                    Dim pernoidis As Double = ToDouble(amx.amo * amx.ami / 100, POS_DEC_AMT)
+        Public Sub GET_TOTAL_SVCPER(ByVal r As DataRow)
+            TOTAL_DIS_PER += ToDouble(r("dou_afterdis"), POS_DEC_AMT)
+        End Sub
 
-                    ' amw is the discount amount left to give out, and it is used up in row order.
-                    ' Example: amw 25, ami 10. A sub of 100 gets 10, leaving 15. The next sub of
-                    ' 200 would get 20 but is capped at 15. Every later row then gets 0.
-                    If pernoidis > amw Then
-                        pernoidis = amw
-                        amw = 0
-                    Else : amw -= pernoidis
+        Partial Friend Class BILL_CALC
+            ' The rates and entered amounts of the bill, the sums over its lines, and three
+            ' per-line values (TAX_DIS_VALUE_ENTERED, TAXPER_AFDIS, TAXDOL_AFDIS).
+            Public TAX_DIS_PER, TAX_DIS_VALUE_ENTERED, [SUB], TAXPER_AFDIS, AFTER_DIS, TAXPER1, TAXPER, SVCPER As Double
+            Public TAXDOL1, TAX_DIS_VALUE, TAXDOL, TOTAL_TAX_DIS_VALUE, SVCDOL, SVC_VALUE, TAXDOL_AFDIS, NET As Double
+
+            Partial Friend Class DISCOUNT_CALC
+                Public TAX_DIS_DOL_DIS As Double
+                Public T As BILL_CALC
+
+                Public Sub GET_DIS_PER(ByVal r As DataRow)
+
+                    T.TAX_DIS_VALUE_ENTERED = ToDouble(r("dou_sub"), POS_DEC_AMT)
+                    Dim pernoidis As Double = ToDouble(T.TAX_DIS_VALUE_ENTERED * T.TAX_DIS_PER / 100, POS_DEC_AMT)
+
+                    ' TAX_DIS_DOL_DIS is the discount amount left to give out, used up in row order.
+                    ' Example: TAX_DIS_DOL_DIS 25, TAX_DIS_PER 10. A sub of 100 gets 10, leaving 15.
+                    ' The next sub of 200 would get 20 but is capped at 15. Every later row then gets 0.
+                    If pernoidis > TAX_DIS_DOL_DIS Then
+                        pernoidis = TAX_DIS_DOL_DIS
+                        TAX_DIS_DOL_DIS = 0
+                    Else : TAX_DIS_DOL_DIS -= pernoidis
                     End If
 
-                    amx.amg = amx.amo - pernoidis
-                    amx.amn = ToDouble(r("dou_taxper1"), POS_DEC_PER)
-                    amx.amv = ToDouble(r("dou_taxper"), POS_DEC_PER)
-                    amx.ams = ToDouble(r("dou_svcper"), POS_DEC_PER)
-                    amx.aml = ToDouble(amx.amg * amx.amn / 100, POS_DEC_AMT)
-                    amx.amt = ToDouble((amx.amg - amx.aml) * amx.amv / 100, POS_DEC_AMT)
-                    amx.amq = ToDouble(amx.amg * amx.ams / 100, POS_DEC_AMT)
+                    T.TAXPER_AFDIS = T.TAX_DIS_VALUE_ENTERED - pernoidis
+                    T.TAXPER1 = ToDouble(r("dou_taxper1"), POS_DEC_PER)
+                    T.TAXPER = ToDouble(r("dou_taxper"), POS_DEC_PER)
+                    T.SVCPER = ToDouble(r("dou_svcper"), POS_DEC_PER)
+                    T.TAXDOL1 = ToDouble(T.TAXPER_AFDIS * T.TAXPER1 / 100, POS_DEC_AMT)
+                    T.TAXDOL = ToDouble((T.TAXPER_AFDIS - T.TAXDOL1) * T.TAXPER / 100, POS_DEC_AMT)
+                    T.SVCDOL = ToDouble(T.TAXPER_AFDIS * T.SVCPER / 100, POS_DEC_AMT)
                     ' Net is the after-discount amount plus both taxes and the service charge, and
                     ' all of them are rounded to POS_DEC_AMT.
-                    amx.amj = ToDouble(amx.amg + amx.aml + amx.amt + amx.amq, POS_DEC_AMT)
+                    T.TAXDOL_AFDIS = ToDouble(T.TAXPER_AFDIS + T.TAXDOL1 + T.TAXDOL + T.SVCDOL, POS_DEC_AMT)
 
-                    ' The stored rate stays ami even when the amount was capped, so rate times
+                    ' The stored rate stays TAX_DIS_PER even when the amount was capped, so rate times
                     ' subtotal can be more than dou_disdol.
-                    r("dou_disper") = amx.ami
+                    r("dou_disper") = T.TAX_DIS_PER
                     r("dou_disdol") = pernoidis
-                    r("dou_afterdis") = amx.amg
-                    r("dou_taxdol1") = amx.aml
-                    r("dou_taxdol") = amx.amt
-                    r("dou_svcdol") = amx.amq
-                    r("dou_net") = amx.amj
+                    r("dou_afterdis") = T.TAXPER_AFDIS
+                    r("dou_taxdol1") = T.TAXDOL1
+                    r("dou_taxdol") = T.TAXDOL
+                    r("dou_svcdol") = T.SVCDOL
+                    r("dou_net") = T.TAXDOL_AFDIS
 
                 End Sub
 
                 ''' <summary>
-                ''' This reads back the values ApplyDiscount wrote to the row, so it has to run
+                ''' This reads back the values GET_DIS_PER wrote to the row, so it has to run
                 ''' after it for each row. The sums are never reset here.
                 ''' </summary>
-                Public Sub AddTotals(ByVal r As DataRow)
+                Public Sub GET_DIS(ByVal r As DataRow)
 
-                    amx.amp = amx.amp + ToDouble(r("dou_sub"), POS_DEC_AMT)
-                    amx.amh = amx.amh + ToDouble(r("dou_afterdis"), POS_DEC_AMT)
-                    amx.amm = amx.amm + ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
-                    amx.amu = amx.amu + ToDouble(r("dou_taxdol"), POS_DEC_AMT)
-                    amx.amr = amx.amr + ToDouble(r("dou_svcdol"), POS_DEC_AMT)
-                    amx.amk = amx.amk + ToDouble(r("dou_net"), POS_DEC_AMT)
+                    T.SUB = T.SUB + ToDouble(r("dou_sub"), POS_DEC_AMT)
+                    T.AFTER_DIS = T.AFTER_DIS + ToDouble(r("dou_afterdis"), POS_DEC_AMT)
+                    T.TAX_DIS_VALUE = T.TAX_DIS_VALUE + ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
+                    T.TOTAL_TAX_DIS_VALUE = T.TOTAL_TAX_DIS_VALUE + ToDouble(r("dou_taxdol"), POS_DEC_AMT)
+                    T.SVC_VALUE = T.SVC_VALUE + ToDouble(r("dou_svcdol"), POS_DEC_AMT)
+                    T.NET = T.NET + ToDouble(r("dou_net"), POS_DEC_AMT)
 
                 End Sub
             End Class
 
-            Friend Class Tax1Rebate
-                Public ntax1total As Double
-                Public owner As cl
+            Friend Class TAXPER1_CALC
+                Public TAXDOL1 As Double
+                Public ck As BILL_CALC
 
                 ''' <summary>
                 ''' This reads dou_afterdis from the row, so the discount pass must already have
-                ''' run. The tax-1 rate comes from owner.amn, not from the row, so it must be set
+                ''' run. The tax-1 rate comes from ck.TAXPER1, not from the row, so it must be set
                 ''' before the call.
                 ''' </summary>
-                Public Sub ApplyTax1(ByVal r As DataRow)
+                Public Sub GET_TAXPER1(ByVal r As DataRow)
 
-                    owner.amg = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
-                    Dim pernotaxdol1 As Double = ToDouble(owner.amg * owner.amn / 100, POS_DEC_AMT)
+                    ck.TAXPER_AFDIS = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
+                    Dim pernotaxdol1 As Double = ToDouble(ck.TAXPER_AFDIS * ck.TAXPER1 / 100, POS_DEC_AMT)
 
-                    ' ntax1total caps the total tax-1 amount across rows in the same way amw caps
+                    ' TAXDOL1 caps the total tax-1 amount across rows in the same way TAX_DIS_DOL_DIS caps
                     ' the discount. Rows late in the order can get 0.
-                    If pernotaxdol1 > ntax1total Then
-                        pernotaxdol1 = ntax1total
-                        ntax1total = 0
-                    Else : ntax1total -= pernotaxdol1
+                    If pernotaxdol1 > TAXDOL1 Then
+                        pernotaxdol1 = TAXDOL1
+                        TAXDOL1 = 0
+                    Else : TAXDOL1 -= pernotaxdol1
                     End If
 
-                    owner.amv = ToDouble(r("dou_taxper"), POS_DEC_PER)
-                    owner.amt = ToDouble((owner.amg - pernotaxdol1) * owner.amv / 100, POS_DEC_AMT)
+                    ck.TAXPER = ToDouble(r("dou_taxper"), POS_DEC_PER)
+                    ck.TAXDOL = ToDouble((ck.TAXPER_AFDIS - pernotaxdol1) * ck.TAXPER / 100, POS_DEC_AMT)
                     ' The service amount is kept from the row as it is; only tax-1, tax and net
                     ' change here.
-                    owner.amq = ToDouble(r("dou_svcdol"), POS_DEC_AMT)
-                    owner.amj = ToDouble(owner.amg + pernotaxdol1 + owner.amt + owner.amq, POS_DEC_AMT)
+                    ck.SVCDOL = ToDouble(r("dou_svcdol"), POS_DEC_AMT)
+                    ck.TAXDOL_AFDIS = ToDouble(ck.TAXPER_AFDIS + pernotaxdol1 + ck.TAXDOL + ck.SVCDOL, POS_DEC_AMT)
 
-                    r("dou_taxper1") = owner.amn
+                    r("dou_taxper1") = ck.TAXPER1
                     r("dou_taxdol1") = pernotaxdol1
-                    r("dou_taxdol") = owner.amt
-                    r("dou_net") = owner.amj
+                    r("dou_taxdol") = ck.TAXDOL
+                    r("dou_net") = ck.TAXDOL_AFDIS
 
                 End Sub
 
-                Public Sub AddTotals(ByVal r As DataRow)
+                Public Sub GET_TAXPER1DOL(ByVal r As DataRow)
 
-                    owner.amu = owner.amu + ToDouble(r("dou_taxdol"), POS_DEC_AMT)
-                    owner.amk = owner.amk + ToDouble(r("dou_net"), POS_DEC_AMT)
+                    ck.TOTAL_TAX_DIS_VALUE = ck.TOTAL_TAX_DIS_VALUE + ToDouble(r("dou_taxdol"), POS_DEC_AMT)
+                    ck.NET = ck.NET + ToDouble(r("dou_net"), POS_DEC_AMT)
 
                 End Sub
             End Class
 
-            Friend Class TaxRebate
-                Public ntaxtotal As Double
-                Public owner As cl
+            Friend Class TAXPER_CALC
+                Public TAXDOL As Double
+                Public TAOR As BILL_CALC
 
                 ''' <summary>
-                ''' The tax rate comes from owner.amv, not from the row, and tax-1 and service are
-                ''' reused from the row. Only dou_taxdol is capped by ntaxtotal.
+                ''' The tax rate comes from TAOR.TAXPER, not from the row, and tax-1 and service are
+                ''' reused from the row. Only dou_taxdol is capped by TAXDOL.
                 ''' </summary>
-                Public Sub ApplyTax(ByVal r As DataRow)
+                Public Sub GET_TAXPER(ByVal r As DataRow)
 
-                    owner.amg = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
-                    owner.aml = ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
-                    owner.amq = ToDouble(r("dou_svcdol"), POS_DEC_AMT)
+                    TAOR.TAXPER_AFDIS = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
+                    TAOR.TAXDOL1 = ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
+                    TAOR.SVCDOL = ToDouble(r("dou_svcdol"), POS_DEC_AMT)
 
-                    Dim pernotaxdol As Double = ToDouble((owner.amg + owner.aml) * owner.amv / 100, POS_DEC_AMT)
-                    If pernotaxdol > ntaxtotal Then
-                        pernotaxdol = ntaxtotal
-                        ntaxtotal = 0
-                    Else : ntaxtotal -= pernotaxdol
+                    Dim pernotaxdol As Double = ToDouble((TAOR.TAXPER_AFDIS + TAOR.TAXDOL1) * TAOR.TAXPER / 100, POS_DEC_AMT)
+                    If pernotaxdol > TAXDOL Then
+                        pernotaxdol = TAXDOL
+                        TAXDOL = 0
+                    Else : TAXDOL -= pernotaxdol
                     End If
 
-                    owner.amj = ToDouble(owner.amg + owner.aml + pernotaxdol + owner.amq, POS_DEC_AMT)
+                    TAOR.TAXDOL_AFDIS = ToDouble(TAOR.TAXPER_AFDIS + TAOR.TAXDOL1 + pernotaxdol + TAOR.SVCDOL, POS_DEC_AMT)
 
-                    r("dou_taxper") = owner.amv
+                    r("dou_taxper") = TAOR.TAXPER
                     r("dou_taxdol") = pernotaxdol
-                    r("dou_net") = owner.amj
+                    r("dou_net") = TAOR.TAXDOL_AFDIS
 
                 End Sub
 
-                Public Sub AddTotals(ByVal r As DataRow)
+                Public Sub GET_TAXPERDOL(ByVal r As DataRow)
 
-                    owner.amk = owner.amk + ToDouble(r("dou_net"), POS_DEC_AMT)
+                    TAOR.NET = TAOR.NET + ToDouble(r("dou_net"), POS_DEC_AMT)
 
                 End Sub
             End Class
 
-            Friend Class SvcRebate
-                Public nsvctotal As Double
-                Public owner As cl
+            Friend Class SVCPER_CALC
+                Public SVCDOL As Double
+                Public TAOR As BILL_CALC
 
                 ''' <summary>
-                ''' The service rate comes from owner.ams. Taxes are reused from the row, and the
-                ''' amount is capped by nsvctotal in row order.
+                ''' The service rate comes from TAOR.SVCPER. Taxes are reused from the row, and the
+                ''' amount is capped by SVCDOL in row order.
                 ''' </summary>
-                Public Sub ApplySvc(ByVal r As DataRow)
+                Public Sub GET_SVCPER(ByVal r As DataRow)
 
-                    owner.amg = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
-                    owner.aml = ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
-                    owner.amt = ToDouble(r("dou_taxdol"), POS_DEC_AMT)
+                    TAOR.TAXPER_AFDIS = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
+                    TAOR.TAXDOL1 = ToDouble(r("dou_taxdol1"), POS_DEC_AMT)
+                    TAOR.TAXDOL = ToDouble(r("dou_taxdol"), POS_DEC_AMT)
 
-                    Dim pernosvcdol As Double = ToDouble(owner.amg * owner.ams / 100, POS_DEC_AMT)
-                    If pernosvcdol > nsvctotal Then
-                        pernosvcdol = nsvctotal
-                        nsvctotal = 0
-                    Else : nsvctotal -= pernosvcdol
+                    Dim pernosvcdol As Double = ToDouble(TAOR.TAXPER_AFDIS * TAOR.SVCPER / 100, POS_DEC_AMT)
+                    If pernosvcdol > SVCDOL Then
+                        pernosvcdol = SVCDOL
+                        SVCDOL = 0
+                    Else : SVCDOL -= pernosvcdol
                     End If
 
-                    owner.amj = ToDouble(owner.amg + owner.aml + owner.amt + pernosvcdol, POS_DEC_AMT)
+                    TAOR.TAXDOL_AFDIS = ToDouble(TAOR.TAXPER_AFDIS + TAOR.TAXDOL1 + TAOR.TAXDOL + pernosvcdol, POS_DEC_AMT)
 
-                    r("dou_svcper") = owner.ams
+                    r("dou_svcper") = TAOR.SVCPER
                     r("dou_svcdol") = pernosvcdol
-                    r("dou_net") = owner.amj
+                    r("dou_net") = TAOR.TAXDOL_AFDIS
 
                 End Sub
 
-                Public Sub AddTotals(ByVal r As DataRow)
+                Public Sub GET_SVCPERDOL(ByVal r As DataRow)
 
-                    owner.amk = owner.amk + ToDouble(r("dou_net"), POS_DEC_AMT)
+                    TAOR.NET = TAOR.NET + ToDouble(r("dou_net"), POS_DEC_AMT)
 
                 End Sub
             End Class

@@ -3,18 +3,18 @@ Imports SYSMAIN.SYS_MODULE
 Partial Public Class POS_SALE_RES
     ''' <summary>
     ''' Builds every grid column, styles it and applies the stored column and port settings. Call it
-    ''' once per form, because each call adds all twenty columns again.
+    ''' once per form, because each call adds all twenty-three columns again.
     ''' </summary>
     Sub Initialize_DGV()
         '==================DGV====================
         DGV.RowsDefaultCellStyle.SelectionBackColor = POS_COLOR4
         DGV.RowsDefaultCellStyle.SelectionForeColor = POS_COLOR2
-        ' FromFile throws if the file is missing and keeps the file locked while the bitmap is
-        ' alive. These bitmaps are public so other handlers can put them into the icon cells.
-        BM_MIN = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\MINUS.PNG")
-        BM_PLUS = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\PLUS.PNG")
-        BM_DEL = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\DELETE.PNG")
-        BM_DESC = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\DESC.PNG")
+        ' SafeImageFromFile throws if the file is missing. These bitmaps are public so other
+        ' handlers can put them into the icon cells.
+        BM_MIN = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\MINUS.PNG")
+        BM_PLUS = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\PLUS.PNG")
+        BM_DEL = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\DELETE.PNG")
+        BM_DESC = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\DESC.PNG")
 
         DGV.Columns.Add("int_line", "")
         DGV.Columns.Add("int_line_main", "")
@@ -31,10 +31,16 @@ Partial Public Class POS_SALE_RES
         DGV.Columns.Add("var_pricecode", "Price Code")
         DGV.Columns.Add("var_type", "Type")
         DGV.Columns.Add("var_otlname_from", "From")
+        DGV.Columns.Add("BG", "")
+        DGV.Columns.Add("qty", "")
+        DGV.Columns.Add("int_type_id", "")
 
         DGV.Columns.Item("dou_print").Visible = False
         DGV.Columns.Item("var_itemid").Visible = False
         DGV.Columns.Item("tin_addon").Visible = False
+        DGV.Columns.Item("BG").Visible = False
+        DGV.Columns.Item("qty").Visible = False
+        DGV.Columns.Item("int_type_id").Visible = False
         ' These stay as hidden columns so row data can still be read and written by column name.
         DGV.Columns.Item("int_line").Visible = False
         DGV.Columns.Item("int_line_main").Visible = False

@@ -152,7 +152,7 @@ Partial Class POS_SALE_RES
 
         TAKE_AWAY = New CTR_TAKE_AWAY
         TAKE_AWAY.Dock = DockStyle.Fill
-        AddHandler TAKE_AWAY.CLICK_ITE_GRO, AddressOf [Resume]
+        AddHandler TAKE_AWAY.CLICK_ITE_GRO, AddressOf CLICK_TAKE_AWAY
         TBL_TAKE_AWAY.Controls.Add(TAKE_AWAY, 0, 1)
         P_LEFT.Controls.Add(TBL_TAKE_AWAY)
 
@@ -208,7 +208,7 @@ Partial Class POS_SALE_RES
                                                                   LEFT_TITLE.DrawStyle()
                                                                   LEFT_TITLE.Name = "dr" + dr("Id")
                                                                   LEFT_TITLE.Tag = dr("Id")
-                                                                  AddHandler LEFT_TITLE.Click, AddressOf LEFT_CLICK
+                                                                  AddHandler LEFT_TITLE.Click, AddressOf CLICK_ADD_ON
 
                                                                   NEW_ROW()
 

@@ -132,7 +132,7 @@ Partial Public Class POS_SALE_RES
         LOAD_DATA_TO_DGV()
         SetTotalToTextbox()
         Dim _myGroup As MyGroup = (From p As MyGroup In ITE_GRO.TBL.Controls
-                                 Where p.IsChoice = True).FirstOrDefault
+                                 Where p.IsSelected = True).FirstOrDefault
         If Not IsNothing(_myGroup) Then
             _myGroup = CType(ITE_GRO.TBL.Controls(0), MyGroup)
             _myGroup.Performclick()

@@ -65,16 +65,16 @@ Partial Public Class POS_SALE_RES
         Dim _TotalPriceTaxBeforDis As Double = 0
         Dim _TotalPriceService As Double = 0
         Dim _TotalPriceNet As Double = 0
-        Call (From _Er As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows Where pd(_Er)) _
+        Call (From _Er As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows Where FILTER_TAKE_AWAY_ROW(_Er)) _
 .ToList.ForEach(Sub(_Er As DataRow)
-                    _TotalPriceSubTotal = _TotalPriceSubTotal + ToDouble(_Er.Item("dou_price"), POS_DEC_AMT)
+                    _TotalPriceSubTotal = _TotalPriceSubTotal + ToDouble(_Er.Item("dou_sub"), POS_DEC_AMT)
                     _TotalPriceDiscount = _TotalPriceDiscount + ToDouble(_Er.Item("dou_disdol"), POS_DEC_AMT)
                     _TotalPriceTaxAfterDis = _TotalPriceTaxAfterDis + ToDouble(_Er.Item("dou_taxdol"), POS_DEC_AMT)
-                    _TotalPriceTaxBeforDis = _TotalPriceTaxBeforDis + ToDouble(_Er.Item("dou_taxbefdis"), POS_DEC_AMT)
-                    _TotalPriceService = _TotalPriceService + ToDouble(_Er.Item("dou_svc"), POS_DEC_AMT)
+                    _TotalPriceTaxBeforDis = _TotalPriceTaxBeforDis + ToDouble(_Er.Item("dou_taxdol1"), POS_DEC_AMT)
+                    _TotalPriceService = _TotalPriceService + ToDouble(_Er.Item("dou_svcdol"), POS_DEC_AMT)
                     _TotalPriceNet = _TotalPriceNet + ToDouble(_Er.Item("dou_net"), POS_DEC_AMT)
                 End Sub)
-        Dim _ER_MAIN As DataRow = (From _Er As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows Where pf(_Er)).FirstOrDefault
+        Dim _ER_MAIN As DataRow = (From _Er As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows Where FILTER_TAKE_AWAY_ROW(_Er)).FirstOrDefault
         If IsNothing(_ER_MAIN) Then
             _ER_MAIN = TAKE_AWAY.OTL_SELECTED.DS.Tables(0).NewRow
             _ER_MAIN.Item("var_type") = SALE_STATUS
@@ -177,16 +177,16 @@ Partial Public Class POS_SALE_RES
         Dim _TotalPriceTaxBeforDis As Double = 0
         Dim _TotalPriceService As Double = 0
         Dim _TotalPriceNet As Double = 0
-        Call (From _Er As DataRow In OTL.OTL_SELECTED.DS.Tables(1).Rows Where pg(_Er)) _
+        Call (From _Er As DataRow In OTL.OTL_SELECTED.DS.Tables(1).Rows Where FILTER_DINE_IN_ROW(_Er)) _
 .ToList.ForEach(Sub(_Er As DataRow)
-                    _TotalPriceSubTotal = _TotalPriceSubTotal + ToDouble(_Er.Item("dou_price"), POS_DEC_AMT)
+                    _TotalPriceSubTotal = _TotalPriceSubTotal + ToDouble(_Er.Item("dou_sub"), POS_DEC_AMT)
                     _TotalPriceDiscount = _TotalPriceDiscount + ToDouble(_Er.Item("dou_disdol"), POS_DEC_AMT)
                     _TotalPriceTaxAfterDis = _TotalPriceTaxAfterDis + ToDouble(_Er.Item("dou_taxdol"), POS_DEC_AMT)
-                    _TotalPriceTaxBeforDis = _TotalPriceTaxBeforDis + ToDouble(_Er.Item("dou_taxbefdis"), POS_DEC_AMT)
-                    _TotalPriceService = _TotalPriceService + ToDouble(_Er.Item("dou_svc"), POS_DEC_AMT)
+                    _TotalPriceTaxBeforDis = _TotalPriceTaxBeforDis + ToDouble(_Er.Item("dou_taxdol1"), POS_DEC_AMT)
+                    _TotalPriceService = _TotalPriceService + ToDouble(_Er.Item("dou_svcdol"), POS_DEC_AMT)
                     _TotalPriceNet = _TotalPriceNet + ToDouble(_Er.Item("dou_net"), POS_DEC_AMT)
                 End Sub)
-        Dim _ER_MAIN As DataRow = (From _Er As DataRow In OTL.OTL_SELECTED.DS.Tables(0).Rows Where ph(_Er)).FirstOrDefault
+        Dim _ER_MAIN As DataRow = (From _Er As DataRow In OTL.OTL_SELECTED.DS.Tables(0).Rows Where FILTER_DINE_IN_ROW(_Er)).FirstOrDefault
         If IsNothing(_ER_MAIN) Then
             _ER_MAIN = OTL.OTL_SELECTED.DS.Tables(0).NewRow
             ' Dine-in headers are always typed "Dine In", while take-away headers take
@@ -264,11 +264,11 @@ Partial Public Class POS_SALE_RES
         Dim _ER As DataRow = Nothing
         If SALE_STATUS = "Dine In" Then
             If Not IsNothing(OTL.OTL_SELECTED) Then
-                _ER = (From _Row As DataRow In OTL.OTL_SELECTED.DS.Tables(0).Rows Where pi(_Row)).FirstOrDefault
+                _ER = (From _Row As DataRow In OTL.OTL_SELECTED.DS.Tables(0).Rows Where FILTER_DINE_IN_ROW(_Row)).FirstOrDefault
             End If
         Else
             If Not IsNothing(TAKE_AWAY.OTL_SELECTED) Then
-                _ER = (From _Row As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows Where pj(_Row)).FirstOrDefault
+                _ER = (From _Row As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows Where FILTER_TAKE_AWAY_ROW(_Row)).FirstOrDefault
             End If
         End If
         If Not IsNothing(_ER) Then
