@@ -155,8 +155,9 @@ CREATE TABLE ame_mt_acc_set (
 CREATE TABLE ame_mt_acc (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_cla (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_emp (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
-CREATE TABLE ame_mt_ite (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), tin_no_disc TINYINT(1), PRIMARY KEY (var_id));
-CREATE TABLE ame_mt_ite_uom (var_id VARCHAR(50) NOT NULL, var_uomid VARCHAR(50) NOT NULL, PRIMARY KEY (var_id, var_uomid));
+CREATE TABLE ame_mt_ite (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), tin_no_disc TINYINT(1), var_groupid VARCHAR(50),
+  tin_vat TINYINT(1), tin_sct TINYINT(1), tin_svc TINYINT(1), var_img VARCHAR(255), PRIMARY KEY (var_id));
+CREATE TABLE ame_mt_ite_uom (var_id VARCHAR(50) NOT NULL, var_uomid VARCHAR(50) NOT NULL, var_barcode VARCHAR(50), PRIMARY KEY (var_id, var_uomid));
 CREATE TABLE ame_mt_ite_pri (
   var_id VARCHAR(50) NOT NULL, var_uomid VARCHAR(50) NOT NULL, var_pricecode VARCHAR(50) NOT NULL, var_cur VARCHAR(50) NOT NULL,
   dou_price DOUBLE,

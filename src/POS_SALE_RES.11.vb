@@ -185,11 +185,10 @@ Partial Public Class POS_SALE_RES
                             '===========UPDATE DATAGRIDVIEW QTY AND CHANGE QTY CELL COLOR===========
                             If SALE_STATUS = "Dine In" Then
                                 ' Sets bol_set_edit on the row whose int_line equals this line's
-                                ' int_line_main, but only when that row's int_parent is above
-                                ' zero.
-                                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINEMAIN And CInt(a("int_parent")) > 0).ToList.ForEach(Sub(b As DataRow) b("bol_set_edit") = True)
+                                ' int_line_main, in the selected bill.
+                                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINEMAIN And FILTER_DINE_IN_ROW(a)).ToList.ForEach(Sub(b As DataRow) b("bol_set_edit") = True)
                             ElseIf SALE_STATUS = "Take Away" Then
-                                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINEMAIN And CInt(a("int_parent")) > 0).ToList.ForEach(Sub(b As DataRow) b("bol_set_edit") = True)
+                                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINEMAIN And FILTER_TAKE_AWAY_ROW(a)).ToList.ForEach(Sub(b As DataRow) b("bol_set_edit") = True)
                             End If
 
                             dgvr.Cells("dou_qty").Value = Qty
@@ -209,13 +208,13 @@ Partial Public Class POS_SALE_RES
                             DS_BILL.Tables(1).Rows.Clear()
                             If SALE_STATUS = "Dine In" Then
                                 DeleteTable("pos_bill_det", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", INT_LINEMAIN})
-                                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINEMAIN And CInt(a("int_parent")) > 0).ToList.ForEach(Sub(b As DataRow) DS_BILL.Tables(1).ImportRow(b))
+                                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN And FILTER_DINE_IN_ROW(a)).ToList.ForEach(Sub(b As DataRow) DS_BILL.Tables(1).ImportRow(b))
                             ElseIf SALE_STATUS = "Take Away" Then
                                 DeleteTable("pos_bill_det", New Object() {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", INT_LINEMAIN})
-                                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINEMAIN And CInt(a("int_parent")) > 0).ToList.ForEach(Sub(b As DataRow) DS_BILL.Tables(1).ImportRow(b))
+                                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN And FILTER_TAKE_AWAY_ROW(a)).ToList.ForEach(Sub(b As DataRow) DS_BILL.Tables(1).ImportRow(b))
                             End If
-                            ' Every imported row is accepted and then set to Added, so the adapter
-                            ' inserts each of them. SetAdded throws on rows that are not
+                            ' The rows of the line just deleted are imported again, accepted and then set to
+                            ' Added, so the adapter inserts each of them. SetAdded throws on rows that are not
                             ' Unchanged.
                             DS_BILL.Tables(1).AcceptChanges()
                             DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(a As DataRow) a.SetAdded())
@@ -413,10 +412,10 @@ Partial Public Class POS_SALE_RES
                         ' IS_BOM comes from the first live header row of the bill, not from the
                         ' clicked line, so a set bol_bom makes every removal type 30.
                         ' FirstOrDefault gives False when no live header row exists.
-                        IS_BOM = OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).Select(Function(a As DataRow) CBool(a("bol_bom"))).FirstOrDefault
+                        IS_BOM = OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).Select(Function(a As DataRow) ToBoolean(a("bol_bom"))).FirstOrDefault
                         DRA = (From a As DataRow In OTL.OTL_SELECTED.DS.Tables(1).Rows Where CInt(a("int_line")) = INT_LINE).FirstOrDefault
                     ElseIf SALE_STATUS = "Take Away" Then
-                        IS_BOM = TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).Select(Function(a As DataRow) CBool(a("bol_bom"))).FirstOrDefault
+                        IS_BOM = TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).Select(Function(a As DataRow) ToBoolean(a("bol_bom"))).FirstOrDefault
                         DRA = (From a As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows Where CInt(a("int_line")) = INT_LINE).FirstOrDefault
                     End If
                     ' REMOVE_TYPE picks the DT_AUTH row by int_id: 30 when the bill has bol_bom
@@ -491,23 +490,23 @@ Partial Public Class POS_SALE_RES
                         If SALE_STATUS = "Dine In" Then
                             arrW = {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED, "AND", "int_line", "=", INT_LINE}
                             '=========UPDATE LOCAL DATA SET=========
-                            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINE).ToList.ForEach(Sub(a As DataRow) a.Delete())
+                            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINE).ToList.ForEach(Sub(a As DataRow) a.Table.Rows.Remove(a))
                         ElseIf SALE_STATUS = "Take Away" Then
                             arrW = {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED, "AND", "int_line", "=", INT_LINE}
                             '=========UPDATE LOCAL DATA SET
-                            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINE).ToList.ForEach(Sub(a As DataRow) a.Delete())
+                            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line")) = INT_LINE).ToList.ForEach(Sub(a As DataRow) a.Table.Rows.Remove(a))
                         End If
                     Else
                         If SALE_STATUS = "Dine In" Then
                             '=========UPDATE LOCAL DATA SET========
                             arrW = {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", INT_LINEMAIN}
-                            ' Rows are marked Deleted rather than taken out of the table, which is
-                            ' why the counts below skip rows whose RowState is Deleted.
-                            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN).ToList.ForEach(Sub(a As DataRow) a.Delete())
+                            ' Rows are taken out of the table, so no later lookup meets a deleted
+                            ' row.
+                            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN).ToList.ForEach(Sub(a As DataRow) a.Table.Rows.Remove(a))
                         ElseIf SALE_STATUS = "Take Away" Then
                             '=========UPDATE LOCAL DATA SET========
                             arrW = {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", INT_LINEMAIN}
-                            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN).ToList.ForEach(Sub(a As DataRow) a.Delete())
+                            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN).ToList.ForEach(Sub(a As DataRow) a.Table.Rows.Remove(a))
                         End If
                     End If
                     DeleteTable("pos_bill_det", arrW)
@@ -531,11 +530,10 @@ Partial Public Class POS_SALE_RES
                         If OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).Count <= 0 Then
                             '=========IF NO DETAIL UPDATE STATUS AND DATE ON TABLE========
 
-                            OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).ToList.ForEach(Sub(a As DataRow) a.Delete())
+                            OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).ToList.ForEach(Sub(a As DataRow) a.Table.Rows.Remove(a))
                             DeleteTable("pos_bill", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED})
-                            ' Rows.Count still includes rows in Deleted state. Only header rows
-                            ' that were never accepted leave the collection on Delete, so
-                            ' DAT_START is cleared only in that case.
+                            ' With its header rows taken out the table is free again, so DAT_START
+                            ' is cleared.
                             If OTL.OTL_SELECTED.DS.Tables(0).Rows.Count <= 0 Then OTL.OTL_SELECTED.DAT_START = Nothing
                             UPDATE_OTL()
                             ' Only the dine-in path calls GenerateBill after refreshing the
@@ -546,7 +544,7 @@ Partial Public Class POS_SALE_RES
                         If TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).Count <= 0 Then
                             '=========IF NO DETAIL UPDATE STATUS AND DATE ON TABLE==========
 
-                            TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).ToList.ForEach(Sub(a As DataRow) a.Delete())
+                            TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(a As DataRow) a.RowState <> DataRowState.Deleted).ToList.ForEach(Sub(a As DataRow) a.Table.Rows.Remove(a))
                             DeleteTable("pos_bill", New Object() {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED})
                             If TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Count <= 0 Then TAKE_AWAY.OTL_SELECTED.DAT_START = Nothing
                             UPDATE_TAKE_AWAY()

@@ -91,12 +91,12 @@ Partial Public Class POS_SALE_RES
             F.ACTION = ACTION
             F.Total = TOTAL.TOTAL_DIS_PER
             If Me.SALE_STATUS = "Dine In" Then
-                ' True when enum_isprinted is 1 or 2. With no matching row, FirstOrDefault gives
+                ' True when tin_print is set. With no matching row, FirstOrDefault gives
                 ' False.
-                F.IS_PRINTED = OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r1) CInt(r1("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).Select(Function(r2) CInt(r2("enum_isprinted")) = 1 Or CInt(r2("enum_isprinted")) = 2).FirstOrDefault()
+                F.IS_PRINTED = OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r1) CInt(r1("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).Select(Function(r2) ToBoolean(r2("tin_print"))).FirstOrDefault()
                 F.OTLID = OTL.OTL_SELECTED.Name
             ElseIf Me.SALE_STATUS = "Take Away" Then
-                F.IS_PRINTED = TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r1) CInt(r1("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).Select(Function(r2) CInt(r2("enum_isprinted")) = 1 Or CInt(r2("enum_isprinted")) = 2).FirstOrDefault()
+                F.IS_PRINTED = TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r1) CInt(r1("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).Select(Function(r2) ToBoolean(r2("tin_print"))).FirstOrDefault()
                 F.OTLID = TAKE_AWAY.OTL_SELECTED.Name
             End If
             ' Nothing is recalculated or saved unless the dialog returns OK.

@@ -19,13 +19,13 @@ Partial Public Class POS_SALE_RES
         If SALE_STATUS = "Dine In" Then
             ' Mirrors the sent quantities in the loaded rows so a second send finds nothing
             ' pending until quantities change again.
-            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("int_qty_sent") <> x("int_qty")).ToList.ForEach(Sub(x)
-                                                                                                                                          x("int_qty_sent") = x("int_qty")
+            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("dou_print") <> x("dou_qty")).ToList.ForEach(Sub(x)
+                                                                                                                                          x("dou_print") = x("dou_qty")
                                                                                                                                       End Sub)
 
         ElseIf SALE_STATUS = "Take Away" Then
-            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("int_qty_sent") <> x("int_qty")).ToList.ForEach(Sub(x)
-                                                                                                                                               x("int_qty_sent") = x("int_qty")
+            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("dou_print") <> x("dou_qty")).ToList.ForEach(Sub(x)
+                                                                                                                                               x("dou_print") = x("dou_qty")
                                                                                                                                            End Sub)
         End If
 
@@ -40,9 +40,9 @@ Partial Public Class POS_SALE_RES
     Sub SENT_ORDER(ByVal OTL_ID As String, ByVal BILL_ID As Integer)
         Dim DS As DataSet = CustomClass.CustomModule.GetProcedure("POS_PRO_LOAD_PRINT_KITCHEN", "P1", OTL_ID, "P2", BILL_ID)
 
-        ' Cuts each row down to the part not yet sent: int_qty 5 with int_qty_sent 3 leaves 2.
+        ' Cuts each row down to the part not yet sent: dou_qty 5 with dou_print 3 leaves 2.
         DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(x)
-                                                              x("int_qty") = x("int_qty") - x("int_qty_sent")
+                                                              x("dou_qty") = x("dou_qty") - x("dou_print")
                                                           End Sub)
 
         ' Runs after the load, so the load still sees the old sent quantities.

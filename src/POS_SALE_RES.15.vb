@@ -108,7 +108,7 @@ Partial Public Class POS_SALE_RES
                         ' In change mode, every local row that shares the selected int_line_main
                         ' is removed before the new row takes over that line number. This includes
                         ' the main item and its add-ons.
-                        OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x!int_line_main = DGV.SelectedRows(0).Cells("int_line_main").Value).ToList.ForEach(Sub(x) x.Delete())
+                        OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x!int_line_main = DGV.SelectedRows(0).Cells("int_line_main").Value).ToList.ForEach(Sub(x) x.Table.Rows.Remove(x))
                     Else
                         IVNLST!int_line = OTL.OTL_SELECTED.NEW_LINE
                         IVNLST!int_line_main = IVNLST!int_line
@@ -120,7 +120,7 @@ Partial Public Class POS_SALE_RES
                     If IsChangeItem Then
                         IVNLST!int_line = DGV.SelectedRows(0).Cells("int_line_main").Value
                         IVNLST!int_line_main = DGV.SelectedRows(0).Cells("int_line_main").Value
-                        TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x!int_line_main = DGV.SelectedRows(0).Cells("int_line_main").Value).ToList.ForEach(Sub(x) x.Delete())
+                        TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x!int_line_main = DGV.SelectedRows(0).Cells("int_line_main").Value).ToList.ForEach(Sub(x) x.Table.Rows.Remove(x))
                     Else
                         IVNLST!int_line = TAKE_AWAY.OTL_SELECTED.NEW_LINE
                         IVNLST!int_line_main = IVNLST!int_line

@@ -79,12 +79,12 @@ Partial Public Class POS_SALE_RES
                         DR_NEW_DET("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value
                         ' Add-on rows (tin_addon = 1) belonging to the replaced line are removed
                         ' with it. Deleted rows are skipped because reading their fields throws.
-                        ' ToList takes a snapshot first, since deleting an added row takes it out
-                        ' of Rows while it is being walked.
+                        ' ToList takes a snapshot first, since removing a row takes it out of
+                        ' Rows while it is being walked.
                         OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x)
                                                                                       Return x.RowState <> DataRowState.Deleted AndAlso x.Item("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value And x.Item("tin_addon") = 1
                                                                                   End Function).ToList.ForEach(Sub(x)
-                                                                                                                   x.Delete()
+                                                                                                                   x.Table.Rows.Remove(x)
                                                                                                                End Sub)
                     Else
                         DR_NEW_DET("int_line") = OTL.OTL_SELECTED.NEW_LINE
@@ -106,7 +106,7 @@ Partial Public Class POS_SALE_RES
                         TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x)
                                                                                             Return x.RowState <> DataRowState.Deleted AndAlso x.Item("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value And x.Item("tin_addon") = 1
                                                                                         End Function).ToList.ForEach(Sub(x)
-                                                                                                                         x.Delete()
+                                                                                                                         x.Table.Rows.Remove(x)
                                                                                                                      End Sub)
                     Else
                         DR_NEW_DET("int_line") = TAKE_AWAY.OTL_SELECTED.NEW_LINE

@@ -383,9 +383,8 @@ Partial Class POS_SALE_RES
                                                                                      Next
                                                                                      DS_BILL.Tables(0).Rows.Add(nrow)
                                                                                  End Sub)
-        ' AcceptChanges marks the copied rows unchanged, so the edits below leave them in the
-        ' Modified state. The adapter then builds commands from that state rather than from Added.
-        DS_BILL.Tables(0).AcceptChanges()
+        ' The copied rows stay Added through the edits below, so Update inserts them under the
+        ' queue number.
         DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(dr)
                                                                    dr("var_uname") = ""
                                                                    dr("var_load") = ""
@@ -397,18 +396,11 @@ Partial Class POS_SALE_RES
                                                                                      Dim nrow As DataRow
                                                                                      nrow = DS_BILL.Tables(1).NewRow
                                                                                      For i = 0 To DS_BILL.Tables(1).Columns.Count - 1
-                                                                                         ' int_line is not copied, so each new detail row
-                                                                                         ' keeps DS_BILL's own default for that column.
-                                                                                         If DS_BILL.Tables(1).Columns(i).ColumnName <> "int_line" Then
-                                                                                             nrow(DS_BILL.Tables(1).Columns(i).Columnname) = dr(DS_BILL.Tables(1).Columns(i).Columnname)
-                                                                                         End If
+                                                                                         nrow(DS_BILL.Tables(1).Columns(i).Columnname) = dr(DS_BILL.Tables(1).Columns(i).Columnname)
                                                                                      Next
                                                                                      DS_BILL.Tables(1).Rows.Add(nrow)
                                                                                  End Sub)
-        ' Same order as the header: accept first, then edit, so the adapter sees the detail rows
-        ' as Modified.
-        DS_BILL.Tables(1).AcceptChanges()
-
+        ' Likewise the detail rows stay Added.
         DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(dr)
                                                                    dr("int_person") = 1
                                                                End Sub)

@@ -292,7 +292,7 @@ Partial Public Class POS_SALE_RES
             ' Later rows on this bill with int_id 20 are given int_billid 2. This happens only in
             ' memory; the database update below saves DR alone.
             Dim LIST_NO_SENT_DR As List(Of DataRow) = (From C In OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow)()
-                                                       Where C.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED And C.Item("int_line") > DR.Item("int_line") And CType(C.Item("int_id"), Integer) = 20
+                                                       Where C.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED And C.Item("int_line") > DR.Item("int_line") And CustomClass.ToInteger(C.Item("int_id")) = 20
                                                        ).ToList
             LIST_NO_SENT_DR.ForEach(Sub(RW) RW.Item("int_billid") = 2)
 

@@ -102,10 +102,10 @@ Partial Public Class POS_SALE_RES
             ' ROWS_MAIN must be read before the old rows are deleted below, since the log copies
             ' its values.
             Dim ROWS_MAIN As DataRow = (From p In TAKE_AWAY.OTL_SELECTED.DS.Tables(1) Where p.Item("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value).FirstOrDefault
-            Dim IS_FOC As Boolean = (From p In TAKE_AWAY.OTL_SELECTED.DS.Tables(0) Where p.Item("int_line") = ToInt(DGV.SelectedRows(0).Cells("int_line_main").Value)).Select(Function(m) m.Item("tin_foc")).FirstOrDefault
+            Dim IS_FOC As Boolean = (From p In TAKE_AWAY.OTL_SELECTED.DS.Tables(0) Where p.Item("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).Select(Function(m) ToBoolean(m.Item("tin_print"))).FirstOrDefault
             Dim ACTION As Integer = 0
-            ' Precedence is free-of-charge, then already printed, then plain. The code is looked
-            ' up as int_id in DT_AUTH.
+            ' Precedence is a printed bill (as the dine-in twin reads tin_print), then an already
+            ' sent line, then plain. The code is looked up as int_id in DT_AUTH.
             If IS_FOC = True Then
                 ACTION = 60
             ElseIf PRINTED > 0 Then
@@ -274,7 +274,7 @@ Partial Public Class POS_SALE_RES
             Dim ROWS_DETAILS As List(Of DataRow) = (From p In TAKE_AWAY.OTL_SELECTED.DS.Tables(1) Where p.Item("int_line_main") = ROWS_MAIN.Item("int_line_main")).ToList
             If IsNothing(ROWS_DETAILS) = False Then
                 ROWS_DETAILS.ForEach(Sub(r As DataRow)
-                                         r.Delete()
+                                         r.Table.Rows.Remove(r)
                                      End Sub)
             End If
         Else

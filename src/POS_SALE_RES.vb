@@ -21,6 +21,8 @@ Partial Public Class POS_SALE_RES
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The poll threads end with the form, also when it is disposed without being closed.
+        TH_STOP = True
         ' The Finally makes sure the base form is always disposed, even if disposing the component
         ' container throws.
         Try

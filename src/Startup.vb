@@ -34,7 +34,8 @@ Public Module Startup
                 GetType(POS_CUR_NOTE),
                 GetType(POS_CUR_SET),
                 GetType(POS_SYN_CONFIG),
-                GetType(POS_GET_MASTER)}
+                GetType(POS_GET_MASTER),
+                GetType(POS_SALE_RES)}
             Screens.DropDownItems.Add(T.Name, Nothing, Sub(sender, e) OpenScreen(T))
         Next
         Return F

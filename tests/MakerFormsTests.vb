@@ -25,7 +25,7 @@ Public Class MakerFormsTests
 
         Dim After = GetTable("pos_otl_gro", "*", "var_id")
         Assert.Equal(Before.Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray), After.Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray))
-        DeleteTable("pos_otl_gro")
+        DeleteTable("pos_otl_gro", "var_id", "IN", {"G1", "G2"})
     End Sub
 
     <Fact>

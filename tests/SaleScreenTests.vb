@@ -1,0 +1,184 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports POS
+
+' The restaurant sale screen, opened from F's menu entry and driven through its tiles, grid cells and dialogs.
+<Collection("db")>
+Public Class SaleScreenTests
+    Private Const NonPublic As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Private Shared Sub Click(C As Control)
+        GetType(Control).GetMethod("OnClick", NonPublic).Invoke(C, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Find(Frm As Control, Name As String) As Control
+        Return Frm.Controls.Find(Name, True)(0)
+    End Function
+
+    ' The visible tile with this caption among Parent's controls.
+    Private Shared Function Tile(Parent As Control, Caption As String) As Control
+        Return Parent.Controls.Cast(Of Control).First(Function(c) c.Visible AndAlso c.Text = Caption)
+    End Function
+
+    Private Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
+        Dim DGV As DataGridView = Find(Frm, "DGV")
+        GetType(DataGridView).GetMethod("OnCellClick", NonPublic).Invoke(DGV, {New DataGridViewCellEventArgs(DGV.Columns(Column).Index, Row)})
+    End Sub
+
+    Private Shared Sub Config(Key As String, Value As String)
+        UpdateTable("ame_sys_config", {"var_id", "=", Key}, "var_name", Value)
+    End Sub
+
+    Private Shared Function Lines(Otl As String) As DataRow()
+        Return GetTable("pos_bill_det", "*", "int_line", {"var_otlid", "=", Otl}).Rows.Cast(Of DataRow).ToArray
+    End Function
+
+    Private Shared Function Net(Otl As String) As Double
+        Return GetTable("pos_bill", "dou_net", Nothing, {"var_otlid", "=", Otl})(0)(0)
+    End Function
+
+    ' Opens the screen from the menu entry as User, runs Act on it, and answers each dialog it opens with Answer (which
+    ' returns False for a dialog it does not expect, such as a message box, and so fails the test); closes it after.
+    Private Shared Sub Sale(User As String, Act As Action(Of POS_SALE_RES), Optional Answer As Func(Of Form, Boolean) = Nothing)
+        UID = User
+        Dim Unexpected As New List(Of String)
+        Using Main As Form = Startup.MainWindow(), Tm As New Timer With {.Interval = 200}
+            AddHandler Tm.Tick, Sub()
+                                    For Each Dlg As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                        If IsNothing(Answer) OrElse Not Answer(Dlg) Then Unexpected.Add(Dlg.Name & " " & Dlg.Text) : Dlg.Close()
+                                    Next
+                                End Sub
+            Tm.Start()
+            Main.Show()
+            CType(Main.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).First(Function(x) x.Text = "POS_SALE_RES").PerformClick()
+            Dim Frm As POS_SALE_RES = Main.MdiChildren.Single
+            Act(Frm)
+            Frm.Close()
+        End Using
+        Assert.Empty(Unexpected)
+    End Sub
+
+    Private Shared Sub WaitFor(Done As Func(Of Boolean))
+        Dim Sw As Stopwatch = Stopwatch.StartNew
+        Do Until Done() OrElse Sw.ElapsedMilliseconds > 5000
+            Application.DoEvents() : Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub Open_ShowsTheTablesAndPollsTheirBillsUntilClosed()
+        Sale("ADMIN", Sub(Frm)
+                          Assert.Equal({"Table 1", "Table 2", "Table 3", "Table 4"}, Frm.OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(x) x.Visible).Select(Function(x) x.Text))
+                          Threading.Thread.Sleep(1500)
+                          ' Another terminal opens a bill on table 2: the poll shows its guests on the tile.
+                          InsertTable("pos_bill", "var_otlid", "T02", "int_billid", 1, "var_type", "Dine In", "int_cus_count", 3, "dat_date", Now)
+                          WaitFor(Function() CType(Tile(Frm.OTL.TBL, "Table 2"), MyOtl).CUS_COUNT = 3)
+                          Assert.Equal(3, CType(Tile(Frm.OTL.TBL, "Table 2"), MyOtl).CUS_COUNT)
+                      End Sub)
+        DeleteTable("pos_bill", "var_otlid", "=", "T02")
+        ' Once closed, no poll runs: none registers the user signed in now.
+        UID = "NO-POLL"
+        Threading.Thread.Sleep(2500)
+        Assert.Empty(GetTable("pos_sys_otl_refresh_uid", "int_id", , {"var_uid", "=", "NO-POLL"}).Rows)
+    End Sub
+
+    <Fact>
+    Public Sub DineIn_ItemsTappedOnATableMakeOneBill_TheSameItemAgainAddsToItsLine()
+        Config("POS_SPL_ITE", "TRUE")
+        Sale("ADMIN", Sub(Frm)
+                          Click(Tile(Frm.OTL.TBL, "Table 3"))
+                          For Each Item In {"Fried Rice", "Noodle Soup", "Fried Rice"}
+                              Click(Tile(Find(Frm.ITE, "TBL"), Item))
+                          Next
+                          Assert.Equal("13.75", Find(Frm, "T_NET").Text)
+                      End Sub)
+        Config("POS_SPL_ITE", "FALSE")
+        Assert.Equal({"I001 2 8 8", "I002 1 5 5.75"}, Lines("T03").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_qty"), r("dou_sub"), r("dou_net"))))
+        Assert.Equal(13.75, Net("T03"))
+    End Sub
+
+    <Fact>
+    Public Sub TakeAway_DoneNumbersTheOrderAndPostsItsDeliveryTask_ItsTileResumesIt()
+        Dim Tasks As String = Path.GetTempFileName
+        Dim Server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeliveryServer.exe") & """ 8797 """ & Tasks & """") With {.UseShellExecute = False})
+        Try
+            Threading.Thread.Sleep(1500)
+            Config("POS_DELIVERY", "TRUE") : Config("DELIVERY_API", "http://127.0.0.1:8797")
+            Sale("ADMIN", Sub(Frm)
+                              Click(Find(Frm, "B_TAKE_AWAY"))
+                              Click(Frm.TBL_TAKE_AWAY.Controls.OfType(Of Panel).First.Controls(0))
+                              Click(Tile(Find(Frm.ITE, "TBL"), "Fried Rice"))
+                              Click(Tile(Frm.ITE_GRO.TBL, "Drinks"))
+                              Click(Tile(Find(Frm.ITE, "TBL"), "Iced Coffee"))
+                              Click(Find(Frm, "L_DONE"))
+                              CType(Tile(Frm.TAKE_AWAY.TBL, "00001"), MyTakeAway).Performclick()
+                              Assert.Equal("00001", Find(Frm, "T_OTL").Text)
+                              Assert.Equal(2, CType(Find(Frm, "DGV"), DataGridView).Rows.Count)
+                          End Sub, Function(Dlg)
+                                       Click(Find(Dlg, "MyUom2"))
+                                       Return Dlg.Name = "POS_CHANGE_UOM"
+                                   End Function)
+        Finally
+            Config("POS_DELIVERY", "FALSE") : Config("DELIVERY_API", "")
+            Server.Kill()
+        End Try
+        Assert.Equal({"I001 4", "I003 3"}, Lines("00001").Select(Function(r) r("var_itemid") & " " & r("dou_price")))
+        Assert.Empty(Lines("NEW"))
+        Assert.Equal({"00001", "Empty", "ADMIN", "pos"}, File.ReadAllLines(Tasks).Single.Split(vbTab).Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub EditLine_QuantityRewritesTheLine_ADeleteNeedingApprovalIsRefusedWithoutIt()
+        Sale("CASHIER", Sub(Frm)
+                            Click(Tile(Frm.OTL.TBL, "Table 4"))
+                            Click(Tile(Find(Frm.ITE, "TBL"), "Noodle Soup"))
+                            Cell(Frm, "dou_qty", 0)
+                            Cell(Frm, "IMG", 0)
+                        End Sub, Function(Dlg)
+                                     If Dlg.Name = "POS_CHANGE_QTY" Then Find(Dlg, "T_QTY").Text = "3" : Click(Find(Dlg, "B_OK")) : Return True
+                                     Click(Find(Dlg, "B_CANCEL"))
+                                     Return Dlg.Name = "POS_CHECK_ADMIN"
+                                 End Function)
+        Assert.Equal({"I002 3 15 17.25"}, Lines("T04").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_qty"), r("dou_sub"), r("dou_net"))))
+        Assert.Equal(17.25, Net("T04"))
+        Assert.Empty(GetTable("pos_sys_auth_det", "*", Nothing, {"var_otlid", "=", "T04"}).Rows)
+    End Sub
+
+    <Fact>
+    Public Sub AddOn_TileOfTheSelectedItemAddsALineUnderIt()
+        Config("POS_ADD_ON", "TRUE")
+        Sale("ADMIN", Sub(Frm)
+                          Click(Tile(Frm.OTL_GRO.TBL, "Terrace"))
+                          Click(Tile(Frm.OTL.TBL, "Table 5"))
+                          ' On Mono the first line of a bill enters the grid before its values do, so the
+                          ' add-ons come with the second line here.
+                          Click(Tile(Find(Frm.ITE, "TBL"), "Noodle Soup"))
+                          Click(Tile(Find(Frm.ITE, "TBL"), "Fried Rice"))
+                          Assert.Equal({"Extra Egg", "Extra Cheese"}, Frm.TBL_ADD_ON.Controls.Cast(Of MyAddOn).Select(Function(x) x.ItemName))
+                          Click(Frm.TBL_ADD_ON.Controls(0))
+                      End Sub)
+        Config("POS_ADD_ON", "FALSE")
+        Assert.Equal({"1 1 I002 False", "2 2 I001 False", "3 2 A001 True"}, Lines("T05").Select(Function(r) String.Join(" ", r("int_line"), r("int_line_main"), r("var_itemid"), r("tin_addon"))))
+        Assert.Equal(10.25, Net("T05"))
+    End Sub
+
+    <Fact>
+    Public Sub Search_ItemFromTheListAndCustomerGoOnTheBill()
+        Sale("ADMIN", Sub(Frm)
+                          Click(Tile(Frm.OTL_GRO.TBL, "Terrace"))
+                          Click(Tile(Frm.OTL.TBL, "Table 6"))
+                          Click(Find(Frm, "B_SEARCH"))
+                          Click(Find(Frm, "B_CUS_SEARCH"))
+                          Assert.Equal("Sok Dara", Find(Frm, "T_CUS").Text)
+                      End Sub, Function(Dlg)
+                                   Dim Grid As DataGridView = Find(Dlg, "DGV")
+                                   Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) {"I004", "C00002"}.Contains(r.Cells("var_id").Value)).Selected = True
+                                   Click(Find(Dlg, "B_OK"))
+                                   Return Dlg.Name.StartsWith("POS_DIALOG")
+                               End Function)
+        Assert.Equal({"I004 2.5 0.05 0.26 2.81"}, Lines("T06").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_sub"), r("dou_taxdol1"), r("dou_taxdol"), r("dou_net"))))
+        Assert.Equal("C00002", GetTable("pos_bill", "var_cusid", Nothing, {"var_otlid", "=", "T06"})(0)(0))
+    End Sub
+End Class
