@@ -307,7 +307,7 @@ Namespace CustomClass
 #End Region
 
 #Region "Conversions"
-        ' Blank, DBNull or non-numeric input gives 0; rounding is half away from zero.
+        ' Blank, DBNull or non-numeric input (NaN and infinity too, as from 0/0) gives 0; rounding is half away from zero.
         Public Function ToDouble(Value As Object, Optional Dec As Object = 2) As Double
             Return CDbl(Math.Round(CDec(ToDoubleNoRound(Value)), CInt(Dec), MidpointRounding.AwayFromZero))
         End Function
@@ -319,6 +319,7 @@ Namespace CustomClass
 
         Public Function ToDoubleNoRound(Value As Object) As Double
             If IsDBNull(Value) OrElse IsNothing(Value) OrElse Not IsNumeric(Value) Then Return 0
+            If Double.IsNaN(CDbl(Value)) OrElse Double.IsInfinity(CDbl(Value)) Then Return 0
             Return CDbl(Value)
         End Function
 

@@ -517,11 +517,9 @@ Partial Public Class POS_SALE_RES
                     If Not IsAddOn Then
 
                         '=======UPDATE INDEX ON DATAGRIDVIEW=========
-                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(a As DataGridViewRow) CInt(a.Cells("int_line").Value) > INT_LINE).ToList.ForEach(Sub(a As DataGridViewRow) a.Cells("int_line_dgv").Value = CInt(a.Cells("int_line_dgv").Value) - 1)
-                        ' int_line is changed last because the int_line_dgv pass above filters on
-                        ' the old int_line values. Swapping the two passes would skip the row that
-                        ' was INT_LINE + 1.
-                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(a As DataGridViewRow) CInt(a.Cells("int_line").Value) > INT_LINE).ToList.ForEach(Sub(a As DataGridViewRow) a.Cells("int_line").Value = CInt(a.Cells("int_line").Value) - 1)
+                        ' Only the display numbers of the later main lines move up; int_line keeps
+                        ' naming the stored line.
+                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(a As DataGridViewRow) CInt(a.Cells("int_line").Value) > INT_LINE And Not ToBoolean(a.Cells("tin_addon").Value)).ToList.ForEach(Sub(a As DataGridViewRow) a.Cells("int_line_dgv").Value = CInt(a.Cells("int_line_dgv").Value) - 1)
                     End If
                     '======CHECK ROW COUNT========
                     If SALE_STATUS = "Dine In" Then

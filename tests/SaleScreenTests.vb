@@ -24,6 +24,7 @@ Public Class SaleScreenTests
 
     Private Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
         Dim DGV As DataGridView = Find(Frm, "DGV")
+        DGV.CurrentCell = DGV.Rows(Row).Cells(Column)
         GetType(DataGridView).GetMethod("OnCellClick", NonPublic).Invoke(DGV, {New DataGridViewCellEventArgs(DGV.Columns(Column).Index, Row)})
     End Sub
 
@@ -43,11 +44,14 @@ Public Class SaleScreenTests
     ' returns False for a dialog it does not expect, such as a message box, and so fails the test); closes it after.
     Private Shared Sub Sale(User As String, Act As Action(Of POS_SALE_RES), Optional Answer As Func(Of Form, Boolean) = Nothing)
         UID = User
-        Dim Unexpected As New List(Of String)
+        Dim Unexpected As New List(Of String), Seen As New HashSet(Of Form)
         Using Main As Form = Startup.MainWindow(), Tm As New Timer With {.Interval = 200}
+            ' Each dialog is answered once, after the tick, so that a message box it opens gets its own tick.
             AddHandler Tm.Tick, Sub()
-                                    For Each Dlg As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                        If IsNothing(Answer) OrElse Not Answer(Dlg) Then Unexpected.Add(Dlg.Name & " " & Dlg.Text) : Dlg.Close()
+                                    For Each Dlg As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Seen.Add(x)).ToList
+                                        Dlg.BeginInvoke(Sub()
+                                                            If IsNothing(Answer) OrElse Not Answer(Dlg) Then Unexpected.Add(Dlg.Name & " " & Dlg.Text) : Dlg.Close()
+                                                        End Sub)
                                     Next
                                 End Sub
             Tm.Start()
@@ -57,6 +61,8 @@ Public Class SaleScreenTests
             Act(Frm)
             Frm.Close()
         End Using
+        ' The keyboard stand-in's windows of the dialogs stay open until closed.
+        Application.OpenForms.Cast(Of Form).ToList.ForEach(Sub(x) x.Close())
         Assert.Empty(Unexpected)
     End Sub
 
