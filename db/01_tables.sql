@@ -112,11 +112,12 @@ CREATE TABLE pos_ar_in_det (
   var_tax VARCHAR(50), dou_tax DOUBLE, dou_taxdol DOUBLE, dou_funtax DOUBLE, var_tax1 VARCHAR(50), dou_tax1 DOUBLE,
   dou_taxdol1 DOUBLE, dou_funtax1 DOUBLE, var_svc VARCHAR(50), dou_svc DOUBLE, dou_svcdol DOUBLE, dou_funsvc DOUBLE,
   dou_funttl DOUBLE, txt_desc TEXT, num_doc DECIMAL(20,6), num_docdtl DECIMAL(20,6),
-  dou_fundisdol DOUBLE, dou_funnet DOUBLE, dou_funtaxdol DOUBLE, dou_funtaxdol1 DOUBLE, dou_funsvcdol DOUBLE,
+  dou_fundisdol DOUBLE, dou_funnet DOUBLE, dou_funtaxdol DOUBLE, dou_funtaxdol1 DOUBLE, dou_funsvcdol DOUBLE, var_uomid VARCHAR(50),
   PRIMARY KEY (var_id, int_row));
--- Positional add AR_IN_POS.9.vb:236: (invoice, method, qty, amount, amount x rate); bol_rec set by name.
+-- Positional add AR_IN_POS.9.vb:236: (invoice, method, amount in the method's currency, total, functional total);
+-- bol_rec set by name (the adapter sends it as the string 'True').
 CREATE TABLE pos_ar_in_pay_met (
-  var_salid VARCHAR(50) NOT NULL, var_setid VARCHAR(50) NOT NULL, dou_qty DOUBLE, dou_amt DOUBLE, dou_total DOUBLE, bol_rec TINYINT(1),
+  var_salid VARCHAR(50) NOT NULL, var_setid VARCHAR(50) NOT NULL, dou_amt DOUBLE, dou_total DOUBLE, dou_funpaid DOUBLE, bol_rec VARCHAR(10),
   PRIMARY KEY (var_salid, var_setid));
 -- Positional add AR_IN_POS.5.vb:233 Rows.Add(1) fills int_line on every row, so it is no key.
 CREATE TABLE pos_sys_tem_ar_in (
@@ -155,7 +156,8 @@ CREATE TABLE ame_mt_acc_set (
 CREATE TABLE ame_mt_acc (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_cla (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_emp (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
-CREATE TABLE ame_mt_ite (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), tin_no_disc TINYINT(1), PRIMARY KEY (var_id));
+CREATE TABLE ame_mt_ite (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), tin_no_disc TINYINT(1),
+  tin_vat TINYINT(1) NOT NULL DEFAULT 0, tin_sct TINYINT(1) NOT NULL DEFAULT 0, PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_ite_uom (var_id VARCHAR(50) NOT NULL, var_uomid VARCHAR(50) NOT NULL, PRIMARY KEY (var_id, var_uomid));
 CREATE TABLE ame_mt_ite_pri (
   var_id VARCHAR(50) NOT NULL, var_uomid VARCHAR(50) NOT NULL, var_pricecode VARCHAR(50) NOT NULL, var_cur VARCHAR(50) NOT NULL,

@@ -19,6 +19,7 @@ Partial Public Class AR_IN_POS
         T_ITE_UOM = 10
         T_ACC_DET = 11
         T_SALE_MAN = 12
+        T_LOC_DET = 13
     End Enum
 
 #End Region

@@ -15,6 +15,7 @@ Partial Public Class AR_IN_POS
             Da = CustomClass.CustomModule.MySqlDataAdapter({"pos_ar_in", "pos_ar_in_det", "pos_ar_in_pay_met", "pos_sys_tem_ar_in", "pos_ar_in_cur_rate"}, "AR_IN_POS", {"var_id = @var_id", "var_id = @var_id", "var_salid = @var_salid", "int_line = @int_line", "var_salid = @var_salid"}, Ds)
             Prefix()
             GridProperty("AR-IN-POS", "", DGV)
+            SetGridColumns()
             ' The grid's WHT column is headed SCT, and T_WHT likewise shows dou_taxdol1.
             If IsNothing(DGV.Columns("WHT")) = False Then DGV.Columns("WHT").HeaderText = "SCT"
             ' Table 0 holds the functional-currency decimals and table 1 the functional currency

@@ -194,7 +194,7 @@ Partial Public Class AR_IN_POS
         ' The first line whose item status cell is 0 is treated as a missing item, and focus is
         ' moved to its item cell.
         Col = (From Row As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)()
-               Where Row.Cells(COL_STA.Index).Value = 0
+               Where Not Row.IsNewRow AndAlso Row.Cells(COL_STA.Index).Value = 0
                Select Row.Cells(COL_ITE.Index)).FirstOrDefault
         If Not IsNothing(Col) Then
             Loading_Message(MSG_TYPE.Critical, MSG_KEY.Invalid_Not_Exist, "Item")
@@ -207,7 +207,7 @@ Partial Public Class AR_IN_POS
         ' Same rule for units: the first line with a unit status of 0 blocks the save and gets
         ' focus.
         Col = (From Row As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)()
-               Where Row.Cells(COL_UOM_STA.Index).Value = 0
+               Where Not Row.IsNewRow AndAlso Row.Cells(COL_UOM_STA.Index).Value = 0
                Select Row.Cells(COL_UOM.Index)).FirstOrDefault
         If Not IsNothing(Col) Then
             Loading_Message(MSG_TYPE.Critical, MSG_KEY.Invalid_Not_Exist, "Unit of Measure")

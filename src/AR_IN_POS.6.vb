@@ -16,9 +16,9 @@ Partial Public Class AR_IN_POS
         Dim SVC_AMT_FOR As Double = ToDouble(T_SVC.T_1.Text.Trim, P_DEC_AMT_FOR)
 
         Dim DIS_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
-        Dim VAT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(13).Value, P_DEC_PER_SYS) > 0).LastOrDefault
-        Dim WHT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(14).Value, P_DEC_PER_SYS) > 0).LastOrDefault
-        Dim SVC_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(15).Value, P_DEC_PER_SYS) > 0).LastOrDefault
+        Dim VAT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
+        Dim WHT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
+        Dim SVC_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
 
         ' A rate of zero or less is treated as 1, so functional amounts then equal the foreign
         ' amounts.
@@ -39,20 +39,20 @@ Partial Public Class AR_IN_POS
                                                                                                      ITEM_SUB_ROW_DTL.Item("var_item") = DirectCast(row.Cells(0).Value, String)
                                                                                                      ITEM_SUB_ROW_DTL.Item("num_pck") = row.Cells(1).Value
                                                                                                      ITEM_SUB_ROW_DTL.Item("num_pis") = row.Cells(2).Value
-                                                                                                     ITEM_SUB_ROW_DTL.Item("num_qty") = row.Cells(3).Value
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_cosfor") = row.Cells(4).Value
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_funsub") = row.Cells(5).Value
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_dispercen") = row.Cells(6).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("num_qty") = row.Cells(4).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_cosfor") = row.Cells(5).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_funsub") = row.Cells(6).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_dispercen") = row.Cells(7).Value
                                                                                                      ' The per-line functional discount stays 0 whenever
                                                                                                      ' the invoice has no discount total.
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_disfun") = If(DIS_AMT_FOR = 0, 0, ToDouble(row.Cells(16).Value * CurRate, P_DEC_AMT_FUN))
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_net") = row.Cells(17).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_disfun") = If(DIS_AMT_FOR = 0, 0, ToDouble(row.Cells(8).Value * CurRate, P_DEC_AMT_FUN))
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_net") = row.Cells(10).Value
                                                                                                      ITEM_SUB_ROW_DTL.Item("var_tax") = row.Cells(18).Value
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_tax") = row.Cells(7).Value 'CRITICAL CURNT TAX 
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_tax") = row.Cells(11).Value 'CRITICAL CURNT TAX 
                                                                                                      ITEM_SUB_ROW_DTL.Item("dou_taxdol") = 0
                                                                                                      ITEM_SUB_ROW_DTL.Item("dou_funtax") = If(VAT_AMT_FOR = 0, 0, ToDouble(row.Cells(19).Value * CurRate, P_DEC_AMT_FUN))
                                                                                                      ITEM_SUB_ROW_DTL.Item("var_tax1") = row.Cells(20).Value
-                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_tax1") = row.Cells(8).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("dou_tax1") = row.Cells(16).Value
                                                                                                      ITEM_SUB_ROW_DTL.Item("dou_taxdol1") = 0
                                                                                                      ITEM_SUB_ROW_DTL.Item("dou_funtax1") = If(WHT_AMT_FOR = 0, 0, ToDouble(row.Cells(21).Value * CurRate, P_DEC_AMT_FUN))
                                                                                                      ITEM_SUB_ROW_DTL.Item("var_svc") = row.Cells(22).Value
@@ -65,34 +65,34 @@ Partial Public Class AR_IN_POS
                                                                                                      ITEM_SUB_ROW_DTL.Item("txt_desc") = Nothing
                                                                                                      ITEM_SUB_ROW_DTL.Item("num_doc") = row.Cells(27).Value
                                                                                                      ITEM_SUB_ROW_DTL.Item("num_docdtl") = row.Cells(28).Value
+                                                                                                     ITEM_SUB_ROW_DTL.Item("var_uomid") = row.Cells(3).Value
                                                                                                      Ds.Tables(1).Rows.Add(ITEM_SUB_ROW_DTL)
                                                                                                  End Sub)
         If DIS_AMT_FOR Then
-            Dim DIS_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("var_tax") = DIS_ROW.Cells(0).Value).LastOrDefault
+            Dim DIS_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("int_row") = DIS_ROW.Index).LastOrDefault
             If Not IsNothing(DIS_DR) Then
-                DIS_DR.Item("dou_fundisdol") = ToDouble(DIS_DR.Item("dou_fundisdol") + DIS_AMT_FUN, P_DEC_AMT_FUN)
+                DIS_DR.Item("dou_fundisdol") = ToDouble(ToDouble(DIS_DR.Item("dou_fundisdol")) + DIS_AMT_FUN, P_DEC_AMT_FUN)
                 DIS_DR.Item("dou_funnet") = ToDouble(DIS_DR.Item("dou_funsub") - DIS_DR.Item("dou_fundisdol"), P_DEC_AMT_FUN)
             End If
         End If
 
         ' A Double in an If is true when it is non-zero. The whole invoice VAT in functional
-        ' currency is added to the last detail row whose tax code matches the last grid row with a
-        ' positive VAT percent.
+        ' currency is added to the detail row of the last grid line with a positive net.
         If VAT_AMT_FOR Then
-            Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("var_tax") = VAT_ROW.Cells(18).Value).LastOrDefault
-            If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funtaxdol") = ToDouble(TAX_DR.Item("dou_funtaxdol") + VAT_AMT_FUN, P_DEC_AMT_FUN)
+            Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("int_row") = VAT_ROW.Index).LastOrDefault
+            If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funtaxdol") = ToDouble(ToDouble(TAX_DR.Item("dou_funtaxdol")) + VAT_AMT_FUN, P_DEC_AMT_FUN)
         End If
 
         ' The whole withholding total goes onto one matching detail row in the same way.
         If WHT_AMT_FOR Then
-            Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("var_tax1") = WHT_ROW.Cells(20).Value).LastOrDefault
-            If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funtaxdol1") = ToDouble(TAX_DR.Item("dou_funtaxdol1") + WHT_AMT_FUN, P_DEC_AMT_FUN)
+            Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("int_row") = WHT_ROW.Index).LastOrDefault
+            If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funtaxdol1") = ToDouble(ToDouble(TAX_DR.Item("dou_funtaxdol1")) + WHT_AMT_FUN, P_DEC_AMT_FUN)
         End If
 
         ' The whole service-charge total goes onto one matching detail row in the same way.
         If SVC_AMT_FOR Then
-            Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("var_svc") = SVC_ROW.Cells(22).Value).LastOrDefault
-            If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funsvcdol") = ToDouble(TAX_DR.Item("dou_funsvcdol") + SVC_AMT_FUN, P_DEC_AMT_FUN)
+            Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("int_row") = SVC_ROW.Index).LastOrDefault
+            If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funsvcdol") = ToDouble(ToDouble(TAX_DR.Item("dou_funsvcdol")) + SVC_AMT_FUN, P_DEC_AMT_FUN)
         End If
 
         ' Saved detail rows for this invoice are removed first, so the rows written below replace
@@ -106,7 +106,6 @@ Partial Public Class AR_IN_POS
         Ds.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(row)
                                                               row.Item("var_salid") = Num
                                                           End Sub)
-        Ds.Tables(2).AcceptChanges()
         Ds.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(row)
                                                               row.Item("bol_rec") = True
                                                           End Sub)
@@ -126,7 +125,7 @@ Partial Public Class AR_IN_POS
                                                         MY_DR.Item("var_salid") = Num
                                                         MY_DR.Item("var_key") = row.Item("var_key")
                                                         MY_DR.Item("var_cur") = row.Item("var_cur")
-                                                        MY_DR.Item("dou_abv") = ToDouble(row.Item("dou_rate"), P_DEC_RATE_FUN)
+                                                        MY_DR.Item("dou_rate") = ToDouble(row.Item("dou_rate"), P_DEC_RATE_FUN)
                                                         MY_DR.Item("dou_sub") = ToDouble(row.Item("dou_sub"), P_DEC_AMT_FOR)
                                                         MY_DR.Item("dou_disc") = ToDouble(row.Item("dou_disc"), P_DEC_AMT_FOR)
                                                         MY_DR.Item("dou_tot") = ToDouble(row.Item("dou_tot"), P_DEC_AMT_FOR)
@@ -137,7 +136,6 @@ Partial Public Class AR_IN_POS
                                                         MY_DR.Item("dou_rec_abv") = ToDouble(row.Item("dou_rec_abv"), P_DEC_AMT_FOR)
                                                         Ds.Tables(4).Rows.Add(MY_DR)
                                                     End Sub)
-        Ds.Tables(4).AcceptChanges()
         DeleteTable("pos_ar_in_cur_rate", "var_salid", "=", Num)
         Dim cb4 As MySql.Data.MySqlClient.MySqlCommandBuilder : cb4 = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(4))
         Da(4).Update(Ds.Tables(4))
@@ -267,7 +265,7 @@ Partial Public Class AR_IN_POS
                 If SUB_FUN <> 0 Then
                     ' When the discount amount was edited, the percent is derived from it.
                     ' Example: 15 on 150 gives 10%. Otherwise the amount comes from the percent.
-                    If ColInd = 10 Then
+                    If ColInd = 8 Then
                         .Cells(7).Value = ToDouble(ToDouble(.Cells(8).Value, P_DEC_AMT_FOR) * 100 / SUB_FUN, P_DEC_PER_SYS)
                         DIS_AMT_FUN = ToDouble(.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
@@ -277,7 +275,7 @@ Partial Public Class AR_IN_POS
                 Else
                     .Cells(8).Value = 0.0
                 End If
-                .Cells(9).Value = ToDouble(SUB_FUN - DIS_AMT_FUN, P_DEC_AMT_FOR)
+                .Cells(10).Value = ToDouble(SUB_FUN - DIS_AMT_FUN, P_DEC_AMT_FOR)
                 Calculate_Master()
             End If
         End With
@@ -288,7 +286,7 @@ Partial Public Class AR_IN_POS
     Public Sub Calculate_Detail_Again_Disc(Type As String, DisPer As Double, DisDol As Double, DT As DataTable)
         Dim DT1 = (From Row As DataGridViewRow In DGV.Rows Where Row.IsNewRow = False).ToList
         DT1.ForEach(Sub(Row)
-                        Dim SUB_FUN As Double = Row.Cells(5).Value
+                        Dim SUB_FUN As Double = Row.Cells(Col_Sub).Value
                         Dim DIS_AMT_FUN As Double = 0
                         Dim BOOL_CHECK As Boolean = ToBoolean(Row.Cells(Col_IS).Value)
                         Dim ROW_DIS_PER As Double = ToDouble(Row.Cells(Col_Dis_Per).Value, P_DEC_PER_SYS)
@@ -314,7 +312,7 @@ Partial Public Class AR_IN_POS
         Dim SUB_FUN As Double = 0
         Dim DIS_AMT_FUN As Double = 0
         Call (From ROW As DataGridViewRow In DGV.Rows Where ROW.IsNewRow = False).ToList.ForEach(Sub(ROW)
-                                                                                                     SUB_FUN += ToDouble(ROW.Cells(5).Value, P_DEC_AMT_FOR)
+                                                                                                     SUB_FUN += ToDouble(ROW.Cells(Col_Sub).Value, P_DEC_AMT_FOR)
                                                                                                      DIS_AMT_FUN += ToDouble(ROW.Cells(Col_Dis_Dol).Value, P_DEC_AMT_FOR)
                                                                                                  End Sub)
         T_SUB.T_1.Text = ToDoubleFormat(SUB_FUN, P_DEC_AMT_FOR)

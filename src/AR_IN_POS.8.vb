@@ -88,8 +88,8 @@ Partial Public Class AR_IN_POS
                             Dim rowSelect As DataGridViewRow = .dgv.SelectedRows(0)
                             ROW.Cells("Uom Id").Value = rowSelect.Cells(0).Value
                             Dim sumPrice As List(Of Object) = MyDefUomAndPrice(ROW.Cells("Item Id").Value, ROW.Cells("Uom Id").Value)
-                            ' The price for the chosen UOM is written by column index 7.
-                            ROW.Cells(7).Value = sumPrice(1)
+                            ' The price for the chosen UOM is written by column index 5.
+                            ROW.Cells(5).Value = sumPrice(1)
                         End If
                     End With
                 Case "Account Id"
@@ -247,11 +247,11 @@ Partial Public Class AR_IN_POS
                 Me.T_EMP.Focus()
             Case CTRL_KEYPRESS.T_PRI_COD
                 Me.T_PRI_COD.Focus()
-            Case CTRL_KEYPRESS.T_SHIFT
+            Case CTRL_KEYPRESS.T_TERM
                 Me.T_SHIFT.Focus()
             Case CTRL_KEYPRESS.T_LOC
                 Me.T_LOC.Focus()
-            Case CTRL_KEYPRESS.T_STA
+            Case CTRL_KEYPRESS.T_SA
                 Me.T_STA.Focus()
             Case Else
                 Me.DGV.Focus()
@@ -287,20 +287,20 @@ Partial Public Class AR_IN_POS
                     Me.T_EMP.Text = rowSelect.Cells(0).Value
                     Me.T_EMP_NAME.Text = rowSelect.Cells(1).Value
                     F.Close()
-                Case CTRL_KEYPRESS.T_CASH_SALE
+                Case CTRL_KEYPRESS.T_SALE_MAN
                     Me.T_SALE_MAN.Text = rowSelect.Cells(0).Value
                     F.Close()
                 Case CTRL_KEYPRESS.T_PRI_COD
                     Me.T_PRI_COD.Text = rowSelect.Cells(0).Value
                     F.Close()
-                Case CTRL_KEYPRESS.T_SHIFT
+                Case CTRL_KEYPRESS.T_TERM
                     Me.T_SHIFT.Text = rowSelect.Cells(0).Value
                     F.Close()
                 Case CTRL_KEYPRESS.T_LOC
                     Me.T_LOC.Text = rowSelect.Cells(0).Value
                     Me.T_LOC_NAME.Text = rowSelect.Cells(1).Value
                     F.Close()
-                Case CTRL_KEYPRESS.T_STA
+                Case CTRL_KEYPRESS.T_SA
                     Me.T_STA.Text = rowSelect.Cells(0).Value
                     Me.T_STA_NAME.Text = rowSelect.Cells(1).Value
                     F.Close()
@@ -308,7 +308,7 @@ Partial Public Class AR_IN_POS
                     Me.T_LOC.Text = rowSelect.Cells(0).Value
                     Me.T_LOC_NAME.Text = rowSelect.Cells(1).Value
                     F.Close()
-                Case CTRL_KEYPRESS.T_ITE_DET
+                Case CTRL_KEYPRESS.T_ITE
                     ' Fills the row the same way as the Item Id case of BTN_GRID_Click. Change
                     ' both together.
                     Me.DGV.Auto_NewRow()
@@ -346,9 +346,9 @@ Partial Public Class AR_IN_POS
                     Dim ROW As DataGridViewRow = Me.DGV.Rows(Me.DGV.CurrentCell.RowIndex)
                     ROW.Cells("Uom Id").Value = rowSelect.Cells(0).Value
                     ' Looks up the price for the chosen item and UOM, and writes it by column
-                    ' index 7 as the F5 path does.
+                    ' index 5 as the F5 path does.
                     Dim item_price As List(Of Object) = MyDefUomAndPrice(ROW.Cells("Item Id").Value, ROW.Cells("Uom Id").Value)
-                    ROW.Cells(7).Value = item_price(1)
+                    ROW.Cells(5).Value = item_price(1)
                     F.Close()
             End Select
         End If

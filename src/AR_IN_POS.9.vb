@@ -60,10 +60,10 @@ Partial Public Class AR_IN_POS
             ' Rows.Find needs a primary key, so the first column (var_id) is set as the key before
             ' the lookup below.
             dtcx.PrimaryKey = New DataColumn() {dtcx.Columns(0)}
-            ' The discount base is the sum of column 3 over lines whose item is not flagged
+            ' The discount base is the sum of the amounts of lines whose item is not flagged
             ' tin_no_disc = 1. For example, lines of 100 and 50 where the 50 line is flagged give
             ' a base of 100.
-            Dim v_amt_grid = Aggregate x In DGV.Rows.Cast(Of DataGridViewRow) Where (dtcx.Rows.Find(x.Cells(0).Value) Is Nothing) Into Sum(ToDouble(x.Cells(3).Value))
+            Dim v_amt_grid = Aggregate x In DGV.Rows.Cast(Of DataGridViewRow) Where (dtcx.Rows.Find(x.Cells(0).Value) Is Nothing) Into Sum(ToDouble(x.Cells(Col_Sub).Value))
             Dim frm As New SYS_DISC
             With frm
                 .Param.Add(DGV)
@@ -86,7 +86,7 @@ Partial Public Class AR_IN_POS
                     TXT_HIDE(0).Text = V_PER
                     ' dtcx is passed on so the per-line recalculation can leave the no-discount
                     ' items alone.
-                    Calculate_Detail_Again_Disc(C_TYPE.Text.Trim, TXT_HIDE(0).Text, T_DISC.T_1.Text.Trim, dtcx)
+                    Calculate_Detail_Again_Disc("PER", TXT_HIDE(0).Text, T_DISC.T_1.Text.Trim, dtcx)
                     Calculate_Tax()
                 End If
             End With
@@ -161,9 +161,9 @@ Partial Public Class AR_IN_POS
         ElseIf sender Is B_SVC Then
             Dim v_amt_grid As Double
             Dim v_amt_grid_list = (From x In DGV.Rows.Cast(Of DataGridViewRow) Where Not (x.IsNewRow)).ToList
-            ' The service charge base always subtracts column 5 from column 10, whatever
+            ' The service charge base is always the net after discount (column 10), whatever
             ' Tax_Bf_Disc is, which is why its label is fixed below.
-            v_amt_grid_list.ForEach(Sub(r) v_amt_grid = v_amt_grid + ToDouble(r.Cells(10).Value - r.Cells(5).Value, P_DEC_AMT_FOR))
+            v_amt_grid_list.ForEach(Sub(r) v_amt_grid = v_amt_grid + ToDouble(r.Cells(10).Value, P_DEC_AMT_FOR))
             Dim frm As New SYS_DISC
             With frm
                 .Text = "Service Charge"
@@ -228,11 +228,11 @@ Partial Public Class AR_IN_POS
                     ' give 10000.
                     Dim V_CUR_QUA As Double = If(ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR) <= 0, 1, ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR))
                     frm.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList.ForEach(Sub(r)
-                                                                                                           Dim qua As Double = ToDouble(r.Cells(2).Value, P_DEC_AMT_FOR)
-                                                                                                           Dim dol As Double = ToDouble(r.Cells(3).Value, P_DEC_AMT_FOR)
+                                                                                                           Dim qua As Double = ToDouble(r.Cells("Amount").Value, P_DEC_AMT_FOR)
+                                                                                                           Dim dol As Double = ToDouble(r.Cells("Total").Value, P_DEC_AMT_FOR)
                                                                                                            ' The columns are added in table order: dialog
-                                                                                                           ' column 1, then column 0, quantity, amount and
-                                                                                                           ' converted amount.
+                                                                                                           ' column 1, then column 0, amount, total and
+                                                                                                           ' converted total.
                                                                                                            Ds.Tables(2).Rows.Add(r.Cells(1).Value, r.Cells(0).Value, qua, dol, ToDouble(dol * V_CUR_QUA, P_DEC_AMT_FOR))
                                                                                                        End Sub)
 
@@ -252,6 +252,7 @@ Partial Public Class AR_IN_POS
 
     Public Sub AR_IN_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
+        AddHandler T_RATE.T_1.KeyPress, AddressOf T_RATE_KeyPress
     End Sub
     Private Sub T_RATE_KeyUpHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles T_RATE.MyKeyUp
         Call T_RATE_MyKeyUp()

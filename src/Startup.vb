@@ -30,6 +30,7 @@ Public Module Startup
         F.MAIN.Items.Add(Screens)
         For Each T As Type In {
                 GetType(POS_SHIFT),
+                GetType(AR_IN_POS),
                 GetType(POS_LOC_ITE),
                 GetType(POS_CUR_NOTE),
                 GetType(POS_CUR_SET),
