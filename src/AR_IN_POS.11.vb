@@ -56,7 +56,8 @@ Partial Public Class AR_IN_POS
 
     ''' <summary>
     ''' Item and unit status of a line (1 when it exists, 0 when not), which the save checks; a line
-    ''' on an account needs no item. A line not from an order has order id 0.
+    ''' on an account needs no item. A new line starts with no discount, service, taxes or order
+    ''' (Insert_Detail saves these cells into number columns, which take no empty value).
     ''' </summary>
     Private Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
         If e.RowIndex < 0 OrElse COL_STA Is Nothing Then Exit Sub
@@ -67,7 +68,9 @@ Partial Public Class AR_IN_POS
             Dim Acc As Boolean = Ite = "" AndAlso Exist("ame_mt_acc", "var_id", {"var_id", "=", NullOK(.Cells("Account Id").Value).Trim})
             .Cells(COL_STA.Index).Value = If(Acc OrElse Exist("ame_mt_ite", "var_id", {"var_id", "=", Ite, "AND", "tin_inactive", "=", 0}), 1, 0)
             .Cells(COL_UOM_STA.Index).Value = If(Acc OrElse Exist("ame_mt_ite_uom", "var_id", {"var_id", "=", Ite, "AND", "var_uomid", "=", NullOK(.Cells(COL_UOM.Index).Value).Trim}), 1, 0)
-            If .Cells(COL_SO_ID.Index).Value Is Nothing Then .Cells(COL_SO_ID.Index).Value = 0
+            For Each C In {Col_Dis_Per, Col_Svc_Per, COL_SO_ID.Index, COL_SQTY.Index, .Cells("VAT").ColumnIndex, .Cells("WHT").ColumnIndex}
+                If .Cells(C).Value Is Nothing Then .Cells(C).Value = If(TypeOf DGV.Columns(C) Is DataGridViewCheckBoxColumn, CObj(False), 0)
+            Next
         End With
     End Sub
 End Class

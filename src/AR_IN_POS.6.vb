@@ -180,7 +180,7 @@ Partial Public Class AR_IN_POS
         Dim dt_AME_TRN_PREFIXCODE As DataTable = GetProcedure("AME_PRO_SYS_PREFIX_CUSTOM").Tables(0)
         ' Only "AR-POS" prefixes are listed. CopyToDataTable throws InvalidOperationException when
         ' no row matches.
-        C_PREFIX.DataSource = (From row As DataRow In dt_AME_TRN_PREFIXCODE.Rows Where row.Item("Module") = "AR-POS").CopyToDataTable
+        C_PREFIX.DataSource = (From row As DataRow In dt_AME_TRN_PREFIXCODE.Rows Where row.Item("Type") = "AR-POS").CopyToDataTable
         C_PREFIX.DisplayMember = "Format"
         C_PREFIX.ValueMember = "Module Id"
         C_PREFIX.SelectedValue = GetFunction("AME_FUN_PREFIX_CUSTOM_DEF", {"P1", UID, "P2", "AR-POS"})
@@ -190,7 +190,7 @@ Partial Public Class AR_IN_POS
         ' Setting DataSource resets the selection, so the typed text is kept and restored after
         ' rebinding.
         Dim MyStr As String = Cmb.Text.Trim
-        Cmb.DataSource = (From row As DataRow In dt_AME_TRN_PREFIXCODE.Rows Where row.Item("Module") = "AR-POS").CopyToDataTable
+        Cmb.DataSource = (From row As DataRow In dt_AME_TRN_PREFIXCODE.Rows Where row.Item("Type") = "AR-POS").CopyToDataTable
         Cmb.DisplayMember = "Format"
         Cmb.ValueMember = "Module Id"
         Cmb.Text = MyStr
