@@ -8,6 +8,7 @@ Namespace CustomClass
         Inherits DataGridView
 
         Private _ShowButtonIndex As Integer() = New Integer(-1) {}
+        Private CommittedOnLeave As Integer = -1
         Private ReadOnly _Button As New Button With {.Visible = False, .TabStop = False, .Text = "...", .ImageAlign = ContentAlignment.MiddleCenter}
         Public Property IsNumberDoubleIndex As Integer() = New Integer(-1) {}
         Public Property IsNumberDoubleFormatIndex As String() = New String(-1) {}
@@ -46,12 +47,27 @@ Namespace CustomClass
             End Set
         End Property
 
-        ''' <summary>Makes the current cell sit on a real row, adding one when it is on the new-row line.</summary>
+        ''' <summary>Makes the current cell sit on a real row, adding one when it is on the new-row line. A line typed
+        ''' into the new-row line counts as real: Mono commits it only on EndEdit or when the grid loses focus,
+        ''' and then moves on to the next new-row line.</summary>
         Public Sub Auto_NewRow()
             Dim col As Integer = If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex)
             If CurrentRow IsNot Nothing AndAlso Not CurrentRow.IsNewRow Then Exit Sub
+            Dim r As Integer = If(CurrentRow Is Nothing, -1, CurrentRow.Index)
             EndEdit()
-            CurrentCell = Rows(Rows.Add()).Cells(col)
+            If r < 0 OrElse r >= Rows.Count OrElse Rows(r).IsNewRow Then r = CommittedOnLeave
+            If r < 0 OrElse r >= Rows.Count OrElse Rows(r).IsNewRow Then r = Rows.Add()
+            CurrentCell = Rows(r).Cells(col)
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+            CommittedOnLeave = If(Not ContainsFocus AndAlso e.RowIndex = NewRowIndex, e.RowIndex, -1)
+            MyBase.OnCellEndEdit(e)
+        End Sub
+
+        Protected Overrides Sub OnEnter(e As EventArgs)
+            CommittedOnLeave = -1
+            MyBase.OnEnter(e)
         End Sub
 
         Private Sub PlaceButton()

@@ -11,9 +11,11 @@ Public Class InvoiceTests
         UID = "ADMIN"
         If Seeded Then Exit Sub
         Seeded = True
-        InsertTable("ame_mt_cur", "var_id", "KHR", "var_name", "Riel", "var_symbol", "R", "tin_pos", 1, "tin_inactive", 0)
-        InsertTable("ame_sys_decimal", "var_id", "KHR", "int_qty", 0, "int_price", 0, "int_amt", 0, "int_per", 2, "int_rate", 8)
-        InsertTable("ame_mt_cur_rate", "var_cur", "KHR", "dat_date", #1/1/2020#, "dou_rate", 0.00025)
+        If Not Exist("ame_mt_cur", "var_id", {"var_id", "=", "KHR"}) Then
+            InsertTable("ame_mt_cur", "var_id", "KHR", "var_name", "Riel", "var_symbol", "R", "tin_pos", 1, "tin_inactive", 0)
+            InsertTable("ame_sys_decimal", "var_id", "KHR", "int_qty", 0, "int_price", 0, "int_amt", 0, "int_per", 2, "int_rate", 8)
+            InsertTable("ame_mt_cur_rate", "var_cur", "KHR", "dat_date", #1/1/2020#, "dou_rate", 0.00025)
+        End If
         InsertTable("ame_mt_pri_cod", "var_id", "ARP", "tin_inactive", 0)
         InsertTable("ame_mt_cus", "var_id", "ARC1", "var_name", "Invoice Customer", "var_cur", "USD", "var_pricecode", "ARP", "tin_inactive", 0)
         InsertTable("ame_mt_emp", "var_id", "ARE1", "var_name", "Invoice Clerk", "tin_inactive", 0)
@@ -47,8 +49,6 @@ Public Class InvoiceTests
         End Using
     End Sub
 
-    ' A new invoice for ARC1 with Qty of each item, entered as a user does: Enter on the header boxes, the
-    ' item button in the grid, then the quantity.
     Private Shared Function Ctl(Frm As Form, Name As String) As Object
         Return Frm.Controls.Find(Name, True)(0)
     End Function
@@ -58,6 +58,8 @@ Public Class InvoiceTests
         Return Items.Concat(Items.SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem))).First(Function(m) m.Name = Name)
     End Function
 
+    ' A new invoice for ARC1 with Qty of each item, entered as a user does: Enter on the header boxes, the
+    ' item button in the grid, then the quantity.
     Private Function NewInvoice(ParamArray Lines() As Object) As AR_IN_POS
         Dim Frm As New AR_IN_POS
         Frm.Show()
@@ -88,7 +90,8 @@ Public Class InvoiceTests
         Answering(Sub() Ctl(Frm, "B_PAID").PerformClick(), Sub(Dlg)
                                                                Dim Grid As CustomDataGridView = Ctl(Dlg, "DGV")
                                                                For i As Integer = 0 To Amounts.Length - 1 Step 2
-                                                                   Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = Amounts(i)).Cells("Amount")
+                                                                   Dim Method As String = Amounts(i)
+                                                                   Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = Method).Cells("Amount")
                                                                    Grid.BeginEdit(True)
                                                                    Grid.EditingControl.Text = Amounts(i + 1)
                                                                    Grid.EndEdit()
