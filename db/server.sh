@@ -1,6 +1,6 @@
 #!/bin/bash
 # Private MariaDB for this checkout: data and socket in .db/ at the repo root.
-# Usage: db/server.sh start|stop|reload|constring   (env PORT, DB, DB_USER, DB_PASS override db/server.conf)
+# Usage: db/server.sh start|stop|reload|sync|constring   (env PORT, DB, DB_USER, DB_PASS override db/server.conf)
 set -e
 HERE=$(cd "$(dirname "$0")" && pwd)
 D=$(dirname "$HERE")/.db
@@ -41,6 +41,7 @@ stop)
   while kill -0 "$P" 2>/dev/null; do sleep 0.3; done
   echo "stopped" ;;
 reload) load ;;
+sync) DB=${DB}_sync; load ;;
 constring) echo "Server=127.0.0.1;Port=$PORT;Uid=$DB_USER;Pwd=$DB_PASS;Database=$DB" ;;
-*) echo "usage: $0 start|stop|reload|constring" >&2; exit 1 ;;
+*) echo "usage: $0 start|stop|reload|sync|constring" >&2; exit 1 ;;
 esac

@@ -81,10 +81,9 @@ Public Class POS_LANG
             C_FONT2.Items.Add(item.Name)
             C_FONT3.Items.Add(item.Name)
         Next
-        ' Bitmap.FromFile throws if the image file is missing and keeps the file locked while the
-        ' bitmap lives.
-        B1 = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
-        B2 = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
+        ' SafeImageFromFile gives Nothing if the image file is missing and does not lock it.
+        B1 = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
+        B2 = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
 
         ' Only rows with IsFormLang = 1 are shown; a NULL flag counts as 0. The LangIDs matched
         ' below must equal the keys used when saving.

@@ -33,6 +33,9 @@ Public Module Startup
                 GetType(POS_LOC_ITE),
                 GetType(POS_CUR_NOTE),
                 GetType(POS_CUR_SET),
+                GetType(POS_LANG),
+                GetType(POS_LAYOUT_SET),
+                GetType(POS_PRINTER_SET),
                 GetType(POS_SYN_CONFIG),
                 GetType(POS_GET_MASTER)}
             Screens.DropDownItems.Add(T.Name, Nothing, Sub(sender, e) OpenScreen(T))

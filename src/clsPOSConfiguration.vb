@@ -40,9 +40,8 @@ Public Class clsPOSConfiguration
         cConnString &= "Pwd=" & cPassword & ";"
         ' Lets SQL text use @variables without the connector treating them as missing parameters.
         cConnString &= "Allow User Variables=True;"
-        ' With these two off, the connector does not read procedure metadata, so procedure
-        ' parameters are sent as given rather than checked against the definition.
-        cConnString &= "charset=utf8;CheckParameters=False;UseProcedureBodies=False;"
+        ' With this off, procedure parameters are sent as given rather than checked against the definition.
+        cConnString &= "charset=utf8;CheckParameters=False;"
     End Sub
 
     Public ReadOnly Property Server As String
