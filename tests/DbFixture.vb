@@ -1,7 +1,7 @@
 Imports System.Diagnostics
 Imports System.IO
 
-' Points ConString at the private server (env POS_CONSTRING, else `db/server.sh constring`) and reloads db/ once per run.
+' Points ConString at the private server (env POS_CONSTRING, else `db/server.sh constring`) and reloads db/ (and the sync database) once per run.
 Public Class DbFixture
     Public Sub New()
         Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
@@ -10,6 +10,7 @@ Public Class DbFixture
         Loop
         Dim Script As String = Path.Combine(Root, "db", "server.sh")
         Server(Script, "reload")
+        Server(Script, "sync")
         ConString = If(Environment.GetEnvironmentVariable("POS_CONSTRING"), Server(Script, "constring").Trim)
     End Sub
 
