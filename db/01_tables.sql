@@ -154,7 +154,8 @@ CREATE TABLE ame_mt_acc_set (
   PRIMARY KEY (var_type, var_groupid, var_subgroupid));
 CREATE TABLE ame_mt_acc (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_cla (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
-CREATE TABLE ame_mt_emp (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
+CREATE TABLE ame_mt_emp (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), var_cardid VARCHAR(50), var_tel1 VARCHAR(255),
+  var_tel2 VARCHAR(255), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_ite (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), tin_no_disc TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE ame_mt_ite_uom (var_id VARCHAR(50) NOT NULL, var_uomid VARCHAR(50) NOT NULL, PRIMARY KEY (var_id, var_uomid));
 CREATE TABLE ame_mt_ite_pri (

@@ -28,7 +28,7 @@ Public Class POS_SHIFT_OPEN
         TouchKeyboard1.ShowKeyboard(sender, CType(2, DevComponents.DotNetBar.Keyboard.TouchKeyboardStyle))
     End Sub
     Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
-        If MyPermission(FrmRep.POS, Permission.allow_access, UCase(Me.Name)) = False Then Exit Sub
+        If MyPermission(FrmRep.POS, Permission.allow_access, UCase(Me.Name)) Then Exit Sub
         Dim _ID As String = GetFunction("AME_FUN_PREFIX_LOOP", "P1", "", "P2", "POS-SHIFT")
         Dim _LOCID As String = ""
         Dim DT As DataTable = GetTable("ame_mt_loc T1", "T1.var_id",,
