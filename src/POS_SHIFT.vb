@@ -407,6 +407,14 @@ Public Class POS_SHIFT
                 Case CTRL_KEYPRESS.T_ACC_PAY
                     T_LOC.Text = dr.Cells(0).Value
                     T_LOC_NAME.Text = dr.Cells(1).Value
+                Case CTRL_KEYPRESS.T_ITE
+                    Dim i As Integer = DGV1.CurrentCell.RowIndex
+                    TXT_GRID.Text = dr.Cells(0).Value
+                    DGV1.EndEdit()
+                    DGV1.Rows(i).Cells("Employee Name").Value = dr.Cells(1).Value
+                Case CTRL_KEYPRESS.T_CUR
+                    TXT_GRID.Text = dr.Cells(0).Value
+                    DGV2.EndEdit()
             End Select
             Temp_Form.Close()
         End If

@@ -30,6 +30,8 @@ Public Module Startup
         F.MAIN.Items.Add(Screens)
         For Each T As Type In {
                 GetType(POS_SHIFT),
+                GetType(POS_SHIFT_OPEN),
+                GetType(POS_SHIFT_LIST),
                 GetType(POS_LOC_ITE),
                 GetType(POS_CUR_NOTE),
                 GetType(POS_CUR_SET),
