@@ -135,8 +135,15 @@ Namespace DevComponents.DotNetBar.Keyboard
             KeyboardControl.Target = target
             Host.Bounds = New Rectangle(FloatingLocation, FloatingSize)
             Host.Show()
-            target.FindForm()?.Activate()
+            Dim Frm As Form = target.FindForm()
+            If Frm IsNot Nothing Then RemoveHandler Frm.FormClosed, AddressOf Owner_Closed : AddHandler Frm.FormClosed, AddressOf Owner_Closed
+            Frm?.Activate()
             target.Focus()
+        End Sub
+
+        ' The keyboard goes with the form it types into.
+        Private Sub Owner_Closed(sender As Object, e As FormClosedEventArgs)
+            Host.Close()
         End Sub
 
         Public Sub HideKeyboard()

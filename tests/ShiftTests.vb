@@ -62,6 +62,7 @@ Public Class ShiftTests
             Frm.Controls.Find("T_ID", True)(0).Text = "T_S1"
             CType(Frm.Controls.Find("DGV", True)(0), DataGridView).Rows(0).Selected = True
             Click(Frm.Controls.Find("B_EDIT", True)(0))
+            Frm.Close()
         End Using
         Assert.Equal({"Closed", "ADMIN", 75.5}, GetTable("pos_shift", "var_status,var_uid_out,dou_out_total", , {"var_id", "=", "T_S1"})(0).ItemArray)
         Assert.Equal({"USD", 75.5}, GetTable("pos_shift_out_amt", "var_cur,dou_amt", , {"var_id", "=", "T_S1"})(0).ItemArray)
