@@ -141,7 +141,7 @@ Namespace CustomClass
             MyBase.OnRowPostPaint(e)
             If IsDisplayRowNumber AndAlso RowHeadersVisible Then
                 Dim r As New Rectangle(e.RowBounds.Left, e.RowBounds.Top, RowHeadersWidth, e.RowBounds.Height)
-                TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString, e.InheritedRowStyle.Font, r, e.InheritedRowStyle.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.Right)
+                TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString, If(RowHeadersDefaultCellStyle.Font, Font), r, ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.Right)
             End If
         End Sub
     End Class
