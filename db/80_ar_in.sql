@@ -33,17 +33,6 @@ INSERT INTO ame_sys_grid (var_keyword, int_line, var_name, var_header, int_width
   ('AR-IN-POS', 39, 'No Disc', 'No Disc', 0, 0, 0);
 
 DELIMITER //
--- P1 'POS-AR-IN', P3 the invoice: T0 its lines with the item's name, T1 its payments (the adapter's column order).
--- Other modules add their branch here (POS_SHIFT.vb:442 calls it with 'POS_SHIFT').
-CREATE PROCEDURE AME_PRO_LOAD_DETAIL(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
-BEGIN
-  IF P1 = 'POS-AR-IN' THEN
-    SELECT T1.*, COALESCE(T2.var_name, '') AS var_itemname FROM pos_ar_in_det T1 LEFT JOIN ame_mt_ite T2 ON T1.var_item = T2.var_id
-    WHERE T1.var_id = P3 ORDER BY T1.int_row;
-    SELECT * FROM pos_ar_in_pay_met WHERE var_salid = P3 ORDER BY var_setid;
-  END IF;
-END //
-
 -- Item P3's defaults: T0 its name, unit (P4, else its first unit), VAT and SCT flags; T1 its price in that unit,
 -- price code P5 and currency P6.
 CREATE PROCEDURE AME_PRO_LOAD_DEF_UOM(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50))
