@@ -17,10 +17,15 @@ Public Class SaleScreenTests
         Return Frm.Controls.Find(Name, True)(0)
     End Function
 
-    ' The visible tile with this caption among Parent's controls.
-    Private Shared Function Tile(Parent As Control, Caption As String) As Control
-        Return Parent.Controls.Cast(Of Control).First(Function(c) c.Visible AndAlso c.Text = Caption)
+    ' The tile of a table group, table, item group, item or order: its Name is the id.
+    Private Shared Function Tile(Parent As Control, Id As String) As Control
+        Return Parent.Controls(Id)
     End Function
+
+    Private Shared Sub Table(Frm As POS_SALE_RES, Group As String, Id As String)
+        Click(Tile(Frm.OTL_GRO.TBL, Group))
+        Click(Tile(Frm.OTL.TBL, Id))
+    End Sub
 
     Private Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
         Dim DGV As DataGridView = Find(Frm, "DGV")
@@ -44,6 +49,10 @@ Public Class SaleScreenTests
     ' returns False for a dialog it does not expect, such as a message box, and so fails the test); closes it after.
     Private Shared Sub Sale(User As String, Act As Action(Of POS_SALE_RES), Optional Answer As Func(Of Form, Boolean) = Nothing)
         UID = User
+        ' Another test may have replaced the table groups (SettingsTests pulls them from the sync server).
+        DeleteTable("pos_otl_gro", "var_id", "IN", {"TG1", "TG2"})
+        InsertTable("pos_otl_gro", "var_id", "TG1", "var_name", "Hall", "int_sort", 1)
+        InsertTable("pos_otl_gro", "var_id", "TG2", "var_name", "Terrace", "int_sort", 2)
         Dim Unexpected As New List(Of String), Seen As New HashSet(Of Form)
         Using Main As Form = Startup.MainWindow(), Tm As New Timer With {.Interval = 200}
             ' Each dialog is answered once, after the tick, so that a message box it opens gets its own tick.
@@ -61,8 +70,6 @@ Public Class SaleScreenTests
             Act(Frm)
             Frm.Close()
         End Using
-        ' The keyboard stand-in's windows of the dialogs stay open until closed.
-        Application.OpenForms.Cast(Of Form).ToList.ForEach(Sub(x) x.Close())
         Assert.Empty(Unexpected)
     End Sub
 
@@ -76,12 +83,13 @@ Public Class SaleScreenTests
     <Fact>
     Public Sub Open_ShowsTheTablesAndPollsTheirBillsUntilClosed()
         Sale("ADMIN", Sub(Frm)
+                          Click(Tile(Frm.OTL_GRO.TBL, "TG1"))
                           Assert.Equal({"Table 1", "Table 2", "Table 3", "Table 4"}, Frm.OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(x) x.Visible).Select(Function(x) x.Text))
                           Threading.Thread.Sleep(1500)
                           ' Another terminal opens a bill on table 2: the poll shows its guests on the tile.
                           InsertTable("pos_bill", "var_otlid", "T02", "int_billid", 1, "var_type", "Dine In", "int_cus_count", 3, "dat_date", Now)
-                          WaitFor(Function() CType(Tile(Frm.OTL.TBL, "Table 2"), MyOtl).CUS_COUNT = 3)
-                          Assert.Equal(3, CType(Tile(Frm.OTL.TBL, "Table 2"), MyOtl).CUS_COUNT)
+                          WaitFor(Function() CType(Tile(Frm.OTL.TBL, "T02"), MyOtl).CUS_COUNT = 3)
+                          Assert.Equal(3, CType(Tile(Frm.OTL.TBL, "T02"), MyOtl).CUS_COUNT)
                       End Sub)
         DeleteTable("pos_bill", "var_otlid", "=", "T02")
         ' Once closed, no poll runs: none registers the user signed in now.
@@ -94,8 +102,8 @@ Public Class SaleScreenTests
     Public Sub DineIn_ItemsTappedOnATableMakeOneBill_TheSameItemAgainAddsToItsLine()
         Config("POS_SPL_ITE", "TRUE")
         Sale("ADMIN", Sub(Frm)
-                          Click(Tile(Frm.OTL.TBL, "Table 3"))
-                          For Each Item In {"Fried Rice", "Noodle Soup", "Fried Rice"}
+                          Table(Frm, "TG1", "T03")
+                          For Each Item In {"I001", "I002", "I001"}
                               Click(Tile(Find(Frm.ITE, "TBL"), Item))
                           Next
                           Assert.Equal("13.75", Find(Frm, "T_NET").Text)
@@ -115,9 +123,9 @@ Public Class SaleScreenTests
             Sale("ADMIN", Sub(Frm)
                               Click(Find(Frm, "B_TAKE_AWAY"))
                               Click(Frm.TBL_TAKE_AWAY.Controls.OfType(Of Panel).First.Controls(0))
-                              Click(Tile(Find(Frm.ITE, "TBL"), "Fried Rice"))
-                              Click(Tile(Frm.ITE_GRO.TBL, "Drinks"))
-                              Click(Tile(Find(Frm.ITE, "TBL"), "Iced Coffee"))
+                              Click(Tile(Find(Frm.ITE, "TBL"), "I001"))
+                              Click(Tile(Frm.ITE_GRO.TBL, "02"))
+                              Click(Tile(Find(Frm.ITE, "TBL"), "I003"))
                               Click(Find(Frm, "L_DONE"))
                               CType(Tile(Frm.TAKE_AWAY.TBL, "00001"), MyTakeAway).Performclick()
                               Assert.Equal("00001", Find(Frm, "T_OTL").Text)
@@ -138,8 +146,8 @@ Public Class SaleScreenTests
     <Fact>
     Public Sub EditLine_QuantityRewritesTheLine_ADeleteNeedingApprovalIsRefusedWithoutIt()
         Sale("CASHIER", Sub(Frm)
-                            Click(Tile(Frm.OTL.TBL, "Table 4"))
-                            Click(Tile(Find(Frm.ITE, "TBL"), "Noodle Soup"))
+                            Table(Frm, "TG1", "T04")
+                            Click(Tile(Find(Frm.ITE, "TBL"), "I002"))
                             Cell(Frm, "dou_qty", 0)
                             Cell(Frm, "IMG", 0)
                         End Sub, Function(Dlg)
@@ -156,12 +164,11 @@ Public Class SaleScreenTests
     Public Sub AddOn_TileOfTheSelectedItemAddsALineUnderIt()
         Config("POS_ADD_ON", "TRUE")
         Sale("ADMIN", Sub(Frm)
-                          Click(Tile(Frm.OTL_GRO.TBL, "Terrace"))
-                          Click(Tile(Frm.OTL.TBL, "Table 5"))
+                          Table(Frm, "TG2", "T05")
                           ' On Mono the first line of a bill enters the grid before its values do, so the
                           ' add-ons come with the second line here.
-                          Click(Tile(Find(Frm.ITE, "TBL"), "Noodle Soup"))
-                          Click(Tile(Find(Frm.ITE, "TBL"), "Fried Rice"))
+                          Click(Tile(Find(Frm.ITE, "TBL"), "I002"))
+                          Click(Tile(Find(Frm.ITE, "TBL"), "I001"))
                           Assert.Equal({"Extra Egg", "Extra Cheese"}, Frm.TBL_ADD_ON.Controls.Cast(Of MyAddOn).Select(Function(x) x.ItemName))
                           Click(Frm.TBL_ADD_ON.Controls(0))
                       End Sub)
@@ -173,8 +180,7 @@ Public Class SaleScreenTests
     <Fact>
     Public Sub Search_ItemFromTheListAndCustomerGoOnTheBill()
         Sale("ADMIN", Sub(Frm)
-                          Click(Tile(Frm.OTL_GRO.TBL, "Terrace"))
-                          Click(Tile(Frm.OTL.TBL, "Table 6"))
+                          Table(Frm, "TG2", "T06")
                           Click(Find(Frm, "B_SEARCH"))
                           Click(Find(Frm, "B_CUS_SEARCH"))
                           Assert.Equal("Sok Dara", Find(Frm, "T_CUS").Text)
