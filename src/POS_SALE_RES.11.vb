@@ -213,9 +213,9 @@ Partial Public Class POS_SALE_RES
                                 DeleteTable("pos_bill_det", New Object() {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", INT_LINEMAIN})
                                 TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(a As DataRow) CInt(a("int_line_main")) = INT_LINEMAIN And FILTER_TAKE_AWAY_ROW(a)).ToList.ForEach(Sub(b As DataRow) DS_BILL.Tables(1).ImportRow(b))
                             End If
-                            ' The rows of the line just deleted are imported again, accepted and then set to
-                            ' Added, so the adapter inserts each of them. SetAdded throws on rows that are not
-                            ' Unchanged.
+                            ' The rows of the line just deleted are imported again, accepted and
+                            ' then set to Added, so the adapter inserts each of them. SetAdded
+                            ' throws on rows that are not Unchanged.
                             DS_BILL.Tables(1).AcceptChanges()
                             DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(a As DataRow) a.SetAdded())
                             Dim DA As New MySqlCommandBuilder(DA_BILL(1))

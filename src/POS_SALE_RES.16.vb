@@ -334,7 +334,7 @@ Partial Public Class POS_SALE_RES
             ' The count is saved for the selected bill of the selected outlet, whatever the
             ' current sale type is.
             UpdateTable("pos_bill", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED}, New Object() {"int_cus_count", ToDouble(T_COUNT.Text.Trim, 0)})
-            ' Cast throws if TBL_OTL holds any control that is not a MyOtl.
+            ' Cast throws if OTL.TBL holds any control that is not a MyOtl.
             Dim OTL_UI As MyOtl = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(x) x.Name = OTL.OTL_SELECTED.Name).FirstOrDefault
             If IsNothing(OTL_UI) = False Then
                 Dim COUNT As Integer = 0

@@ -51,7 +51,7 @@ Partial Public Class POS_SALE_RES
 
                     ' TAX_DIS_DOL_DIS is the discount amount left to give out, used up in row order.
                     ' Example: TAX_DIS_DOL_DIS 25, TAX_DIS_PER 10. A sub of 100 gets 10, leaving 15.
-                    ' The next sub of 200 would get 20 but is capped at 15. Every later row then gets 0.
+                    ' The next sub of 200 would get 20 but is capped at 15. Every later row gets 0.
                     If pernoidis > TAX_DIS_DOL_DIS Then
                         pernoidis = TAX_DIS_DOL_DIS
                         TAX_DIS_DOL_DIS = 0
@@ -111,8 +111,8 @@ Partial Public Class POS_SALE_RES
                     ck.TAXPER_AFDIS = ToDouble(r("dou_afterdis"), POS_DEC_AMT)
                     Dim pernotaxdol1 As Double = ToDouble(ck.TAXPER_AFDIS * ck.TAXPER1 / 100, POS_DEC_AMT)
 
-                    ' TAXDOL1 caps the total tax-1 amount across rows in the same way TAX_DIS_DOL_DIS caps
-                    ' the discount. Rows late in the order can get 0.
+                    ' TAXDOL1 caps the total tax-1 amount across rows in the same way
+                    ' TAX_DIS_DOL_DIS caps the discount. Rows late in the order can get 0.
                     If pernotaxdol1 > TAXDOL1 Then
                         pernotaxdol1 = TAXDOL1
                         TAXDOL1 = 0

@@ -9,7 +9,7 @@ Partial Public Class POS_SALE_RES
         '==================DGV====================
         DGV.RowsDefaultCellStyle.SelectionBackColor = POS_COLOR4
         DGV.RowsDefaultCellStyle.SelectionForeColor = POS_COLOR2
-        ' SafeImageFromFile throws if the file is missing. These bitmaps are public so other
+        ' SafeImageFromFile gives Nothing for a missing file. These bitmaps are public so other
         ' handlers can put them into the icon cells.
         BM_MIN = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\MINUS.PNG")
         BM_PLUS = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\PLUS.PNG")
