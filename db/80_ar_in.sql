@@ -1,9 +1,6 @@
 -- The POS sales invoice (AR_IN_POS) and its tender (POS_TENDER): the grid, the lookups and loads they call,
 -- and posting to the journal (ame_gl_je / ame_gl_je_det) and to stock (ame_stock_bal, through ame_stock_move).
 
--- Outlets (T_STA): the restaurant screen keeps its tables here; created only if that work has not made it already.
-CREATE TABLE IF NOT EXISTS pos_otl (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
-
 -- The stock a posted invoice moved, per location and item, so unposting gives back exactly that.
 CREATE TABLE ame_stock_move (var_doc VARCHAR(50) NOT NULL, var_locid VARCHAR(50) NOT NULL, var_iteid VARCHAR(50) NOT NULL,
   dou_qty DOUBLE, PRIMARY KEY (var_doc, var_locid, var_iteid));

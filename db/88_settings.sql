@@ -17,13 +17,4 @@ BEGIN
   SELECT var_id, var_name FROM ame_sys_config ORDER BY var_id;
 END //
 
--- Table-group strip (CTR_OTL_GRO): T0 the groups of page P1, T1 page count and columns (POS_OTL_GRO).
--- The sale-screen issue owns the POS_PRO_LOAD_MENU_* procedures; this one stands until its own lands.
-CREATE PROCEDURE IF NOT EXISTS POS_PRO_LOAD_MENU_OTL_GRO_NEW(IN P1 INT)
-BEGIN
-  DECLARE C INT DEFAULT (SELECT CAST(var_name AS INT) FROM ame_sys_config WHERE var_id = 'POS_OTL_GRO');
-  DECLARE S INT DEFAULT (P1 - 1) * C;
-  SELECT var_id, var_name FROM pos_otl_gro WHERE COALESCE(tin_inactive, 0) = 0 ORDER BY int_sort, var_id LIMIT S, C;
-  SELECT CEIL(COUNT(*) / C), C FROM pos_otl_gro WHERE COALESCE(tin_inactive, 0) = 0;
-END //
 DELIMITER ;
