@@ -309,6 +309,8 @@ Namespace CustomClass
 #Region "Conversions"
         ' Blank, DBNull or non-numeric input (NaN and infinity too, as from 0/0) gives 0; rounding is half away from zero.
         Public Function ToDouble(Value As Object, Optional Dec As Object = 2) As Double
+            ' A negative Dec rounds to tens, hundreds, ... (-2: 12345 gives 12300).
+            If CInt(Dec) < 0 Then Return ToDouble(ToDoubleNoRound(Value) / 10 ^ -CInt(Dec), 0) * 10 ^ -CInt(Dec)
             Return CDbl(Math.Round(CDec(ToDoubleNoRound(Value)), CInt(Dec), MidpointRounding.AwayFromZero))
         End Function
 
@@ -329,7 +331,7 @@ Namespace CustomClass
         End Function
 
         Public Function ToDoubleFormat(Value As Object, Dec As Integer) As String
-            Return ToDouble(Value, Dec).ToString("N" & Dec)
+            Return ToDouble(Value, Dec).ToString("N" & Math.Max(Dec, 0))
         End Function
 
         Public Function ToDFNum(Value As Object) As String

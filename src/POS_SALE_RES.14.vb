@@ -250,14 +250,14 @@ Partial Public Class POS_SALE_RES
             Dim DR_BILL_DET As List(Of DataRow) = Nothing
             If SALE_STATUS = "Dine In" Then
                 DS_DET = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", OTL.OTL_SELECTED.Name)
-                ' Rows are filtered again by var_otlid, so only this order's bill and details
-                ' reach the tender form.
-                DR_BILL = DS_DET.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = OTL.OTL_SELECTED.Name).ToList
-                DR_BILL_DET = DS_DET.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = OTL.OTL_SELECTED.Name).ToList
+                ' Rows are filtered by var_otlid and the selected bill, so only that bill and its
+                ' details reach the tender form.
+                DR_BILL = DS_DET.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = OTL.OTL_SELECTED.Name AndAlso x("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED).ToList
+                DR_BILL_DET = DS_DET.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = OTL.OTL_SELECTED.Name AndAlso x("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED).ToList
             ElseIf SALE_STATUS = "Take Away" Then
                 DS_DET = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", TAKE_AWAY.OTL_SELECTED.Name)
-                DR_BILL = DS_DET.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = TAKE_AWAY.OTL_SELECTED.Name).ToList
-                DR_BILL_DET = DS_DET.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = TAKE_AWAY.OTL_SELECTED.Name).ToList
+                DR_BILL = DS_DET.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = TAKE_AWAY.OTL_SELECTED.Name AndAlso x("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList
+                DR_BILL_DET = DS_DET.Tables(1).Rows.Cast(Of DataRow).Where(Function(x) x("var_otlid") = TAKE_AWAY.OTL_SELECTED.Name AndAlso x("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList
             End If
 
             If DR_BILL.Count <= 0 Or DR_BILL_DET.Count <= 0 Then

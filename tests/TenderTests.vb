@@ -1,0 +1,106 @@
+Imports System.Windows.Forms
+Imports POS
+Imports POS.Tests.SaleScreenTests
+
+' The restaurant tender from the sale screen (POS_TENDER_RES, then POS_CHANGE_AMT), and reprint and void (POS_INV_LIST).
+<Collection("db")>
+Public Class TenderTests
+
+    ' The receipts shown as previews, closed after the test has read them.
+    Private Shared Function Previews() As Rep1.CrystalView()
+        Dim Shown = Application.OpenForms.OfType(Of Rep1.CrystalView).ToArray
+        Array.ForEach(Shown, Sub(x) x.Close())
+        Return Shown
+    End Function
+
+    Private Shared Function IsMessageBox(Dlg As Form) As Boolean
+        Return Dlg.GetType.Name = "MessageBoxForm"
+    End Function
+
+    ' POS_CHECK_ADMIN approved by ADMIN, or cancelled.
+    Private Shared Sub Approve(Dlg As Form, Ok As Boolean)
+        Find(Dlg, "T_USER").Text = "ADMIN" : Find(Dlg, "T_PWD").Text = "admin" : Find(Dlg, "T_REASON").Text = "Asked"
+        Click(Find(Dlg, If(Ok, "B_OK", "B_CANCEL")))
+    End Sub
+
+    <Fact>
+    Public Sub Tender_TwoLinesPaidInTwoCurrencies_MakeOneInvoiceAndShowTheChange_TheBillIsGone()
+        POS_DEF_LOC = "MAIN"
+        InsertTable("pos_shift", "var_id", "TS9", "var_uid_in", "ADMIN", "dat_in", Now, "var_status", "Open")
+        Dim Change As New List(Of String)
+        Try
+            Sale("ADMIN", Sub(Frm)
+                              Table(Frm, "TG1", "T01")
+                              Click(Tile(Find(Frm.ITE, "TBL"), "I001"))
+                              Click(Tile(Find(Frm.ITE, "TBL"), "I002"))
+                              Click(Find(Frm, "B_TENDER"))
+                          End Sub, Function(Dlg)
+                                       If Dlg.Name = "POS_CHANGE_AMT" Then
+                                           Change.AddRange(CType(Find(Dlg, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(1).Value)))
+                                           Click(Find(Dlg, "B_OK"))
+                                           Return True
+                                       End If
+                                       ' 9.75 due: 5 USD and 20000 KHR (5 USD at 0.00025).
+                                       Dim Grid As DataGridView = Find(Dlg, "DGV")
+                                       For Each Pay In {"CASH-USD 5", "CASH-KHR 20000"}
+                                           Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = Pay.Split(" ")(0)).Cells("Amount")
+                                           Grid.BeginEdit(True)
+                                           Grid.EditingControl.Text = Pay.Split(" ")(1)
+                                           Grid.EndEdit()
+                                       Next
+                                       CType(Find(Dlg, "B_OK"), Button).PerformClick()
+                                       Return TypeOf Dlg Is POS_TENDER_RES
+                                   End Function)
+        Finally
+            DeleteTable("pos_shift", "var_id", "=", "TS9")
+        End Try
+        Dim Inv As DataRow = GetTable("pos_ar_in", "*", Nothing, {"var_otlid", "=", "T01"}).Rows.Cast(Of DataRow).Single
+        Dim ID As String = Inv("var_id")
+        Assert.Equal({"Open", "MAIN", "TS9", "9.75", "10", "0.25", "0.5", "0.25"}, {"var_status", "var_locid", "var_shiftid", "dou_funnet", "dou_funpaid", "dou_funchange", "dou_funtaxdol", "dou_funsvcdol"}.Select(Function(c) Inv(c).ToString))
+        Assert.Equal({"I001 1.000000 4 4 0", "I002 1.000000 5 5 1"}, GetTable("pos_ar_in_det", "var_item,num_qty,dou_cosfor,dou_net,dou_tax", "int_row", {"var_id", "=", ID}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+        Assert.Equal({"CASH-KHR 20000 5 5 True", "CASH-USD 5 5 5 True"}, GetTable("pos_ar_in_pay_met", "var_setid,dou_amt,dou_total,dou_funpaid,bol_rec", "var_setid", {"var_salid", "=", ID}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+        Assert.Equal({"KHR 0.00025", "USD 1"}, GetTable("pos_ar_in_cur_rate", "var_cur,dou_rate", "var_cur", {"var_salid", "=", ID}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+        Assert.Equal({"Change (KHR) R 1,000", "Change (USD) $ 0.25"}, Change.OrderBy(Function(x) x))
+        Assert.Equal(ID, Previews().Single.Value.Single)
+        Assert.Empty(GetTable("pos_bill", "var_otlid", Nothing, {"var_otlid", "=", "T01"}).Rows)
+    End Sub
+
+    <Fact>
+    Public Sub Reprint_WithApproval_ShowsTheReceiptAgain()
+        InsertTable("pos_ar_in", "var_id", "INV-R9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
+        Sale("CASHIER", Sub(Frm) Click(Find(Frm, "B_REPRINT")), Function(Dlg)
+                                                                    If Dlg.Name = "POS_CHECK_ADMIN" Then Approve(Dlg, True) : Return True
+                                                                    Dim Grid As DataGridView = Find(Dlg, "DGV")
+                                                                    Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "INV-R9").Selected = True
+                                                                    Click(Find(Dlg, "B_OK"))
+                                                                    Click(Find(Dlg, "B_CANCEL"))
+                                                                    Return Dlg.Name = "POS_INV_LIST"
+                                                                End Function)
+        Dim Receipt As Rep1.CrystalView = Previews().Single
+        Assert.EndsWith("POS_AR_IN.rpt", Receipt.RepPath)
+        Assert.Equal("INV-R9", Receipt.Value.Single)
+        Assert.Equal({"ADMIN", "CASHIER", "Asked"}, GetTable("pos_sys_auth_det", "var_uid_auth,var_uid,var_desc", Nothing, {"var_salid", "=", "INV-R9", "AND", "int_id", "=", 190})(0).ItemArray)
+    End Sub
+
+    <Fact>
+    Public Sub Void_RefusedWithoutApproval_WithItMarksTheInvoiceVoided()
+        InsertTable("pos_ar_in", "var_id", "INV-V9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
+        Dim Approvals As Integer = 0
+        Dim Status As String = ""
+        Sale("CASHIER", Sub(Frm) Click(Find(Frm, "B_VOID")), Function(Dlg)
+                                                                 If IsMessageBox(Dlg) Then Dlg.DialogResult = DialogResult.Yes : Return True
+                                                                 If Dlg.Name = "POS_CHECK_ADMIN" Then Approvals += 1 : Approve(Dlg, Approvals = 2) : Return True
+                                                                 Dim Grid As DataGridView = Find(Dlg, "DGV")
+                                                                 Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "INV-V9").Selected = True
+                                                                 Click(Find(Dlg, "B_OK"))
+                                                                 Status = GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "INV-V9"})(0)(0)
+                                                                 Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "INV-V9").Selected = True
+                                                                 Click(Find(Dlg, "B_OK"))
+                                                                 Click(Find(Dlg, "B_CANCEL"))
+                                                                 Return Dlg.Name = "POS_INV_LIST"
+                                                             End Function)
+        Assert.Equal("Open", Status)
+        Assert.Equal("Deleted", GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "INV-V9"})(0)(0))
+        Assert.Equal({"ADMIN", "CASHIER"}, GetTable("pos_sys_auth_det", "var_uid_auth,var_uid", Nothing, {"var_salid", "=", "INV-V9", "AND", "int_id", "=", 180})(0).ItemArray)
+    End Sub
+End Class
