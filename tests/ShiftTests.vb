@@ -33,7 +33,7 @@ Public Class ShiftTests
         End Using
         Dim Shift As DataTable = GetTable("pos_shift", "var_id,var_shiftid,var_locid,var_status,dou_in_total", , {"var_uid_in", "=", UID})
         Assert.Equal({"T_MOR", "MAIN", "Open", 50.0}, Shift(0).ItemArray.Skip(1))
-        Assert.Equal({"USD", 50.0, 50.0}, GetTable("pos_shift_in_amt", "var_cur,dou_amt,dou_amt_def", , {"var_id", "=", Shift(0)("var_id")})(0).ItemArray)
+        Assert.Equal({"USD", 50.0, 50.0}, GetTable("pos_shift_in_amt", "var_cur,dou_amt,dou_amt_def", , {"var_id", "=", Shift(0)("var_id"), "AND", "var_cur", "=", "USD"})(0).ItemArray)
 
         Using Tm As Timer = Ticking(AddressOf CloseMessageBoxes), Frm As New POS.POS_SHIFT_OPEN
             Frm.Show()
@@ -65,7 +65,7 @@ Public Class ShiftTests
             Frm.Close()
         End Using
         Assert.Equal({"Closed", "ADMIN", 75.5}, GetTable("pos_shift", "var_status,var_uid_out,dou_out_total", , {"var_id", "=", "T_S1"})(0).ItemArray)
-        Assert.Equal({"USD", 75.5}, GetTable("pos_shift_out_amt", "var_cur,dou_amt", , {"var_id", "=", "T_S1"})(0).ItemArray)
+        Assert.Equal({"USD", 75.5}, GetTable("pos_shift_out_amt", "var_cur,dou_amt", , {"var_id", "=", "T_S1", "AND", "var_cur", "=", "USD"})(0).ItemArray)
         DeleteTable("pos_shift_out_amt", "var_id", "=", "T_S1")
         DeleteTable("pos_shift", "var_id", "=", "T_S1")
     End Sub

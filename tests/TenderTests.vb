@@ -67,40 +67,40 @@ Public Class TenderTests
 
     <Fact>
     Public Sub Reprint_WithApproval_ShowsTheReceiptAgain()
-        InsertTable("pos_ar_in", "var_id", "INV-R9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
+        InsertTable("pos_ar_in", "var_id", "A-R9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
         Sale("CASHIER", Sub(Frm) Click(Find(Frm, "B_REPRINT")), Function(Dlg)
                                                                     If Dlg.Name = "POS_CHECK_ADMIN" Then Approve(Dlg, True) : Return True
                                                                     Dim Grid As DataGridView = Find(Dlg, "DGV")
-                                                                    Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "INV-R9").Selected = True
+                                                                    Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "A-R9").Selected = True
                                                                     Click(Find(Dlg, "B_OK"))
                                                                     Click(Find(Dlg, "B_CANCEL"))
                                                                     Return Dlg.Name = "POS_INV_LIST"
                                                                 End Function)
         Dim Receipt As Rep1.CrystalView = Previews().Single
         Assert.EndsWith("POS_AR_IN.rpt", Receipt.RepPath)
-        Assert.Equal("INV-R9", Receipt.Value.Single)
-        Assert.Equal({"ADMIN", "CASHIER", "Asked"}, GetTable("pos_sys_auth_det", "var_uid_auth,var_uid,var_desc", Nothing, {"var_salid", "=", "INV-R9", "AND", "int_id", "=", 190})(0).ItemArray)
+        Assert.Equal("A-R9", Receipt.Value.Single)
+        Assert.Equal({"ADMIN", "CASHIER", "Asked"}, GetTable("pos_sys_auth_det", "var_uid_auth,var_uid,var_desc", Nothing, {"var_salid", "=", "A-R9", "AND", "int_id", "=", 190})(0).ItemArray)
     End Sub
 
     <Fact>
     Public Sub Void_RefusedWithoutApproval_WithItMarksTheInvoiceVoided()
-        InsertTable("pos_ar_in", "var_id", "INV-V9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
+        InsertTable("pos_ar_in", "var_id", "A-V9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
         Dim Approvals As Integer = 0
         Dim Status As String = ""
         Sale("CASHIER", Sub(Frm) Click(Find(Frm, "B_VOID")), Function(Dlg)
                                                                  If IsMessageBox(Dlg) Then Dlg.DialogResult = DialogResult.Yes : Return True
                                                                  If Dlg.Name = "POS_CHECK_ADMIN" Then Approvals += 1 : Approve(Dlg, Approvals = 2) : Return True
                                                                  Dim Grid As DataGridView = Find(Dlg, "DGV")
-                                                                 Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "INV-V9").Selected = True
+                                                                 Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "A-V9").Selected = True
                                                                  Click(Find(Dlg, "B_OK"))
-                                                                 Status = GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "INV-V9"})(0)(0)
-                                                                 Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "INV-V9").Selected = True
+                                                                 Status = GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "A-V9"})(0)(0)
+                                                                 Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "A-V9").Selected = True
                                                                  Click(Find(Dlg, "B_OK"))
                                                                  Click(Find(Dlg, "B_CANCEL"))
                                                                  Return Dlg.Name = "POS_INV_LIST"
                                                              End Function)
         Assert.Equal("Open", Status)
-        Assert.Equal("Deleted", GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "INV-V9"})(0)(0))
-        Assert.Equal({"ADMIN", "CASHIER"}, GetTable("pos_sys_auth_det", "var_uid_auth,var_uid", Nothing, {"var_salid", "=", "INV-V9", "AND", "int_id", "=", 180})(0).ItemArray)
+        Assert.Equal("Deleted", GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "A-V9"})(0)(0))
+        Assert.Equal({"ADMIN", "CASHIER"}, GetTable("pos_sys_auth_det", "var_uid_auth,var_uid", Nothing, {"var_salid", "=", "A-V9", "AND", "int_id", "=", 180})(0).ItemArray)
     End Sub
 End Class
