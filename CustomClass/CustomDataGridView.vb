@@ -112,6 +112,19 @@ Namespace CustomClass
             MyBase.OnCellParsing(e)
         End Sub
 
+        ' Mono raises CellValueChanged again when a handler sets a cell to an equal value (a new box), .NET does not:
+        ' the screens' handlers that copy a row onto itself would recurse without end.
+        Private _InCellValueChanged As Boolean
+        Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
+            If _InCellValueChanged Then Exit Sub
+            _InCellValueChanged = True
+            Try
+                MyBase.OnCellValueChanged(e)
+            Finally
+                _InCellValueChanged = False
+            End Try
+        End Sub
+
         Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
             e.Control.Tag = Columns(CurrentCell.ColumnIndex).Name
             RemoveHandler e.Control.KeyPress, AddressOf EditingControl_KeyPress

@@ -157,10 +157,13 @@ Namespace CustomClass
             End If
             Dgv.Rows.Clear()
             For Each R As DataRow In Ds.Tables(0).Rows
-                Dim Row As DataGridViewRow = Dgv.Rows(Dgv.Rows.Add())
+                ' Filled before it joins the grid, so loading raises no CellValueChanged (the screens count those as edits).
+                Dim Row As New DataGridViewRow
+                Row.CreateCells(Dgv)
                 For c As Integer = 0 To Math.Min(R.ItemArray.Length, Dgv.ColumnCount) - 1
                     If TypeOf Dgv.Columns(c) Is DataGridViewCheckBoxColumn Then Row.Cells(c).Value = ToBoolean(R(c)) Else Row.Cells(c).Value = R(c)
                 Next
+                Dgv.Rows.Add(Row)
             Next
             T_Page.Text = Page
             L_Page.Text = If(Ds.Tables(0).Rows.Count = 0, "No", CStr(Ds.Tables(0).Rows.Count)) & " record in page " & Page & " of " & Count

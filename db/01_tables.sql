@@ -44,6 +44,7 @@ CREATE TABLE pos_sys_form_lang (keyword VARCHAR(100), formname VARCHAR(100), var
 
 -- POS masters, shifts, cards, invoices, sync
 CREATE TABLE pos_otl_gro (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), int_sort INT, var_desc VARCHAR(500), tin_inactive TINYINT(1), PRIMARY KEY (var_id));
+CREATE TABLE pos_otl (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), var_groupid VARCHAR(50), int_sort INT, tin_inactive TINYINT(1), PRIMARY KEY (var_id));
 CREATE TABLE pos_pay_met (
   var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), var_cur VARCHAR(50), int_sort INT, var_desc VARCHAR(500), tin_inactive TINYINT(1),
   PRIMARY KEY (var_id));

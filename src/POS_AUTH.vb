@@ -82,8 +82,6 @@ Public Class POS_AUTH
                 With RowFound
                     .Cells(1).Value = Row.Cells(1).Value
                     .Cells(2).Value = Row.Cells(2).Value
-                    .Cells(3).Value = Row.Cells(3).Value
-                    .Cells(4).Value = Row.Cells(4).Value
                 End With
             End If
             Edited = True

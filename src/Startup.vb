@@ -30,7 +30,11 @@ Public Module Startup
         F.MAIN.Items.Add(Screens)
         For Each T As Type In {
                 GetType(POS_SHIFT),
+                GetType(POS_LOC),
                 GetType(POS_LOC_ITE),
+                GetType(POS_OTL_GRO),
+                GetType(POS_PMT_MET),
+                GetType(POS_AUTH),
                 GetType(POS_CUR_NOTE),
                 GetType(POS_CUR_SET),
                 GetType(POS_SYN_CONFIG),

@@ -1,0 +1,185 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The setup screens, driven through their menus and grids (xvfb-run): each save reads back the same rows.
+<Collection("db")>
+Public Class SetupTests
+
+    ' A control, menu item or field of a screen, by its name.
+    Private Shared Function M(Frm As Object, Name As String) As Object
+        Const B As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim P = Frm.GetType.GetProperty(Name, B)
+        Return If(P IsNot Nothing, P.GetValue(Frm), Frm.GetType.GetField(Name, B).GetValue(Frm))
+    End Function
+
+    ' Runs Act while a timer answers Yes to each message box that comes up; returns how many came up.
+    Private Shared Function Boxes(Act As Action) As Integer
+        Dim N As Integer = 0
+        Using Tm As New Timer With {.Interval = 100}
+            AddHandler Tm.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                        N += 1 : Box.DialogResult = DialogResult.Yes
+                                    Next
+                                End Sub
+            Tm.Start()
+            Act()
+        End Using
+        Return N
+    End Function
+
+    Private Shared Function Cells(Row As DataGridViewRow) As Object()
+        Return Row.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray
+    End Function
+
+    <Fact>
+    Public Sub PosLoc_SavingBAsDefault_ClearsAAndReadsBack()
+        UID = "ADMIN"
+        InsertTable("ame_mt_loc", "var_id", "LOCA", "var_name", "Shop A", "tin_default", 1, "tin_inactive", 0)
+        InsertTable("ame_mt_loc", "var_id", "LOCB", "var_name", "Shop B", "tin_default", 0, "tin_inactive", 0)
+        InsertTable("ame_mt_cus", "var_id", "CUSB", "var_name", "Walk-in B", "var_cur", "USD", "tin_inactive", 0)
+        InsertTable("ame_mt_acc", "var_id", "A1010", "var_name", "Cash on hand", "tin_inactive", 0)
+        Using Frm As New POS.POS_LOC
+            Frm.Show()
+            M(Frm, "T_ID").Text = "LOCB"
+            Frm.TextBox_KeyPress(M(Frm, "T_ID"), New KeyPressEventArgs(ChrW(13)))
+            Assert.Equal("Shop B", M(Frm, "T_NAME").Text)
+            M(Frm, "T_CUS").Text = "CUSB" : M(Frm, "T_CASH_ID").Text = "A1010" : M(Frm, "K_DEF").Checked = True
+            M(Frm, "C_INV_PRE").SelectedValue = "INV" : M(Frm, "C_CARD_PRE").SelectedValue = "CARD" : M(Frm, "C_CARD_TRAN_PRE").SelectedValue = "CTR"
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
+        End Using
+        Assert.Equal({"LOCB"}, GetTable("ame_mt_loc", "var_id", , {"tin_default", "=", 1}).AsEnumerable.Select(Function(r) r(0)))
+        Using Frm As New POS.POS_LOC
+            Frm.Show()
+            M(Frm, "T_ID").Text = "LOCB"
+            Frm.TextBox_KeyPress(M(Frm, "T_ID"), New KeyPressEventArgs(ChrW(13)))
+            Assert.Equal({"Walk-in B", "Cash on hand", "INV", "CTR"}, {M(Frm, "T_CUS_NAME").Text, M(Frm, "T_CASH_NAME").Text, M(Frm, "C_INV_PRE").SelectedValue, M(Frm, "C_CARD_TRAN_PRE").SelectedValue})
+            Assert.True(M(Frm, "K_DEF").Checked)
+        End Using
+        UpdateTable("ame_mt_loc", {"var_id", "=", "MAIN"}, "tin_default", 1)
+        DeleteTable("ame_mt_loc", "var_id", "IN", {"LOCA", "LOCB"})
+    End Sub
+
+    <Fact>
+    Public Sub PosLocIte_SavesTheItemLocationsAndReadsThemBack()
+        UID = "ADMIN"
+        InsertTable("ame_mt_ite", "var_id", "IT1", "var_name", "Coffee", "tin_inactive", 0)
+        InsertTable("ame_mt_ite", "var_id", "IT2", "var_name", "Tea", "tin_inactive", 0)
+        Using Frm As New POS.POS_LOC_ITE
+            Frm.Show()
+            M(Frm, "T_ID").Text = "MAIN"
+            M(Frm, "DGV").Rows.Add("IT1", "Coffee", "MAIN")
+            M(Frm, "DGV").Rows.Add("IT2", "Tea", "MAIN")
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
+        End Using
+        Using Frm As New POS.POS_LOC_ITE
+            Frm.Show()
+            M(Frm, "T_ID").Text = "MAIN"
+            Frm.Load_Item()
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            Assert.Equal({"IT1", "Coffee", "MAIN", "IT2", "Tea", "MAIN"}, DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).SelectMany(AddressOf Cells))
+        End Using
+        DeleteTable("pos_loc_ite", "var_locid", "=", "MAIN")
+    End Sub
+
+    <Fact>
+    Public Sub PosOtlGro_NewThenGridEdit_ReadsBackInGridOrder()
+        UID = "ADMIN"
+        Using Frm As New POS.POS_OTL_GRO
+            Frm.Show()
+            M(Frm, "T_ID").Text = "TG1" : M(Frm, "T_NAME").Text = "Hall" : M(Frm, "T_SORT").Text = "3" : M(Frm, "T_REMARK").Text = "Inside"
+            Boxes(Sub() M(Frm, "M_SAVE").PerformClick())
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TG1").Cells(1).Value = "Main Hall"
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
+        End Using
+        Using Frm As New POS.POS_OTL_GRO
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            Assert.Equal({"TG1", "Main Hall", 3, "Inside", False}, Cells(DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TG1")))
+        End Using
+        DeleteTable("pos_otl_gro", "var_id", "=", "TG1")
+    End Sub
+
+    <Fact>
+    Public Sub PosOtlGro_DeleteOfAGroupInUseByATable_IsRefused()
+        UID = "ADMIN"
+        InsertTable("pos_otl_gro", "var_id", "TG2", "var_name", "Terrace", "int_sort", 1, "tin_inactive", 0)
+        InsertTable("pos_otl", "var_id", "T01", "var_name", "Table 1", "var_groupid", "TG2")
+        Using Frm As New POS.POS_OTL_GRO
+            Frm.Show()
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TG2").Selected = True
+            ' Only the warning: no confirmation is asked.
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_DELETE").PerformClick()))
+        End Using
+        Assert.Equal(1, GetTable("pos_otl_gro", "var_id", , {"var_id", "=", "TG2"}).Rows.Count)
+        DeleteTable("pos_otl", "var_id", "=", "T01")
+        DeleteTable("pos_otl_gro", "var_id", "=", "TG2")
+    End Sub
+
+    <Fact>
+    Public Sub PosPmtMet_NewThenGridEdit_ReadsBackWithItsAccount()
+        UID = "ADMIN"
+        InsertTable("ame_mt_acc", "var_id", "A1020", "var_name", "Card clearing", "tin_inactive", 0)
+        Using Frm As New POS.POS_PMT_MET
+            Frm.Show()
+            M(Frm, "T_ID").Text = "TP1" : M(Frm, "T_NAME").Text = "Visa" : M(Frm, "T_CUR").Text = "USD"
+            M(Frm, "T_ACC").Text = "A1020" : M(Frm, "T_SORT").Text = "2" : M(Frm, "T_REMARK").Text = "Card"
+            Boxes(Sub() M(Frm, "M_SAVE").PerformClick())
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TP1").Cells(4).Value = 5
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
+        End Using
+        Using Frm As New POS.POS_PMT_MET
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            Assert.Equal({"TP1", "Visa", "USD", "A1020", 5, "Card", False}, Cells(DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TP1")))
+        End Using
+        Assert.Equal(1, GetTable("ame_mt_acc_set", "var_accid", , {"var_type", "=", "POS-PMT-MET", "AND", "var_groupid", "=", "TP1"}).Rows.Count)
+        DeleteTable("pos_pay_met", "var_id", "=", "TP1")
+    End Sub
+
+    <Fact>
+    Public Sub PosAuth_SavesTheRequiredFlag()
+        UID = "ADMIN"
+        Using Frm As New POS.POS_AUTH
+            Frm.Show()
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            Dim Row = DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 10)
+            Assert.False(Row.Cells(2).Value)
+            Row.Cells(2).Value = True : Row.Cells(2).Value = False : Row.Cells(2).Value = True
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
+        End Using
+        Assert.True(GetTable("pos_sys_auth", "tin_req", , {"int_id", "=", 10})(0)(0))
+        UpdateTable("pos_sys_auth", {"int_id", "=", 10}, "tin_req", 0)
+    End Sub
+
+    <Fact>
+    Public Sub PosCurNote_SavesTheNotesKeyedByCurrencyAndValue()
+        UID = "ADMIN"
+        Using Frm As New POS.POS_CUR_NOTE
+            Frm.Show()
+            M(Frm, "DGV").Rows.Add("1 Dollar", "note", "USD", 1, False)
+            M(Frm, "DGV").Rows.Add("5 Dollars", "", "USD", 5, True)
+            Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
+        End Using
+        Assert.Equal({1, 5}, GetTable("pos_cur_note", "int_id", "int_id", {"var_cur", "=", "USD"}).AsEnumerable.Select(Function(r) CInt(r(0))))
+        Using Frm As New POS.POS_CUR_NOTE
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            Assert.Equal({"1 Dollar", "note", "USD", 1.0, 0, "5 Dollars", "", "USD", 5.0, 1}, DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).SelectMany(AddressOf Cells))
+        End Using
+        DeleteTable("pos_cur_note")
+    End Sub
+
+    <Fact>
+    Public Sub PosCurSet_SavesUseInPosOnly()
+        UID = "ADMIN"
+        InsertTable("ame_mt_cur", "var_id", "KHR", "var_name", "Riel", "var_symbol", "R", "tin_pos", 0, "tin_inactive", 0)
+        Using Frm As New POS.POS_CUR_SET
+            Frm.Show()
+            Dim DGV As DataGridView = M(Frm, "DGV")
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "KHR").Cells("tin_pos").Value = True
+            Assert.Equal(1, Boxes(Sub() M(Frm, "B_OK").PerformClick()))
+        End Using
+        Assert.Equal({"KHR", "Riel", "R", True, "USD", "US Dollar", "$", True}, GetTable("ame_mt_cur", "var_id,var_name,var_symbol,tin_pos", "var_id").AsEnumerable.SelectMany(Function(r) r.ItemArray))
+        DeleteTable("ame_mt_cur", "var_id", "=", "KHR")
+    End Sub
+End Class
