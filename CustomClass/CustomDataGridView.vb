@@ -50,7 +50,10 @@ Namespace CustomClass
         Public Sub Auto_NewRow()
             Dim col As Integer = If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex)
             If CurrentRow IsNot Nothing AndAlso Not CurrentRow.IsNewRow Then Exit Sub
+            Dim row As Integer = If(CurrentRow Is Nothing, -1, CurrentRow.Index)
             EndEdit()
+            ' Mono makes a typed-in new row a real row only here (.NET at the first key) and moves on to the next new row.
+            If row >= 0 AndAlso Not Rows(row).IsNewRow Then CurrentCell = Rows(row).Cells(col) : Exit Sub
             CurrentCell = Rows(Rows.Add()).Cells(col)
         End Sub
 
@@ -113,12 +116,14 @@ Namespace CustomClass
         End Sub
 
         ' Mono raises CellValueChanged again when a handler sets a cell to an equal value (a new box), .NET does not:
-        ' the screens' handlers that copy a row onto itself would recurse without end.
+        ' the screens' handlers that copy a row onto itself would recurse without end. A value set from code on the
+        ' cell being edited (a lookup's pick) goes into its editing control, or Mono's EndEdit writes the typed text back.
         Private _InCellValueChanged As Boolean
         Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
             If _InCellValueChanged Then Exit Sub
             _InCellValueChanged = True
             Try
+                If IsCurrentCellInEditMode AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso CurrentCell.ColumnIndex = e.ColumnIndex Then RefreshEdit()
                 MyBase.OnCellValueChanged(e)
             Finally
                 _InCellValueChanged = False

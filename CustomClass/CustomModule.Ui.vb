@@ -132,10 +132,12 @@ Namespace CustomClass
             Next
         End Sub
 
-        ' The columns stored for KeyWord in ame_sys_grid.
+        ' The columns stored for KeyWord in ame_sys_grid; tin_button columns get the grid's lookup button.
         Public Sub GridProperty(KeyWord As String, FormName As String, Dgv As DataGridView)
             Dgv.Columns.Clear()
-            For Each R As DataRow In GetTable("ame_sys_grid", "var_name,var_header,int_width,tin_check,tin_readonly", "int_line", {"var_keyword", "=", KeyWord}).Rows
+            Dim Buttons As New List(Of Integer)
+            For Each R As DataRow In GetTable("ame_sys_grid", "var_name,var_header,int_width,tin_check,tin_readonly,tin_button", "int_line", {"var_keyword", "=", KeyWord}).Rows
+                If ToBoolean(R("tin_button")) Then Buttons.Add(Dgv.Columns.Count)
                 Dim Col As DataGridViewColumn
                 If ToBoolean(R("tin_check")) Then Col = New DataGridViewCheckBoxColumn Else Col = New DataGridViewTextBoxColumn
                 Col.Name = R("var_name")
@@ -144,6 +146,7 @@ Namespace CustomClass
                 Col.ReadOnly = ToBoolean(R("tin_readonly"))
                 Dgv.Columns.Add(Col)
             Next
+            If TypeOf Dgv Is CustomDataGridView Then CType(Dgv, CustomDataGridView).ShowButtonIndex = Buttons.ToArray
         End Sub
 
         ' Paged procedures take Param as P1..Pn and the 1-based page as P(n+1), and return T0 the page's rows, T1(0)(0) the page count.

@@ -644,7 +644,8 @@ Public Class POS_LOC
         Dim pic As PictureBox : pic = CType(CType(CType(sender, ToolStripMenuItem).Owner, ContextMenuStrip).SourceControl, PictureBox)
         Dim tmppath = Application.StartupPath & "\File\IMG\MT_LOC"
         If DirectoryExists(tmppath) = True Then My.Computer.FileSystem.DeleteDirectory(tmppath, FileIO.DeleteDirectoryOption.DeleteAllContents)
-        pic.ImageLocation = Nothing : UploadFile = False
+        ' Image is cleared too: Mono keeps an image loaded from ImageLocation when ImageLocation is cleared.
+        pic.ImageLocation = Nothing : pic.Image = Nothing : UploadFile = False
     End Sub
     ''' <summary>
     ''' True while the local temp folder holds an image that should be copied to IMG_PATH on the
@@ -672,7 +673,7 @@ Public Class POS_LOC
     Private Sub LoadIMG(ByVal VAR_IMG)
         ' An empty name, or Nothing, clears the picture and cancels any pending upload.
         If VAR_IMG = "" Then
-            P_PIC.ImageLocation = Nothing : UploadFile = False
+            P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing : UploadFile = False
         Else
             Dim imgpath As String = GetTable("ame_sys_config", "COALESCE(var_name,'')", , {"var_id", "=", "IMG_PATH"})(0)(0)
             imgpath = imgpath & "\MT_LOC\" & VAR_IMG
@@ -684,7 +685,7 @@ Public Class POS_LOC
                 My.Computer.FileSystem.CopyFile(imgpath, imgname, True)
                 P_PIC.ImageLocation = imgname : UploadFile = True
             Else
-                P_PIC.ImageLocation = Nothing : UploadFile = False
+                P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing : UploadFile = False
             End If
         End If
     End Sub
