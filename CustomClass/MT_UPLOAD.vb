@@ -39,7 +39,7 @@ Namespace MT
             Using Dlg As New OpenFileDialog With {.Multiselect = True}
                 If Dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
                 Directory.CreateDirectory(Dir)
-                For Each f In Dlg.FileNames
+                For Each f As String In Dlg.FileNames
                     File.Copy(f, Path.Combine(Dir, Path.GetFileName(f)), True)
                 Next
             End Using
