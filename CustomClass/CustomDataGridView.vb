@@ -123,11 +123,36 @@ Namespace CustomClass
             If _InCellValueChanged Then Exit Sub
             _InCellValueChanged = True
             Try
-                If IsCurrentCellInEditMode AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso CurrentCell.ColumnIndex = e.ColumnIndex Then RefreshEdit()
+                ' Mono shows a number in a check box cell (a tinyint read through COALESCE) unchecked, .NET checked when not 0.
+                Dim Chk = If(e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0, TryCast(Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewCheckBoxCell), Nothing)
+                If Chk IsNot Nothing AndAlso IsNumeric(Chk.Value) AndAlso Not TypeOf Chk.Value Is Boolean Then Chk.Value = CDbl(Chk.Value) <> 0
+                If EditingControl IsNot Nothing AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso CurrentCell.ColumnIndex = e.ColumnIndex Then RefreshEdit()
                 MyBase.OnCellValueChanged(e)
             Finally
                 _InCellValueChanged = False
             End Try
+        End Sub
+
+        ' A click on a check box: Mono only toggles what the cell shows; .NET commits it as the cell's value when the cell
+        ' is left or the grid's edit ends, raising CellValueChanged. The value is set here.
+        Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
+            Dim C = TryCast(Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewCheckBoxCell)
+            If C IsNot Nothing AndAlso Not C.ReadOnly Then C.Value = C.EditingCellFormattedValue
+        End Sub
+
+        ' Mono binds a bound grid again when its handle is made (the form shown) and makes its columns anew, losing what
+        ' the screen set on them; .NET keeps them.
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            Dim Kept = Columns.Cast(Of DataGridViewColumn).Select(Function(c) New With {c.Name, c.HeaderText, c.Width, c.ReadOnly, c.AutoSizeMode, c.SortMode}).ToList
+            MyBase.OnHandleCreated(e)
+            If DataSource Is Nothing Then Exit Sub
+            For Each k In Kept.Where(Function(x) Columns.Contains(x.Name))
+                With Columns(k.Name)
+                    .HeaderText = k.HeaderText : .Width = k.Width : .ReadOnly = k.ReadOnly : .AutoSizeMode = k.AutoSizeMode : .SortMode = k.SortMode
+                End With
+            Next
         End Sub
 
         Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)

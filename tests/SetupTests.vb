@@ -164,7 +164,7 @@ Public Class SetupTests
         Assert.Equal({1, 5}, GetTable("pos_cur_note", "int_id", "int_id", {"var_cur", "=", "USD"}).AsEnumerable.Select(Function(r) CInt(r(0))))
         Using Frm As New POS.POS_CUR_NOTE
             Dim DGV As DataGridView = M(Frm, "DGV")
-            Assert.Equal({"1 Dollar", "note", "USD", 1.0, 0, "5 Dollars", "", "USD", 5.0, 1}, DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).SelectMany(AddressOf Cells))
+            Assert.Equal({"1 Dollar", "note", "USD", 1.0, False, "5 Dollars", "", "USD", 5.0, True}, DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).SelectMany(AddressOf Cells))
         End Using
         DeleteTable("pos_cur_note")
     End Sub
