@@ -38,7 +38,7 @@ Public Class POS_CARD_BAL
 
         ' COALESCE keeps DBNull out of the balance, PIN and currency. When no card row is found,
         ' the boxes stay empty and PIN stays Nothing.
-        Dim DT As DataTable = GetTable("pos_card T1 LEFT JOIN dorvolio_mt_cus T2 ON T1.var_cusid = T2.var_id", "COALESCE(T1.dou_amt,0) AS dou_amt,COALESCE(T1.var_pin,'') AS var_pin,COALESCE(T2.var_cur,'') AS var_cur", , New Object() {"T1.var_id", "=", CardID})
+        Dim DT As DataTable = GetTable("pos_card T1 LEFT JOIN ame_mt_cus T2 ON T1.var_cusid = T2.var_id", "COALESCE(T1.dou_amt,0) AS dou_amt,COALESCE(T1.var_pin,'') AS var_pin,COALESCE(T2.var_cur,'') AS var_cur", , New Object() {"T1.var_id", "=", CardID})
         If DT.Rows.Count > 0 Then
             T_BAL.T_1.Text = ToDoubleFormat(DT(0)(0), 2)
             T_BAL.T_2.Text = DT(0).Item("var_cur")
@@ -48,7 +48,7 @@ Public Class POS_CARD_BAL
 
         ' Table 0 supplies decimal places and table 1 supplies the rate currency code, which is
         ' shown in T_RATE.T_2.
-        Dim result As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", T_BAL.T_2.Text.Trim)
+        Dim result As DataSet = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", T_BAL.T_2.Text.Trim)
         If result.Tables(0).Rows.Count > 0 Then
             P_DEC_QTY_FUN = result.Tables(0)(0).Item("int_qty")
             P_DEC_COST_FUN = result.Tables(0)(0).Item("int_price")
@@ -85,7 +85,7 @@ Public Class POS_CARD_BAL
             End If
 
 
-            Dim SEC As New DORVOLIOSecurity
+            Dim SEC As New AMESecurity
             ' PIN holds the stored value loaded in Form_Load. It goes through SEC.MyDec before
             ' being compared with the typed PIN, so the typed text is never stored or encrypted
             ' here.
@@ -97,7 +97,7 @@ Public Class POS_CARD_BAL
 
             ' Only an existing location with tin_inactive = 0 passes. A True result ends the click
             ' before any ID is taken or any row is written.
-            If InvalidTextBoxDatabase(T_LOC, {"Location ID"}, "dorvolio_mt_loc", "var_id", "var_id", "=", T_LOC.Text.Trim, "AND", "tin_inactive", "=", 0) Then Exit Sub
+            If InvalidTextBoxDatabase(T_LOC, {"Location ID"}, "ame_mt_loc", "var_id", "var_id", "=", T_LOC.Text.Trim, "AND", "tin_inactive", "=", 0) Then Exit Sub
 
 
             Dim MyID As String
@@ -107,7 +107,7 @@ Public Class POS_CARD_BAL
                 If MessageBox.Show("Are you sure you want to refill?", "Refill Balance", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     ' Each save asks for a fresh CARD-TRANS ID and checks it against
                     ' pos_card_tran. A clash aborts with nothing written.
-                    MyID = GetFunction("DORVOLIO_FUN_PREFIX_LOOP", "P1", "CARD-TRANS")
+                    MyID = GetFunction("AME_FUN_PREFIX_LOOP", "P1", "", "P2", "POS-CARD-TRAN")
                     If Exist("pos_card_tran", "var_id", New Object() {"var_id", "=", MyID}) = True Then
                         MsgBox("Card Transaction ID: '" & MyID & "' already exist!", MsgBoxStyle.Exclamation, AppMsg)
                         Exit Sub
@@ -136,7 +136,7 @@ Public Class POS_CARD_BAL
 
                 If MessageBox.Show("Are you sure you want to refund?", "Refund Balance", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     MyID = ""
-                    MyID = GetFunction("DORVOLIO_FUN_PREFIX_LOOP", "P1", "CARD-TRANS")
+                    MyID = GetFunction("AME_FUN_PREFIX_LOOP", "P1", "", "P2", "POS-CARD-TRAN")
                     If Exist("pos_card_tran", "var_id", New Object() {"var_id", "=", MyID}) = True Then
                         MsgBox("Card Transaction ID: '" & MyID & "' already exist!", MsgBoxStyle.Exclamation, AppMsg)
                         Exit Sub
@@ -165,7 +165,7 @@ Public Class POS_CARD_BAL
                 Dim AMT_TO As Double = 0
                 ' The target card must exist and share the source card's currency. Its balance is
                 ' read here and reused for the update further down.
-                Dim DT_TO As DataTable = GetTable("pos_card T1 LEFT JOIN dorvolio_mt_cus T2 ON T1.var_cusid = T2.var_id ", "COALESCE(dou_amt,0) AS dou_amt,COALESCE(T2.var_cur,'') AS var_cur", , New Object() {"T1.var_id", "=", T_CARD_ID_TO.Text.Trim})
+                Dim DT_TO As DataTable = GetTable("pos_card T1 LEFT JOIN ame_mt_cus T2 ON T1.var_cusid = T2.var_id ", "COALESCE(dou_amt,0) AS dou_amt,COALESCE(T2.var_cur,'') AS var_cur", , New Object() {"T1.var_id", "=", T_CARD_ID_TO.Text.Trim})
                 If DT_TO.Rows.Count > 0 Then
                     If T_BAL.T_2.Text.Trim <> DT_TO(0).Item("var_cur") Then
                         MsgBox("Can't transfer amount to the card which has different currency!", MsgBoxStyle.Exclamation, AppMsg)
@@ -194,13 +194,13 @@ Public Class POS_CARD_BAL
 
                     ' Both IDs are taken before any insert, so each row of the pair can store the
                     ' other's ID in var_id_to.
-                    TRANS_OUT = GetFunction("DORVOLIO_FUN_PREFIX_LOOP", "P1", "CARD-TRANS")
+                    TRANS_OUT = GetFunction("AME_FUN_PREFIX_LOOP", "P1", "", "P2", "POS-CARD-TRAN")
                     If Exist("pos_card_tran", "var_id", New Object() {"var_id", "=", TRANS_OUT}) = True Then
                         MsgBox("Card Transaction ID: '" & TRANS_OUT & "' already exist!", MsgBoxStyle.Exclamation, AppMsg)
                         Exit Sub
                     End If
 
-                    TRANS_IN = GetFunction("DORVOLIO_FUN_PREFIX_LOOP", "P1", "CARD-TRANS")
+                    TRANS_IN = GetFunction("AME_FUN_PREFIX_LOOP", "P1", "", "P2", "POS-CARD-TRAN")
                     If Exist("pos_card_tran", "var_id", New Object() {"var_id", "=", TRANS_IN}) = True Then
                         MsgBox("Card Transaction ID: '" & TRANS_IN & "' already exist!", MsgBoxStyle.Exclamation, AppMsg)
                         Exit Sub
@@ -246,7 +246,7 @@ Public Class POS_CARD_BAL
             ElseIf sender Is B_LOC Then
                 Dim frm As New DIALOG
                 With frm
-                    .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
+                    .Pro_ProcedureName = "AME_PRO_DIALOG_MT_LOC"
                     .Pro_Param.Add(T_LOC.Text.Trim)
                     .Pro_Param.Add("TRUE")
                     If .ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -290,7 +290,7 @@ Public Class POS_CARD_BAL
                         .Pro_Param.Add("FALSE")               '//FLAG
                     ElseIf sender Is T_LOC Then
                         CTRL = POS_CARD_BAL.CTRL_KEYPRESS.T_LOC
-                        .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
+                        .Pro_ProcedureName = "AME_PRO_DIALOG_MT_LOC"
                         .Pro_Param.Add(T_LOC.Text.Trim) '//SEARCH
                         .Pro_Param.Add("TRUE") '//FLAG
                     End If
@@ -365,7 +365,7 @@ Public Class POS_CARD_BAL
         Else
             T_RATE.T_1.ReadOnly = False
 
-            Dim result As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FOR", "P2", T_BAL.T_2.Text.Trim)
+            Dim result As DataSet = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FOR", "P2", T_BAL.T_2.Text.Trim)
             ' Table 1 is read first so that P_DEC_RATE_FOR is already set when the rate below is
             ' rounded.
             If result.Tables(1).Rows.Count > 0 Then

@@ -18,7 +18,7 @@ Partial Public Class POS_CARD_TRAN
                     Dim DIAG As New DIALOG
                     With DIAG
                         .Pro_ProcedureName = "POS_PRO_DIALOG_CARD"
-                        .Pro_Param.Add(T_ID.Text.Trim)
+                        .Pro_Param.Add(If(sender Is B_CARD_ID1, T_CARD_ID1, T_CARD_ID2).Text.Trim)
                         .Pro_Param.Add("FALSE")
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             ' If no row is selected this index throws, and the Catch below reports
@@ -244,16 +244,16 @@ Partial Public Class POS_CARD_TRAN
                     ARR_INDEX(40) = INDEX_NUM("POS_CARD_TRAN", r.Cells(0).Value, "")
                     B_N.PerformClick()
                     SHOW.Close()
-                Case CTRL_KEYPRESS.T_CARD_ID1
+                Case CTRL_KEYPRESS.T_CUS
                     T_BAL1.T_2.Text = r.Cells("Currency").Value
                     MyCurrency(1)
                 Case CTRL_KEYPRESS.T_LOC
                     T_LOC.Text = r.Cells(0).Value
                     T_LOC_NAME.Text = r.Cells(1).Value
-                Case CTRL_KEYPRESS.T_CARD_TYPE
+                Case CTRL_KEYPRESS.T_TYPE
                     GetCardTypeDetails()
 
-                Case CTRL_KEYPRESS.T_CARD_ID2
+                Case CTRL_KEYPRESS.T_CARD_ID1
                     T_CARD_ID1.Text = r.Cells(0).Value
                     T_CARD_TYPE1.Text = r.Cells("Card Type").Value
                     T_CUS_ID1.Text = r.Cells("Customer ID").Value
@@ -266,7 +266,7 @@ Partial Public Class POS_CARD_TRAN
                     T_CUR.Text = NullOK(r.Cells("Currency").Value)
                     T_BAL1.T_2.Text = NullOK(r.Cells("Currency").Value)
                     MyCurrency(2)
-                Case CTRL_KEYPRESS.T_CARD_2
+                Case CTRL_KEYPRESS.T_CARD_ID2
                     T_CARD_ID2.Text = r.Cells(0).Value
                     T_CARD_TYPE2.Text = r.Cells("Card Type").Value
                     T_CUS_ID2.Text = r.Cells("Customer ID").Value

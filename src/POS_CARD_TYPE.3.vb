@@ -63,8 +63,8 @@ Partial Public Class POS_CARD_TYPE
             DGV_DIS.EndEdit()
             '----------------------CHECK ITEM---------------------------
             itemIds = (From r As DataGridViewRow In DGV_DIS.Rows.Cast(Of DataGridViewRow)()
-                Where r.Cells(GhC(Ds, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds, DGV_DIS)).Value <> ""
-                Select r.Cells(GhC(Ds, DGV_DIS)).Value).ToArray
+                Where r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value <> ""
+                Select r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value).ToArray
             ' Only the IDs typed in the grid are fetched. Setting var_id as primary key is what
             ' lets Rows.Find look them up, and any ID not found is unknown.
             itemTable = GetTable("ame_mt_ite", "var_id", Nothing, {"var_id", "IN", itemIds})
@@ -72,8 +72,8 @@ Partial Public Class POS_CARD_TYPE
             ' Picks the first line in grid order whose item ID was not returned, so the cursor
             ' lands on the earliest bad line.
             Dim objDGVcell As DataGridViewCell = (From r As DataGridViewRow In DGV_DIS.Rows.Cast(Of DataGridViewRow)()
-                Where r.Cells(GhC(Ds, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds, DGV_DIS)).Value <> "" AndAlso itemTable.Rows.Find(r.Cells(GhC(Ds, DGV_DIS)).Value) Is Nothing
-                Select r.Cells(GhC(Ds, DGV_DIS))).FirstOrDefault
+                Where r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value <> "" AndAlso itemTable.Rows.Find(r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value) Is Nothing
+                Select r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS))).FirstOrDefault
             If IsNothing(objDGVcell) = False Then
                 Loading_Message(3, 11, {"Item"})
                 ' The tab is switched before focus and CurrentCell are set, so the grid is on
@@ -109,10 +109,10 @@ Partial Public Class POS_CARD_TYPE
             End If
             '----------------------CHECK DUPLICATE---------------------------
             Dim duplicate = (From r As DataGridViewRow In DGV_DIS.Rows.Cast(Of DataGridViewRow)()
-                Where r.Cells(GhC(Ds, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds, DGV_DIS)).Value <> "" AndAlso
+                Where r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value <> "" AndAlso
                 r.Cells(GhC(Ds_POS_CARD_TYPE_DIS_Item_Name, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds_POS_CARD_TYPE_DIS_Item_Name, DGV_DIS)).Value <> "" AndAlso
                 r.Cells(GhC(Ds_POS_CARD_TYPE_DIS_Item_UOM, DGV_DIS)).Value IsNot Nothing AndAlso r.Cells(GhC(Ds_POS_CARD_TYPE_DIS_Item_UOM, DGV_DIS)).Value <> ""
-                Group r By Name = New With {Key .ItemId = r.Cells(GhC(Ds, DGV_DIS)).Value} Into RowGroup = Group
+                Group r By Name = New With {Key .ItemId = r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS)).Value} Into RowGroup = Group
                 Where RowGroup.Count > 1).FirstOrDefault
             If IsNothing(duplicate) = False Then
                 MsgBox("Duplicate Item ID: '" & duplicate.Name.ItemId & "'", MsgBoxStyle.Exclamation, AppMsg)
@@ -121,7 +121,7 @@ Partial Public Class POS_CARD_TYPE
                 ' The cursor goes to the last line of the duplicate group, which is the later
                 ' copy.
                 DGV_DIS.CurrentCell = (From r As DataGridViewRow In DGV_DIS.Rows.Cast(Of DataGridViewRow)()
-                    Where duplicate.RowGroup.Contains(r) Select r.Cells(GhC(Ds, DGV_DIS))).LastOrDefault
+                    Where duplicate.RowGroup.Contains(r) Select r.Cells(GhC(Ds_POS_CARD_TYPE_DIS, DGV_DIS))).LastOrDefault
                 Return True
             End If
         End If
@@ -209,7 +209,7 @@ Partial Public Class POS_CARD_TYPE
             End If
             '----------------------CHECK EXCHANGE RATE---------------------------
             objDGVcell = (From r As DataGridViewRow In DGV_PC.Rows.Cast(Of DataGridViewRow)()
-                Where Not r.IsNewRow AndAlso (r.Cells(GhC(Ds_POS_CARD_TYPE_EXCHANGE_RATE, DGV_PC)).Value = "" OrElse CDec(r.Cells(GhC(Ds_POS_CARD_TYPE_EXCHANGE_RATE, DGV_PC)).Value) = 0)
+                Where Not r.IsNewRow AndAlso (NullOK(r.Cells(GhC(Ds_POS_CARD_TYPE_EXCHANGE_RATE, DGV_PC)).Value) = "" OrElse CDec(r.Cells(GhC(Ds_POS_CARD_TYPE_EXCHANGE_RATE, DGV_PC)).Value) = 0)
                 Select r.Cells(GhC(Ds_POS_CARD_TYPE_EXCHANGE_RATE, DGV_PC))).FirstOrDefault
             If IsNothing(objDGVcell) = False Then
                 Loading_Message(3, 23)

@@ -208,6 +208,9 @@ Partial Public Class POS_CARD_TYPE
             Case CTRL_KEYPRESS.T_ACC_SVC
                 T_ACC_SVC.Focus()
 
+            Case CTRL_KEYPRESS.T_ITE, CTRL_KEYPRESS.T_UOM_DET, CTRL_KEYPRESS.T_CUR
+                CurrentGrid().Focus()
+
         End Select
     End Sub
     Sub DoubleClick_KeyPress(ByVal sender As Object)
@@ -240,6 +243,9 @@ Partial Public Class POS_CARD_TYPE
                 Case CTRL_KEYPRESS.T_ACC_SVC
                     T_ACC_SVC.Text = Row.Cells(0).Value
                     T_ACC_SVC_NAME.Text = Row.Cells(1).Value
+
+                Case CTRL_KEYPRESS.T_ITE, CTRL_KEYPRESS.T_UOM_DET, CTRL_KEYPRESS.T_CUR
+                    Grid_Pick(TXT_GRID.Tag, Row)
 
             End Select
             FM.Close()
@@ -358,7 +364,7 @@ Partial Public Class POS_CARD_TYPE
         DGV_PMT.Rows.Clear()
         DGV_PC.Rows.Clear()
         DGV_IPP.Rows.Clear()
-        ' Tables 1 to 4 must supply at least 3, 3, 5 and 4 columns, in the order of the DIS, PMT,
+        ' Tables 1 to 4 must supply at least 3, 3, 3 and 4 columns, in the order of the DIS, PMT,
         ' PC and IPP grid columns. Values are added by position.
         DTSET.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach( _
         Sub(R)
@@ -370,7 +376,7 @@ Partial Public Class POS_CARD_TYPE
         End Sub)
         DTSET.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach( _
         Sub(R)
-            DGV_PC.Rows.Add(R(0), R(1), R(2), R(3), R(4))
+            DGV_PC.Rows.Add(R(0), R(1), R(2))
         End Sub)
         DTSET.Tables(4).Rows.Cast(Of DataRow).ToList.ForEach( _
         Sub(R)
