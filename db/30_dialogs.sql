@@ -79,11 +79,12 @@ BEGIN
   WHERE (var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') OR var_name LIKE CONCAT('%', COALESCE(P1, ''), '%'))
     AND (P2 <> 'TRUE' OR COALESCE(tin_inactive, 0) = 0) ORDER BY var_id;
 END //
--- Cards: the name is the customer's; active = still valid and not dismissed.
+-- Cards: the name is the customer's; active = still valid and not dismissed. Text cells are never NULL (callers put them in boxes).
 CREATE PROCEDURE POS_PRO_DIALOG_CARD(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
 BEGIN
-  SELECT T1.var_id AS 'ID', T1.var_typeid AS 'Card Type', T1.var_cusid AS 'Customer ID', T2.var_name AS 'Customer Name',
-         T2.var_tel1 AS 'Phone 1', T1.dou_amt AS 'Card Balance', T1.dou_point AS 'Card Point', T1.var_cur AS 'Currency'
+  SELECT T1.var_id AS 'ID', COALESCE(T1.var_typeid, '') AS 'Card Type', COALESCE(T1.var_cusid, '') AS 'Customer ID',
+         COALESCE(T2.var_name, '') AS 'Customer Name', COALESCE(T2.var_tel1, '') AS 'Phone 1', T1.dou_amt AS 'Card Balance',
+         T1.dou_point AS 'Card Point', COALESCE(T1.var_cur, '') AS 'Currency'
   FROM pos_card T1 LEFT JOIN ame_mt_cus T2 ON T1.var_cusid = T2.var_id
   WHERE (T1.var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') OR T2.var_name LIKE CONCAT('%', COALESCE(P1, ''), '%'))
     AND (P2 <> 'TRUE' OR (COALESCE(T1.tin_valid, 0) = 1 AND COALESCE(T1.tin_dismiss, 0) = 0)) ORDER BY T1.var_id;

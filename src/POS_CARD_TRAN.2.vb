@@ -50,9 +50,9 @@ Partial Public Class POS_CARD_TRAN
 
     Sub Prefix()
         Dim _Tbl As DataTable = GetProcedure("AME_PRO_SYS_PREFIX_CUSTOM").Tables(0)
-        ' If no prefix row has module "POS-PTRAN", CopyToDataTable throws on the empty result, so
+        ' If no prefix row has module "POS-CARD-TRAN", CopyToDataTable throws on the empty result, so
         ' the form cannot be built.
-        C_PREFIX.DataSource = (From p As DataRow In _Tbl.Rows Where p("Module ID").ToString = "POS-PTRAN" Select p).CopyToDataTable
+        C_PREFIX.DataSource = (From p As DataRow In _Tbl.Rows Where p("Type").ToString = "POS-CARD-TRAN" Select p).CopyToDataTable
         C_PREFIX.DisplayMember = "Format" : C_PREFIX.ValueMember = "Module Id"
     End Sub
 

@@ -34,11 +34,30 @@ Public Module Startup
                 GetType(POS_CUR_NOTE),
                 GetType(POS_CUR_SET),
                 GetType(POS_SYN_CONFIG),
-                GetType(POS_GET_MASTER)}
+                GetType(POS_GET_MASTER),
+                GetType(POS_CARD_TYPE),
+                GetType(POS_CARD),
+                GetType(POS_CARD_TRAN)}
             Screens.DropDownItems.Add(T.Name, Nothing, Sub(sender, e) OpenScreen(T))
+        Next
+        For Each A As POS_CARD_BAL.ENUM_ACTION In [Enum].GetValues(GetType(POS_CARD_BAL.ENUM_ACTION))
+            Screens.DropDownItems.Add("POS_CARD_BAL " & A.ToString, Nothing, Sub(sender, e) OpenCardBal(A))
         Next
         Return F
     End Function
+
+    ''' <summary>Picks a card with the card lookup and opens POS_CARD_BAL on it to refill, refund or transfer its balance.</summary>
+    Sub OpenCardBal(Action As POS_CARD_BAL.ENUM_ACTION)
+        If MyPermission(FrmRep.FormAccess, Permission.ViewPer, "POS_CARD_BAL") Then Exit Sub
+        Using DLG As New DIALOG
+            DLG.Pro_ProcedureName = "POS_PRO_DIALOG_CARD"
+            DLG.Pro_Param.AddRange({"", "FALSE"})
+            If DLG.ShowDialog() <> DialogResult.OK Then Exit Sub
+            Using Frm As New POS_CARD_BAL With {.CardID = DLG.dgv.SelectedRows(0).Cells(0).Value, .ACTION = Action}
+                Frm.ShowDialog()
+            End Using
+        End Using
+    End Sub
 
     ''' <summary>The rule of POS_CHECK_ADMIN: the ame_user row, its password decrypted and the "[USER]" part removed.</summary>
     Function SignIn(User As String, Pwd As String) As Boolean

@@ -1,0 +1,175 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' Membership cards: card types, cards, card transactions and POS_CARD_BAL, driven through their screens.
+<Collection("db")>
+Public Class CardTests
+
+    Private Shared Function Ctl(Frm As Form, Name As String) As Object
+        Return Frm.Controls.Find(Name, True)(0)
+    End Function
+
+    Private Shared Sub Menu(Frm As Form, Name As String)
+        Frm.MainMenuStrip.Items.Find(Name, True)(0).PerformClick()
+    End Sub
+
+    ' Runs Act while a timer answers the newest modal window: a message box with Yes (its text goes to the list
+    ' returned), any other window through OnModal (which must not open a modal window itself: the timer does not
+    ' tick again until OnModal returns).
+    Private Shared Function Answer(Act As Action, Optional OnModal As Action(Of Form) = Nothing) As List(Of String)
+        Dim Said As New List(Of String)
+        Using Tm As New Timer With {.Interval = 50}
+            AddHandler Tm.Tick, Sub()
+                                    Dim Frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.DialogResult = DialogResult.None)
+                                    If Frm Is Nothing Then Exit Sub
+                                    If Frm.GetType.Name = "MessageBoxForm" Then
+                                        Said.Add(Frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm))
+                                        Frm.DialogResult = DialogResult.Yes
+                                    ElseIf OnModal IsNot Nothing Then
+                                        OnModal(Frm)
+                                    End If
+                                End Sub
+            Tm.Start()
+            Act()
+        End Using
+        Return Said
+    End Function
+
+    ' A card transaction saved on POS_CARD_TRAN, its cards picked with Enter in their boxes.
+    Private Shared Function Tran(Type As String, Amount As String, Card1 As String, Optional Card2 As String = "") As List(Of String)
+        Using Frm As New POS.POS_CARD_TRAN
+            Frm.Show()
+            Menu(Frm, "M_NEW")
+            Ctl(Frm, "C_TYPE").SelectedItem = Type
+            Ctl(Frm, "T_LOC").Text = "MAIN"
+            PickCard(Frm, "T_CARD_ID1", Card1)
+            If Card2 <> "" Then PickCard(Frm, "T_CARD_ID2", Card2)
+            Ctl(Frm, "T_AMT").Text = Amount
+            Return Answer(Sub() Menu(Frm, "M_SAVE"))
+        End Using
+    End Function
+
+    Private Shared Sub PickCard(Frm As POS.POS_CARD_TRAN, Box As String, Card As String)
+        Ctl(Frm, Box).Text = Card
+        Frm.TextBox_KeyPress(Ctl(Frm, Box), New KeyPressEventArgs(ChrW(13)))
+    End Sub
+
+    Private Shared Function Balance(Card As String) As Double
+        Return GetTable("pos_card", "dou_amt", , {"var_id", "=", Card}).Rows(0)(0)
+    End Function
+
+    <Fact>
+    Public Sub CardType_SavedWithARowInEachGrid_ReadsBackTheSame_AndItsDeleteRemovesThem()
+        UID = "ADMIN"
+        InsertTable("ame_mt_ite", "var_id", "CTIT", "var_name", "Card Item", "tin_inactive", 0)
+        InsertTable("ame_mt_ite_uom", "var_id", "CTIT", "var_uomid", "PCS")
+        InsertTable("ame_mt_acc", "var_id", "CT2100", "var_name", "Card Payable", "tin_inactive", 0)
+        Dim Lines As New Dictionary(Of String, Object()) From {
+            {"DGV_DIS", {"CTIT", "Card Item", "PCS"}}, {"DGV_PMT", {"CTIT", "Card Item", "PCS"}},
+            {"DGV_PC", {"USD", 10.0, 1.0}}, {"DGV_IPP", {"CTIT", "Card Item", "PCS", 5.0}}}
+        Using Frm As New POS.POS_CARD_TYPE
+            Frm.Show()
+            Menu(Frm, "M_NEW")
+            Ctl(Frm, "T_ID").Text = "CTGOLD"
+            Ctl(Frm, "T_NAME").Text = "Gold"
+            Ctl(Frm, "T_ACC_PAY").Text = "CT2100"
+            Ctl(Frm, "C_DIS_TYPE").SelectedIndex = 1
+            For Each L In Lines
+                CType(Ctl(Frm, L.Key), DataGridView).Rows.Add(L.Value)
+            Next
+            Assert.Equal({"Saved successfully: Membership Card Type CTGOLD"}, Answer(Sub() Menu(Frm, "M_SAVE")))
+        End Using
+        Using Frm As New POS.POS_CARD_TYPE
+            Frm.Show()
+            ARR_INDEX(OFFSET.CARD_TYPE) = INDEX_NUM("pos_card_type", "CTGOLD")
+            Ctl(Frm, "B_N").PerformClick()
+            Assert.Equal("Selected items", Ctl(Frm, "C_DIS_TYPE").Text)
+            Assert.Equal("Card Payable", Ctl(Frm, "T_ACC_PAY_NAME").Text)
+            For Each L In Lines
+                Dim Rows = CType(Ctl(Frm, L.Key), DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow)
+                Assert.Equal(L.Value, Rows.Single.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))
+            Next
+            Answer(Sub() Menu(Frm, "M_DELETE"))
+        End Using
+        For Each T In {"pos_card_type var_id", "ame_mt_acc_set var_groupid", "pos_card_ite_dis var_typeid", "pos_card_ite_pmt var_typeid",
+                       "pos_card_point_conv var_typeid", "pos_card_ite_pri_point var_typeid"}
+            Assert.Equal(0L, GetTable(T.Split(" "c)(0), "COUNT(*)", , {T.Split(" "c)(1), "=", "CTGOLD"}).Rows(0)(0))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Card_SavedWithAPin_ReadsBackThePin()
+        UID = "ADMIN"
+        InsertTable("ame_mt_cus", "var_id", "CPCUS", "var_name", "Pin Customer", "var_cur", "USD", "tin_inactive", 0)
+        InsertTable("pos_card_type", "var_id", "CPTYPE", "var_name", "Pin Type", "tin_inactive", 0)
+        Dim ID As String
+        Using Frm As New POS.POS_CARD
+            Frm.Show()
+            Menu(Frm, "M_NEW")
+            Ctl(Frm, "T_CUS").Text = "CPCUS"
+            Ctl(Frm, "T_LOC").Text = "MAIN"
+            Ctl(Frm, "T_TYPE").Text = "CPTYPE"
+            Ctl(Frm, "C_STATUS").SelectedIndex = 0
+            Ctl(Frm, "T_PIN").Text = "4321"
+            Ctl(Frm, "T_PIN_CONFIRM").Text = "4321"
+            Dim Said = Answer(Sub() Menu(Frm, "M_SAVE"))
+            ID = Ctl(Frm, "T_ID").Text
+            Assert.Equal({"Saved successfully: membership card " & ID}, Said)
+        End Using
+        Assert.NotEqual("4321", GetTable("pos_card", "var_pin", , {"var_id", "=", ID}).Rows(0)(0))
+        Using Frm As New POS.POS_CARD
+            Frm.Show()
+            ARR_INDEX(OFFSET.D010M001) = INDEX_NUM("pos_card", ID)
+            Ctl(Frm, "B_N").PerformClick()
+            Assert.Equal("4321", Ctl(Frm, "T_PIN").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CardTran_RefillRaisesTheBalance_RefundLowersIt()
+        UID = "ADMIN"
+        InsertTable("pos_card", "var_id", "RFLCARD", "dou_amt", 100, "var_cur", "USD")
+        Assert.Empty(Tran("Refill Amount", "20", "RFLCARD").Where(Function(s) Not s.StartsWith("Saved")))
+        Assert.Equal(120.0, Balance("RFLCARD"))
+        Tran("Refund Amount", "5", "RFLCARD")
+        Assert.Equal(115.0, Balance("RFLCARD"))
+    End Sub
+
+    <Fact>
+    Public Sub CardTran_TransferMovesTheAmountToTheOtherCard()
+        UID = "ADMIN"
+        InsertTable("pos_card", "var_id", "TRFFROM", "dou_amt", 100, "var_cur", "USD")
+        InsertTable("pos_card", "var_id", "TRFTO", "dou_amt", 10, "var_cur", "USD")
+        Assert.Empty(Tran("Transfer Amount", "30", "TRFFROM", "TRFTO").Where(Function(s) Not s.StartsWith("Saved")))
+        Assert.Equal(70.0, Balance("TRFFROM"))
+        Assert.Equal(40.0, Balance("TRFTO"))
+    End Sub
+
+    <Fact>
+    Public Sub CardBal_RefusesAWrongPin()
+        UID = "ADMIN"
+        InsertTable("pos_card", "var_id", "BALPIN", "dou_amt", 50, "var_cur", "USD", "var_pin", New AMESecurity().MyEnc("1111"))
+        Dim Tried As Boolean = False
+        Dim Said = Answer(Sub() POS.Startup.OpenCardBal(POS.POS_CARD_BAL.ENUM_ACTION.REFILL),
+                          Sub(Frm)
+                              If TypeOf Frm Is DIALOG Then
+                                  Dim Pick As DIALOG = Frm
+                                  Pick.dgv.ClearSelection()
+                                  Pick.dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "BALPIN").Selected = True
+                                  Pick.DialogResult = DialogResult.OK
+                              ElseIf Tried Then
+                                  Frm.Close()
+                              Else
+                                  Tried = True
+                                  Ctl(Frm, "T_AMT").T_1.Text = "20"
+                                  Ctl(Frm, "T_PIN").Text = "9999"
+                                  Ctl(Frm, "T_PIN_CONFIRM").Text = "9999"
+                                  Ctl(Frm, "T_LOC").Text = "MAIN"
+                                  Frm.BeginInvoke(Sub() Ctl(Frm, "B_OK").PerformClick())
+                              End If
+                          End Sub)
+        Assert.Equal({"Invalid Pin Number!"}, Said)
+        Assert.Equal(50.0, Balance("BALPIN"))
+        Assert.Equal(0L, GetTable("pos_card_tran", "COUNT(*)", , {"var_cardid", "=", "BALPIN"}).Rows(0)(0))
+    End Sub
+End Class
