@@ -46,6 +46,25 @@ Namespace CustomClass
             End Set
         End Property
 
+        ' Mono moves the current cell to the new-row line once it commits a line typed there (at EndEdit and when
+        ' the grid loses focus); .NET keeps it on that line, where the callers' lookups write.
+        Public Shadows Function EndEdit() As Boolean
+            Dim c As DataGridViewCell = CurrentCell
+            EndEdit = MyBase.EndEdit()
+            KeepCell(c)
+        End Function
+
+        Protected Overrides Sub OnLeave(e As EventArgs)
+            Dim c As DataGridViewCell = CurrentCell
+            MyBase.OnLeave(e)
+            KeepCell(c)
+        End Sub
+
+        Private Sub KeepCell(c As DataGridViewCell)
+            If c Is Nothing OrElse CurrentCell Is Nothing OrElse c.RowIndex < 0 OrElse c.RowIndex >= Rows.Count Then Exit Sub
+            If CurrentCell.RowIndex <> c.RowIndex Then CurrentCell = Rows(c.RowIndex).Cells(c.ColumnIndex)
+        End Sub
+
         ''' <summary>Makes the current cell sit on a real row, adding one when it is on the new-row line.</summary>
         Public Sub Auto_NewRow()
             Dim col As Integer = If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex)
