@@ -38,7 +38,6 @@ Partial Public Class POS_CARD_TYPE
     ''' <summary>Puts the picked lookup row into the current line: the id into column Key, and an item's name.</summary>
     Sub Grid_Pick(ByVal Key As String, ByVal Row As DataGridViewRow)
         Dim Dgv As CustomClass.CustomDataGridView = CurrentGrid()
-        Dgv.EndEdit()
         Dgv.Auto_NewRow()
         Dgv.CurrentRow.Cells(Key).Value = Row.Cells(0).Value
         If Key = "Item ID" Then Dgv.CurrentRow.Cells("Item Name").Value = Row.Cells(1).Value
@@ -174,7 +173,6 @@ Partial Public Class POS_CARD_TYPE
     Sub ButtonInGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_GRID.Click
         Try
             Dim Dgv As CustomClass.CustomDataGridView = CurrentGrid()
-            Dgv.EndEdit()
             Dim Dr As DataGridViewRow = Dgv.CurrentRow
             Dim DLG As New CustomClass.DIALOG
             Select Case BTN_GRID.Tag
