@@ -169,7 +169,7 @@ Partial Public Class POS_CARD_TYPE
         BTN_GRID = DGV_DIS.att_Button
     End Sub
 
-    ''' <summary>The lookup of the grid button's column (its Tag): items, an item's units, currencies.</summary>
+    ''' <summary>The lookup of the grid button's column (its Tag): items, an item's units, currencies, searched by the text in the line.</summary>
     Sub ButtonInGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_GRID.Click
         Try
             Dim Dgv As CustomClass.CustomDataGridView = CurrentGrid()
@@ -178,13 +178,13 @@ Partial Public Class POS_CARD_TYPE
             Select Case BTN_GRID.Tag
                 Case "Item ID"
                     DLG.Pro_ProcedureName = "AME_PRO_DIALOG_MT_ITE"
-                    DLG.Pro_Param.AddRange({NullOK(Dr.Cells("Item ID").Value), "TRUE"})
+                    DLG.Pro_Param.AddRange({NullOK(Dr.Cells("Item ID").EditedFormattedValue), "TRUE"})
                 Case "UOM Code"
                     DLG.Pro_ProcedureName = "AME_PRO_DIALOG_MT_ITE_UOM"
-                    DLG.Pro_Param.AddRange({NullOK(Dr.Cells("UOM Code").Value), NullOK(Dr.Cells("Item ID").Value)})
+                    DLG.Pro_Param.AddRange({NullOK(Dr.Cells("UOM Code").EditedFormattedValue), NullOK(Dr.Cells("Item ID").EditedFormattedValue)})
                 Case "Currency Code"
                     DLG.Pro_ProcedureName = "AME_PRO_DIALOG_MT_CUR"
-                    DLG.Pro_Param.AddRange({NullOK(Dr.Cells("Currency Code").Value), "TRUE"})
+                    DLG.Pro_Param.AddRange({NullOK(Dr.Cells("Currency Code").EditedFormattedValue), "TRUE"})
             End Select
             If DLG.ShowDialog() = Windows.Forms.DialogResult.OK Then Grid_Pick(BTN_GRID.Tag, DLG.dgv.SelectedRows(0))
             Dgv.Focus()
