@@ -13,7 +13,7 @@ Namespace SYSMAIN
         Sub New()
             Text = CustomClass.AppMsg
             IsMdiContainer = True
-            Size = New Size(1024, 700)
+            Bounds = Screen.PrimaryScreen.WorkingArea
             WindowState = FormWindowState.Maximized
             MAIN.Dock = DockStyle.Fill
             plMenu.Controls.Add(MAIN)
