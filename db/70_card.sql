@@ -4,10 +4,10 @@
 -- discount, plus the service charge (stored negated) unless it is a refill, where the service is paid in cash;
 -- and dou_point. A transfer gives the other card (var_cardid_to) -dou_amt and -dou_point.
 
--- POS currencies with rates (MT_EXC_RAT's caller checks item 4 of the currency list), their decimals.
+-- Currencies with rates (MT_EXC_RAT's caller checks item 4 of the currency list), their decimals; KHR is a POS currency.
 INSERT IGNORE INTO ame_mt_cur (var_id, var_name, var_symbol, tin_pos, tin_inactive) VALUES
-  ('CNY', 'Yuan Renminbi', 'CNY', 1, 0), ('EUR', 'Euro', 'EUR', 1, 0), ('GBP', 'Pound Sterling', 'GBP', 1, 0),
-  ('JPY', 'Yen', 'JPY', 1, 0), ('KHR', 'Riel', 'KHR', 1, 0);
+  ('CNY', 'Yuan Renminbi', 'CNY', 0, 0), ('EUR', 'Euro', 'EUR', 0, 0), ('GBP', 'Pound Sterling', 'GBP', 0, 0),
+  ('JPY', 'Yen', 'JPY', 0, 0), ('KHR', 'Riel', 'KHR', 1, 0);
 INSERT IGNORE INTO ame_sys_decimal (var_id, int_qty, int_price, int_amt, int_per, int_rate) VALUES
   ('CNY', 2, 2, 2, 2, 6), ('EUR', 2, 2, 2, 2, 6), ('GBP', 2, 2, 2, 2, 6), ('JPY', 2, 0, 0, 2, 6), ('KHR', 2, 0, 0, 2, 8);
 INSERT IGNORE INTO ame_mt_cur_rate (var_cur, dat_date, dou_rate) VALUES
