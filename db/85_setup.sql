@@ -1,15 +1,6 @@
 -- Setup screens: POS location (POS_LOC), table groups (POS_OTL_GRO), payment methods (POS_PMT_MET),
--- approvals (POS_AUTH). Paged procedures: P1..Pn as the screen's Param, the page last; T0 the page's rows, T1 the page count.
-
--- The actions that may need a supervisor's approval; the sale dialogs read each code (DT_AUTH).
-INSERT INTO pos_sys_auth (int_id, var_name, tin_req) VALUES
-  (10, 'Remove an unsent item', 0), (20, 'Remove a sent item', 1), (30, 'Remove an item of a BOM bill', 1),
-  (40, 'Change an unsent item', 0), (50, 'Change a printed item', 1), (60, 'Change an item of a printed bill or FOC', 1),
-  (70, 'Bill discount (bill not printed)', 0), (80, 'Bill discount (bill printed)', 1),
-  (110, 'Service charge (bill not printed)', 0), (120, 'Service charge (bill printed)', 1),
-  (130, 'VAT (bill not printed)', 0), (140, 'VAT (bill printed)', 1),
-  (141, 'Specific tax (bill not printed)', 0), (142, 'Specific tax (bill printed)', 1),
-  (170, 'Open the cash drawer', 1), (180, 'Void an invoice', 1), (190, 'Reprint an invoice', 1);
+-- approvals (POS_AUTH; the approval codes are seeded in 50_sale.sql).
+-- Paged procedures: P1..Pn as the screen's Param, the page last; T0 the page's rows, T1 the page count.
 
 -- A table group may not be deleted while a table (pos_otl) is in it.
 INSERT INTO ame_sys_in_used (var_formkey, var_table, var_field) VALUES ('POS_OTL_GRO', 'pos_otl', 'var_groupid');

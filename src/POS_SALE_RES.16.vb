@@ -7,7 +7,7 @@ Partial Public Class POS_SALE_RES
     Private Sub B_SEARCH_Click(sender As Object, e As EventArgs) Handles B_SEARCH.Click
         ' This check runs before the blur form is created, so an invalid state leaves nothing
         ' open.
-        If IsValid_OTL_or_TAKE_AWAY() = False Then
+        If IsValid_OTL_or_TAKE_AWAY() Then
             Exit Sub
         End If
         Dim F As New POS_BLUR
@@ -79,12 +79,12 @@ Partial Public Class POS_SALE_RES
                         DR_NEW_DET("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value
                         ' Add-on rows (tin_addon = 1) belonging to the replaced line are removed
                         ' with it. Deleted rows are skipped because reading their fields throws.
-                        ' ToList takes a snapshot first, since deleting an added row takes it out
-                        ' of Rows while it is being walked.
+                        ' ToList takes a snapshot first, since removing a row takes it out of
+                        ' Rows while it is being walked.
                         OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x)
                                                                                       Return x.RowState <> DataRowState.Deleted AndAlso x.Item("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value And x.Item("tin_addon") = 1
                                                                                   End Function).ToList.ForEach(Sub(x)
-                                                                                                                   x.Delete()
+                                                                                                                   x.Table.Rows.Remove(x)
                                                                                                                End Sub)
                     Else
                         DR_NEW_DET("int_line") = OTL.OTL_SELECTED.NEW_LINE
@@ -106,7 +106,7 @@ Partial Public Class POS_SALE_RES
                         TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(x)
                                                                                             Return x.RowState <> DataRowState.Deleted AndAlso x.Item("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value And x.Item("tin_addon") = 1
                                                                                         End Function).ToList.ForEach(Sub(x)
-                                                                                                                         x.Delete()
+                                                                                                                         x.Table.Rows.Remove(x)
                                                                                                                      End Sub)
                     Else
                         DR_NEW_DET("int_line") = TAKE_AWAY.OTL_SELECTED.NEW_LINE
@@ -286,7 +286,7 @@ Partial Public Class POS_SALE_RES
         LOAD_DATA_TO_DGV()
         SetTotalToTextbox()
         ' Cast throws InvalidCastException if any control in ITE_GRO.TBL is not a MyGroup.
-        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.ID = "01").FirstOrDefault
+        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.Name = "01").FirstOrDefault
         If IsNothing(GRO) = False Then
             GRO = ITE_GRO.TBL.Controls(0)
             GRO.Performclick()
@@ -316,7 +316,7 @@ Partial Public Class POS_SALE_RES
         TBL_TYPE.Visible = False
         LOAD_DATA_TO_DGV()
         SetTotalToTextbox()
-        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.ID = "01").FirstOrDefault
+        Dim GRO As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup).Where(Function(x) x.Name = "01").FirstOrDefault
         If IsNothing(GRO) = False Then
             GRO = ITE_GRO.TBL.Controls(0)
             GRO.Performclick()
@@ -334,8 +334,8 @@ Partial Public Class POS_SALE_RES
             ' The count is saved for the selected bill of the selected outlet, whatever the
             ' current sale type is.
             UpdateTable("pos_bill", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED}, New Object() {"int_cus_count", ToDouble(T_COUNT.Text.Trim, 0)})
-            ' Cast throws if TBL_OTL holds any control that is not a MyOtl.
-            Dim OTL_UI As MyOtl = TBL_OTL.Controls.Cast(Of MyOtl).Where(Function(x) x.ID = OTL.OTL_SELECTED.Name).FirstOrDefault
+            ' Cast throws if OTL.TBL holds any control that is not a MyOtl.
+            Dim OTL_UI As MyOtl = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(x) x.Name = OTL.OTL_SELECTED.Name).FirstOrDefault
             If IsNothing(OTL_UI) = False Then
                 Dim COUNT As Integer = 0
                 ' The outlet tile shows the guest total over all header rows of that outlet. For

@@ -86,34 +86,34 @@ Public Class SetupTests
         UID = "ADMIN"
         Using Frm As New POS.POS_OTL_GRO
             Frm.Show()
-            M(Frm, "T_ID").Text = "TG1" : M(Frm, "T_NAME").Text = "Hall" : M(Frm, "T_SORT").Text = "3" : M(Frm, "T_REMARK").Text = "Inside"
+            M(Frm, "T_ID").Text = "TGN" : M(Frm, "T_NAME").Text = "Patio" : M(Frm, "T_SORT").Text = "3" : M(Frm, "T_REMARK").Text = "Inside"
             Boxes(Sub() M(Frm, "M_SAVE").PerformClick())
             Dim DGV As DataGridView = M(Frm, "DGV")
-            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TG1").Cells(1).Value = "Main Hall"
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TGN").Cells(1).Value = "Garden Patio"
             Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
         End Using
         Using Frm As New POS.POS_OTL_GRO
             Dim DGV As DataGridView = M(Frm, "DGV")
-            Assert.Equal({"TG1", "Main Hall", 3, "Inside", False}, Cells(DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TG1")))
+            Assert.Equal({"TGN", "Garden Patio", 3, "Inside", False}, Cells(DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TGN")))
         End Using
-        DeleteTable("pos_otl_gro", "var_id", "=", "TG1")
+        DeleteTable("pos_otl_gro", "var_id", "=", "TGN")
     End Sub
 
     <Fact>
     Public Sub PosOtlGro_DeleteOfAGroupInUseByATable_IsRefused()
         UID = "ADMIN"
-        InsertTable("pos_otl_gro", "var_id", "TG2", "var_name", "Terrace", "int_sort", 1, "tin_inactive", 0)
-        InsertTable("pos_otl", "var_id", "T01", "var_name", "Table 1", "var_groupid", "TG2")
+        InsertTable("pos_otl_gro", "var_id", "TGU", "var_name", "Terrace", "int_sort", 1, "tin_inactive", 0)
+        InsertTable("pos_otl", "var_id", "TU1", "var_name", "Table 1", "var_groupid", "TGU")
         Using Frm As New POS.POS_OTL_GRO
             Frm.Show()
             Dim DGV As DataGridView = M(Frm, "DGV")
-            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TG2").Selected = True
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "TGU").Selected = True
             ' Only the warning: no confirmation is asked.
             Assert.Equal(1, Boxes(Sub() M(Frm, "M_DELETE").PerformClick()))
         End Using
-        Assert.Equal(1, GetTable("pos_otl_gro", "var_id", , {"var_id", "=", "TG2"}).Rows.Count)
-        DeleteTable("pos_otl", "var_id", "=", "T01")
-        DeleteTable("pos_otl_gro", "var_id", "=", "TG2")
+        Assert.Equal(1, GetTable("pos_otl_gro", "var_id", , {"var_id", "=", "TGU"}).Rows.Count)
+        DeleteTable("pos_otl", "var_id", "=", "TU1")
+        DeleteTable("pos_otl_gro", "var_id", "=", "TGU")
     End Sub
 
     <Fact>
@@ -143,13 +143,13 @@ Public Class SetupTests
         Using Frm As New POS.POS_AUTH
             Frm.Show()
             Dim DGV As DataGridView = M(Frm, "DGV")
-            Dim Row = DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 10)
-            Assert.False(Row.Cells(2).Value)
-            Row.Cells(2).Value = True : Row.Cells(2).Value = False : Row.Cells(2).Value = True
+            Dim Row = DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 170)
+            Assert.True(Row.Cells(2).Value)
+            Row.Cells(2).Value = False : Row.Cells(2).Value = True : Row.Cells(2).Value = False
             Assert.Equal(1, Boxes(Sub() M(Frm, "M_SAVE").PerformClick()))
         End Using
-        Assert.True(GetTable("pos_sys_auth", "tin_req", , {"int_id", "=", 10})(0)(0))
-        UpdateTable("pos_sys_auth", {"int_id", "=", 10}, "tin_req", 0)
+        Assert.False(GetTable("pos_sys_auth", "tin_req", , {"int_id", "=", 170})(0)(0))
+        UpdateTable("pos_sys_auth", {"int_id", "=", 170}, "tin_req", 1)
     End Sub
 
     <Fact>
@@ -172,14 +172,14 @@ Public Class SetupTests
     <Fact>
     Public Sub PosCurSet_SavesUseInPosOnly()
         UID = "ADMIN"
-        InsertTable("ame_mt_cur", "var_id", "KHR", "var_name", "Riel", "var_symbol", "R", "tin_pos", 0, "tin_inactive", 0)
+        InsertTable("ame_mt_cur", "var_id", "THB", "var_name", "Baht", "var_symbol", "B", "tin_pos", 0, "tin_inactive", 0)
         Using Frm As New POS.POS_CUR_SET
             Frm.Show()
             Dim DGV As DataGridView = M(Frm, "DGV")
-            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "KHR").Cells("tin_pos").Value = True
+            DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "THB").Cells("tin_pos").Value = True
             Assert.Equal(1, Boxes(Sub() M(Frm, "B_OK").PerformClick()))
         End Using
-        Assert.Equal({"KHR", "Riel", "R", True, "USD", "US Dollar", "$", True}, GetTable("ame_mt_cur", "var_id,var_name,var_symbol,tin_pos", "var_id").AsEnumerable.SelectMany(Function(r) r.ItemArray))
-        DeleteTable("ame_mt_cur", "var_id", "=", "KHR")
+        Assert.Equal({"THB", "Baht", "B", True, "USD", "US Dollar", "$", True}, GetTable("ame_mt_cur", "var_id,var_name,var_symbol,tin_pos", "var_id", {"var_id", "IN", New Object() {"THB", "USD"}}).AsEnumerable.SelectMany(Function(r) r.ItemArray))
+        DeleteTable("ame_mt_cur", "var_id", "=", "THB")
     End Sub
 End Class
