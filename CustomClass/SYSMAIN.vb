@@ -30,10 +30,13 @@ Namespace SYSMAIN
             AddHandler LST_WINDOWS.DoubleClick, AddressOf LST_WINDOWS_DoubleClick
         End Sub
 
-        ''' <summary>Lists a window opened as a child of F; a double-click on it brings it back to the front.</summary>
+        ''' <summary>Lists a window opened as a child of F until it closes; a double-click on it brings it back to the front.</summary>
         Public Sub AddToOpenWindows(Name As String, Tag As Object, Text As String)
-            LST_WINDOWS.Items.Add(New KeyValuePair(Of String, String)(Name, Text))
+            Dim Item As New KeyValuePair(Of String, String)(Name, Text)
+            LST_WINDOWS.Items.Add(Item)
             LST_WINDOWS.DisplayMember = "Value"
+            Dim Child As Form = MdiChildren.LastOrDefault(Function(x) x.Name = Name)
+            If Child IsNot Nothing Then AddHandler Child.FormClosed, Sub() LST_WINDOWS.Items.Remove(Item)
         End Sub
 
         Private Sub LST_WINDOWS_DoubleClick(sender As Object, e As EventArgs)
