@@ -1,3 +1,4 @@
+Imports CTRL_KEYPRESS = POS.POS_SHIFT.CTRL_KEYPRESS
 Imports CustomClass.CustomModule
 
 Partial Public Class POS_CARD_TYPE

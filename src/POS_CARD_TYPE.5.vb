@@ -1,19 +1,8 @@
 Imports CustomClass.CustomModule
+Imports CTRL_KEYPRESS = POS.POS_SHIFT.CTRL_KEYPRESS
 
 Partial Public Class POS_CARD_TYPE
     Inherits System.Windows.Forms.Form
-
-    Enum CTRL_KEYPRESS
-        T_ACC_PAY
-        T_ACC_POINT
-        T_ACC_DIS
-        T_PRI_COD
-        T_CUR
-        T_ID
-        T_ITE
-        T_UOM_DET
-        T_ACC_SVC
-    End Enum
 
     ' Grid column keys of Permission_Save (GhC). The item keys of each unit check name the Item ID column.
     Const Ds_POS_CARD_TYPE_DIS As String = "Item ID", Ds_POS_CARD_TYPE_DIS_Item_Name As String = "Item ID", Ds_POS_CARD_TYPE_DIS_Item_UOM As String = "UOM Code"

@@ -1,3 +1,4 @@
+Imports CTRL_KEYPRESS = POS.POS_SHIFT.CTRL_KEYPRESS
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class POS_CARD_TYPE
     Inherits System.Windows.Forms.Form
