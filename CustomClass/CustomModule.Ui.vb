@@ -132,10 +132,12 @@ Namespace CustomClass
             Next
         End Sub
 
-        ' The columns stored for KeyWord in ame_sys_grid.
+        ' The columns stored for KeyWord in ame_sys_grid; tin_button columns get the grid's lookup button.
         Public Sub GridProperty(KeyWord As String, FormName As String, Dgv As DataGridView)
             Dgv.Columns.Clear()
-            For Each R As DataRow In GetTable("ame_sys_grid", "var_name,var_header,int_width,tin_check,tin_readonly", "int_line", {"var_keyword", "=", KeyWord}).Rows
+            Dim Buttons As New List(Of Integer)
+            For Each R As DataRow In GetTable("ame_sys_grid", "var_name,var_header,int_width,tin_check,tin_readonly,tin_button", "int_line", {"var_keyword", "=", KeyWord}).Rows
+                If ToBoolean(R("tin_button")) Then Buttons.Add(Dgv.Columns.Count)
                 Dim Col As DataGridViewColumn
                 If ToBoolean(R("tin_check")) Then Col = New DataGridViewCheckBoxColumn Else Col = New DataGridViewTextBoxColumn
                 Col.Name = R("var_name")
@@ -144,6 +146,7 @@ Namespace CustomClass
                 Col.ReadOnly = ToBoolean(R("tin_readonly"))
                 Dgv.Columns.Add(Col)
             Next
+            If TypeOf Dgv Is CustomDataGridView Then CType(Dgv, CustomDataGridView).ShowButtonIndex = Buttons.ToArray
         End Sub
 
         ' Paged procedures take Param as P1..Pn and the 1-based page as P(n+1), and return T0 the page's rows, T1(0)(0) the page count.
@@ -157,10 +160,13 @@ Namespace CustomClass
             End If
             Dgv.Rows.Clear()
             For Each R As DataRow In Ds.Tables(0).Rows
-                Dim Row As DataGridViewRow = Dgv.Rows(Dgv.Rows.Add())
+                ' Filled before it joins the grid, so loading raises no CellValueChanged (the screens count those as edits).
+                Dim Row As New DataGridViewRow
+                Row.CreateCells(Dgv)
                 For c As Integer = 0 To Math.Min(R.ItemArray.Length, Dgv.ColumnCount) - 1
                     If TypeOf Dgv.Columns(c) Is DataGridViewCheckBoxColumn Then Row.Cells(c).Value = ToBoolean(R(c)) Else Row.Cells(c).Value = R(c)
                 Next
+                Dgv.Rows.Add(Row)
             Next
             T_Page.Text = Page
             L_Page.Text = If(Ds.Tables(0).Rows.Count = 0, "No", CStr(Ds.Tables(0).Rows.Count)) & " record in page " & Page & " of " & Count
