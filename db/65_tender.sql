@@ -19,9 +19,6 @@ BEGIN
 END //
 DELIMITER ;
 
--- A second POS currency (1 USD = 4000 KHR) and a cash payment method in each.
-INSERT INTO ame_mt_cur (var_id, var_name, var_symbol, tin_pos, tin_inactive) VALUES ('KHR', 'Riel', 'R', 1, 0);
-INSERT INTO ame_sys_decimal (var_id, int_qty, int_price, int_amt, int_per, int_rate) VALUES ('KHR', 0, 0, 0, 2, 8);
-INSERT INTO ame_mt_cur_rate (var_cur, dat_date, dou_rate) VALUES ('KHR', '2020-01-01', 0.00025);
+-- A cash payment method in each POS currency (KHR comes with db/70_card.sql).
 INSERT INTO pos_pay_met (var_id, var_name, var_cur, int_sort, tin_inactive) VALUES
   ('CASH-USD', 'Cash USD', 'USD', 1, 0), ('CASH-KHR', 'Cash Riel', 'KHR', 2, 0);

@@ -60,7 +60,7 @@ Public Class TenderTests
         Assert.Equal({"I001 1.000000 4 4 0", "I002 1.000000 5 5 1"}, GetTable("pos_ar_in_det", "var_item,num_qty,dou_cosfor,dou_net,dou_tax", "int_row", {"var_id", "=", ID}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
         Assert.Equal({"CASH-KHR 20000 5 5 True", "CASH-USD 5 5 5 True"}, GetTable("pos_ar_in_pay_met", "var_setid,dou_amt,dou_total,dou_funpaid,bol_rec", "var_setid", {"var_salid", "=", ID}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
         Assert.Equal({"KHR 0.00025", "USD 1"}, GetTable("pos_ar_in_cur_rate", "var_cur,dou_rate", "var_cur", {"var_salid", "=", ID}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
-        Assert.Equal({"Change (KHR) R 1,000", "Change (USD) $ 0.25"}, Change.OrderBy(Function(x) x))
+        Assert.Equal({"Change (KHR) KHR 1,000", "Change (USD) $ 0.25"}, Change.OrderBy(Function(x) x))
         Assert.Equal(ID, Previews().Single.Value.Single)
         Assert.Empty(GetTable("pos_bill", "var_otlid", Nothing, {"var_otlid", "=", "T01"}).Rows)
     End Sub
