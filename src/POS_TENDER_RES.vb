@@ -53,10 +53,6 @@ Public Class POS_TENDER_RES
         Dim NET As Double = Fun(DT_BILL(0)("dou_net"))
         Dim REC As Double = 0
         DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) REC += ToDouble(r.Cells("Total").Value, POS_DEC_AMT))
-        If REC < NET Then
-            MsgBox("Not enough payment!", MsgBoxStyle.Exclamation, "WARNING")
-            Exit Sub
-        End If
         If Not Print_Setting() Then Exit Sub
         Save_Invoice(REC, ToDouble(REC - NET, POS_DEC_AMT))
         OK_Click(sender, e)
