@@ -86,7 +86,7 @@ CREATE PROCEDURE POS_PRO_LOAD_MENU_OTL_DET_NEW(IN P1 VARCHAR(50))
 BEGIN
   SELECT int_billid, CONCAT('Bill ', int_billid) AS var_billname, var_otlid, var_type, var_cusid, var_cusname, var_pricecode, var_cur,
     var_cardid, var_tel, var_addr, dou_sub, dou_disper, dou_disdol, dou_afterdis, dou_taxper, dou_taxdol, dou_taxper1, dou_taxdol1,
-    dou_svcper, dou_svcdol, dou_net, dou_tip, var_uid, int_cus_count, tin_print, var_appid, dat_date, var_uname, var_load, var_person,
+    dou_svcper, dou_svcdol, dou_net, dou_tip, var_uid, int_cus_count, COALESCE(tin_print, 0) AS tin_print, var_appid, dat_date, var_uname, var_load, var_person,
     0 AS bol_bom
   FROM pos_bill WHERE var_otlid = P1 ORDER BY int_billid;
   SELECT *, 0 AS bol_set_edit, 0 AS int_id FROM pos_bill_det WHERE var_otlid = P1 ORDER BY int_billid, int_line_main, tin_addon, int_line;

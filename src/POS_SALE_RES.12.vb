@@ -33,11 +33,11 @@ Partial Public Class POS_SALE_RES
         If sender Is B_DIS Then
             ACTION = "Discount"
             If Me.SALE_STATUS = "Dine In" Then
-                ' Only lines of this bill that carry a percent and no fixed amount are passed to
-                ' the total. Lines with a fixed amount, or with nothing, are left out.
-                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_disper")) <> 0 AndAlso ToDouble(r2("dou_disdol")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_DISPER)
+                ' Every line of this bill is passed to the total, the base the amount is spread
+                ' over.
+                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_DISPER)
             ElseIf Me.SALE_STATUS = "Take Away" Then
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_disper")) <> 0 AndAlso ToDouble(r2("dou_disdol")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_DISPER)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_DISPER)
             End If
             ' The current bill values prefill the dialog, rounded to POS_DEC_PER and POS_DEC_AMT
             ' places.
@@ -47,9 +47,9 @@ Partial Public Class POS_SALE_RES
         ElseIf sender Is B_ST Then
             ACTION = "Specific Tax"
             If Me.SALE_STATUS = "Dine In" Then
-                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_taxper1")) <> 0 AndAlso ToDouble(r2("dou_taxdol1")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER1)
+                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER1)
             ElseIf Me.SALE_STATUS = "Take Away" Then
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_taxper1")) <> 0 AndAlso ToDouble(r2("dou_taxdol1")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER1)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER1)
             End If
             DIS_PER = ToDouble(ROWBILL("dou_taxper1"), POS_DEC_PER)
             DIS_DOL = ToDouble(ROWBILL("dou_taxdol1"), POS_DEC_AMT)
@@ -57,9 +57,9 @@ Partial Public Class POS_SALE_RES
         ElseIf sender Is B_VAT Then
             ACTION = "VAT"
             If Me.SALE_STATUS = "Dine In" Then
-                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_taxper")) <> 0 AndAlso ToDouble(r2("dou_taxdol")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER)
+                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER)
             ElseIf Me.SALE_STATUS = "Take Away" Then
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_taxper")) <> 0 AndAlso ToDouble(r2("dou_taxdol")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_TAXPER)
             End If
             DIS_PER = ToDouble(ROWBILL("dou_taxper"), POS_DEC_PER)
             DIS_DOL = ToDouble(ROWBILL("dou_taxdol"), POS_DEC_AMT)
@@ -67,9 +67,9 @@ Partial Public Class POS_SALE_RES
         ElseIf sender Is B_SVC Then
             ACTION = "Service Charge"
             If Me.SALE_STATUS = "Dine In" Then
-                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_svcper")) <> 0 AndAlso ToDouble(r2("dou_svcdol")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_SVCPER)
+                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_SVCPER)
             ElseIf Me.SALE_STATUS = "Take Away" Then
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso ToDouble(r2("dou_svcper")) <> 0 AndAlso ToDouble(r2("dou_svcdol")) = 0).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_SVCPER)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(AddressOf TOTAL.GET_TOTAL_SVCPER)
             End If
             DIS_PER = ToDouble(ROWBILL("dou_svcper"), POS_DEC_PER)
             DIS_DOL = ToDouble(ROWBILL("dou_svcdol"), POS_DEC_AMT)

@@ -111,9 +111,10 @@ Partial Public Class POS_SALE_RES
                 DeleteTable("pos_bill_det", "var_otlid", "=", TRF_ITE.OTL.Name, "AND", "int_billid", "=", TRF_ITE.OTL.BILL_SELECTED)
 
                 DS_BILL.Tables(0).Rows.Clear()
-                ' Only header rows whose int_status is "2" and detail rows whose int_status is "1"
-                ' are written back, for both the source and the target table.
-                TRF_ITE.OTL.DS.Tables(0).Rows.Cast(Of DataRow)().Where(Function(n) n("int_status") = "2").ToList.ForEach(Sub(n)
+                ' Only the header and lines of the source bill, and then of the target bill, are
+                ' written back.
+                Dim TRF As New TransferScope With {.ann = TRF_ITE}
+                TRF_ITE.OTL.DS.Tables(0).Rows.Cast(Of DataRow)().Where(AddressOf TRF.IsOtlBill).ToList.ForEach(Sub(n)
                                                                                                                              DS_BILL.Tables(0).ImportRow(n)
                                                                                                                          End Sub)
 
@@ -126,7 +127,7 @@ Partial Public Class POS_SALE_RES
                 DA_BILL(0).Update(DS_BILL.Tables(0))
 
                 DS_BILL.Tables(1).Rows.Clear()
-                TRF_ITE.OTL.DS.Tables(1).Rows.Cast(Of DataRow)().Where(Function(n) n("int_status") = "1").ToList.ForEach(Sub(n)
+                TRF_ITE.OTL.DS.Tables(1).Rows.Cast(Of DataRow)().Where(AddressOf TRF.IsOtlBill2).ToList.ForEach(Sub(n)
                                                                                                                               DS_BILL.Tables(1).ImportRow(n)
                                                                                                                           End Sub)
 
@@ -144,7 +145,7 @@ Partial Public Class POS_SALE_RES
                 DeleteTable("pos_bill_det", "var_otlid", "=", TRF_ITE.CTR_OTL1.OTL_SELECTED.Name, "AND", "int_billid", "=", TRF_ITE.CTR_OTL1.OTL_SELECTED.BILL_SELECTED)
 
                 DS_BILL.Tables(0).Rows.Clear()
-                TRF_ITE.CTR_OTL1.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow)().Where(Function(n) n("int_status") = "2").ToList.ForEach(Sub(n)
+                TRF_ITE.CTR_OTL1.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow)().Where(AddressOf TRF.IsSelectedBill).ToList.ForEach(Sub(n)
                                                                                                                                              DS_BILL.Tables(0).ImportRow(n)
                                                                                                                                          End Sub)
 
@@ -157,7 +158,7 @@ Partial Public Class POS_SALE_RES
                 DA_BILL(0).Update(DS_BILL.Tables(0))
 
                 DS_BILL.Tables(1).Rows.Clear()
-                TRF_ITE.CTR_OTL1.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow)().Where(Function(n) n("int_status") = "1").ToList.ForEach(Sub(n)
+                TRF_ITE.CTR_OTL1.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow)().Where(AddressOf TRF.IsSelectedBill2).ToList.ForEach(Sub(n)
                                                                                                                                               DS_BILL.Tables(1).ImportRow(n)
                                                                                                                                           End Sub)
 
@@ -184,7 +185,7 @@ Partial Public Class POS_SALE_RES
                 GenerateBill()
 
                 If OTL.OTL_SELECTED.DS.Tables(1).Rows.Count <= 0 Then
-                    Dim MYOTL2 = OTL.TBL.Controls.Cast(Of MyOtl)().Where(Function(n) n.Name = TRF_ITE.CTR_OTL1.OTL_SELECTED.Name).FirstOrDefault
+                    Dim MYOTL2 = OTL.TBL.Controls.Cast(Of MyOtl)().Where(AddressOf TRF.IsSelectedOtl).FirstOrDefault
                     If Not IsNothing(MYOTL2) Then MYOTL2.DAT_START = Nothing
                 End If
             End If
@@ -307,28 +308,29 @@ Partial Public Class POS_SALE_RES
             Dim DOU_SVCAMT = 0.0
 
             Dim ARR_CHILD As List(Of DataRow) = Nothing
+            Dim SPL As New SplitLineScope With {.dgvrow = ROW1}
             If SALE_STATUS = "Dine In" Then
-                ARR_CHILD = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) n("int_status") = "1" AndAlso ToInteger(n("int_child")) = ToInteger(NEW_ITEM("int_line"))).ToList
+                ARR_CHILD = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) FILTER_DINE_IN_ROW(n) AndAlso SPL.IsAddonLine(n)).ToList
             ElseIf SALE_STATUS = "Take Away" Then
-                ARR_CHILD = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) n("int_status") = "1" AndAlso ToInteger(n("int_child")) = ToInteger(NEW_ITEM("int_line"))).ToList
+                ARR_CHILD = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) FILTER_TAKE_AWAY_ROW(n) AndAlso SPL.IsAddonLine(n)).ToList
             End If
-            ' Detail rows with int_status "1" whose int_child matches NEW_ITEM's int_line are
-            ' re-pointed to LINE1(0), the first line created in the loop.
+            ' The add-ons of the broken line in this bill are re-pointed to LINE1(0), the first
+            ' line created in the loop.
             ARR_CHILD.ForEach(Sub(n)
-                                  n("int_child") = LINE1(0)
+                                  n("int_line_main") = LINE1(0)
                               End Sub)
 
             DS_BILL.Tables(1).Rows.Clear()
             If SALE_STATUS = "Dine In" Then
-                ' The bill's detail rows are deleted in the database before the matching rows are
+                ' The bill's detail rows are deleted in the database before all its rows are
                 ' inserted again as Added rows.
                 DeleteTable("pos_bill_det", "var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED)
-                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) ToInteger(n("int_line")) = ToInteger(NEW_ITEM("int_line")) OrElse ToInteger(n("int_child")) = ToInteger(NEW_ITEM("int_line"))).ToList.ForEach(Sub(n)
+                OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(AddressOf FILTER_DINE_IN_ROW).ToList.ForEach(Sub(n)
                                                                                                                                                                                                                                                            DS_BILL.Tables(1).ImportRow(n)
                                                                                                                                                                                                                                                        End Sub)
             ElseIf SALE_STATUS = "Take Away" Then
                 DeleteTable("pos_bill_det", "var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED)
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) ToInteger(n("int_line")) = ToInteger(NEW_ITEM("int_line")) OrElse ToInteger(n("int_child")) = ToInteger(NEW_ITEM("int_line"))).ToList.ForEach(Sub(n)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(AddressOf FILTER_TAKE_AWAY_ROW).ToList.ForEach(Sub(n)
                                                                                                                                                                                                                                                                 DS_BILL.Tables(1).ImportRow(n)
                                                                                                                                                                                                                                                             End Sub)
             End If

@@ -44,6 +44,9 @@ Partial Public Class POS_SALE_RES
         DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(x)
                                                               x("dou_qty") = x("dou_qty") - x("dou_print")
                                                           End Sub)
+        ' The tickets of each printer group of Tables(1), from the unsent lines in Tables(0).
+        Dim KITCHEN As New KitchenPrintScope With {.SaleDS = DS, .SaleNo = OTL_ID, .BillId = BILL_ID}
+        DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf KITCHEN.otlitem)
 
         ' Runs after the load, so the load still sees the old sent quantities.
         CustomClass.CustomModule.ExecuteProcedue("POS_PRO_UPDATE_SEND_QTY", "P1", OTL_ID, "P2", BILL_ID)

@@ -63,7 +63,7 @@ Partial Public Class POS_SALE_RES
                     T.TAXPER = ToDouble(r("dou_taxper"), POS_DEC_PER)
                     T.SVCPER = ToDouble(r("dou_svcper"), POS_DEC_PER)
                     T.TAXDOL1 = ToDouble(T.TAXPER_AFDIS * T.TAXPER1 / 100, POS_DEC_AMT)
-                    T.TAXDOL = ToDouble((T.TAXPER_AFDIS - T.TAXDOL1) * T.TAXPER / 100, POS_DEC_AMT)
+                    T.TAXDOL = ToDouble((T.TAXPER_AFDIS + T.TAXDOL1) * T.TAXPER / 100, POS_DEC_AMT)
                     T.SVCDOL = ToDouble(T.TAXPER_AFDIS * T.SVCPER / 100, POS_DEC_AMT)
                     ' Net is the after-discount amount plus both taxes and the service charge, and
                     ' all of them are rounded to POS_DEC_AMT.
@@ -120,7 +120,7 @@ Partial Public Class POS_SALE_RES
                     End If
 
                     ck.TAXPER = ToDouble(r("dou_taxper"), POS_DEC_PER)
-                    ck.TAXDOL = ToDouble((ck.TAXPER_AFDIS - pernotaxdol1) * ck.TAXPER / 100, POS_DEC_AMT)
+                    ck.TAXDOL = ToDouble((ck.TAXPER_AFDIS + pernotaxdol1) * ck.TAXPER / 100, POS_DEC_AMT)
                     ' The service amount is kept from the row as it is; only tax-1, tax and net
                     ' change here.
                     ck.SVCDOL = ToDouble(r("dou_svcdol"), POS_DEC_AMT)

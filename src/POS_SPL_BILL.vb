@@ -17,8 +17,8 @@ Public Class POS_SPL_BILL
     End Sub
     Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         OTL.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", OTL.Name)
-        IMG_UNSELECT = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
-        IMG_SELECT = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
+        IMG_UNSELECT = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
+        IMG_SELECT = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
         ' The order matters. Columns must exist before the tab click below loads rows into them by
         ' position. GenerateBill always leaves at least one tab, so Controls(0) exists. Tabs are
         ' added in ascending int_billid, so this opens the lowest-numbered bill.

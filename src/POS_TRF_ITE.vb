@@ -11,10 +11,9 @@ Public Class POS_TRF_ITE
         ' The source table's DataSet is reloaded when the form opens. Tables(0) holds the bill
         ' masters and Tables(1) the item lines for each bill.
         OTL.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", OTL.Name)
-        ' Image.FromFile throws if either file is missing under the startup path, and then the
-        ' form does not load.
-        IMG_UNSELECT = Image.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
-        IMG_SELECT = Image.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
+        ' Either image is Nothing when its file is missing under the startup path.
+        IMG_UNSELECT = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
+        IMG_SELECT = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
         L_BILL_OLD.Text = OTL.Text & " Bill " & OTL.BILL_SELECTED
         ' The columns must exist before LOAD_DATA_TO_DGV adds rows, because those rows are filled
         ' by column position.

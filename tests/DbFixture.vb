@@ -12,6 +12,12 @@ Public Class DbFixture
         Server(Script, "reload")
         Server(Script, "sync")
         ConString = If(Environment.GetEnvironmentVariable("POS_CONSTRING"), Server(Script, "constring").Trim)
+        ' The forms read File\ (images, reports) under Application.StartupPath, the test host's folder in a test run.
+        Dim Src As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "File")
+        For Each F As String In Directory.GetFiles(Src, "*", SearchOption.AllDirectories)
+            Dim T As String = Path.Combine(Windows.Forms.Application.StartupPath, "File", F.Substring(Src.Length + 1))
+            If Not File.Exists(T) Then Directory.CreateDirectory(Path.GetDirectoryName(T)) : File.Copy(F, T)
+        Next
     End Sub
 
     Private Shared Function Server(Script As String, Verb As String) As String

@@ -9,35 +9,35 @@ Imports POS
 Public Class SaleScreenTests
     Private Const NonPublic As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    Private Shared Sub Click(C As Control)
+    Friend Shared Sub Click(C As Control)
         GetType(Control).GetMethod("OnClick", NonPublic).Invoke(C, {EventArgs.Empty})
     End Sub
 
-    Private Shared Function Find(Frm As Control, Name As String) As Control
+    Friend Shared Function Find(Frm As Control, Name As String) As Control
         Return Frm.Controls.Find(Name, True)(0)
     End Function
 
     ' The tile of a table group, table, item group, item or order: its Name is the id.
-    Private Shared Function Tile(Parent As Control, Id As String) As Control
+    Friend Shared Function Tile(Parent As Control, Id As String) As Control
         Return Parent.Controls(Id)
     End Function
 
-    Private Shared Sub Table(Frm As POS_SALE_RES, Group As String, Id As String)
+    Friend Shared Sub Table(Frm As POS_SALE_RES, Group As String, Id As String)
         Click(Tile(Frm.OTL_GRO.TBL, Group))
         Click(Tile(Frm.OTL.TBL, Id))
     End Sub
 
-    Private Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
+    Friend Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
         Dim DGV As DataGridView = Find(Frm, "DGV")
         DGV.CurrentCell = DGV.Rows(Row).Cells(Column)
         GetType(DataGridView).GetMethod("OnCellClick", NonPublic).Invoke(DGV, {New DataGridViewCellEventArgs(DGV.Columns(Column).Index, Row)})
     End Sub
 
-    Private Shared Sub Config(Key As String, Value As String)
+    Friend Shared Sub Config(Key As String, Value As String)
         UpdateTable("ame_sys_config", {"var_id", "=", Key}, "var_name", Value)
     End Sub
 
-    Private Shared Function Lines(Otl As String) As DataRow()
+    Friend Shared Function Lines(Otl As String) As DataRow()
         Return GetTable("pos_bill_det", "*", "int_line", {"var_otlid", "=", Otl}).Rows.Cast(Of DataRow).ToArray
     End Function
 
@@ -47,7 +47,7 @@ Public Class SaleScreenTests
 
     ' Opens the screen from the menu entry as User, runs Act on it, and answers each dialog it opens with Answer (which
     ' returns False for a dialog it does not expect, such as a message box, and so fails the test); closes it after.
-    Private Shared Sub Sale(User As String, Act As Action(Of POS_SALE_RES), Optional Answer As Func(Of Form, Boolean) = Nothing)
+    Friend Shared Sub Sale(User As String, Act As Action(Of POS_SALE_RES), Optional Answer As Func(Of Form, Boolean) = Nothing)
         UID = User
         ' Another test may have replaced the table groups (SettingsTests pulls them from the sync server).
         DeleteTable("pos_otl_gro", "var_id", "IN", {"TG1", "TG2"})
