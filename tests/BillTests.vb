@@ -76,6 +76,7 @@ Public Class BillTests
                             S.Table(Frm, "TG1", "T01")
                             S.Click(S.Find(Frm, "B_TSF_ITE"))
                         End Sub, Function(Dlg)
+                                     S.Click(S.Tile(S.Find(S.Find(Dlg, "CTR_OTL_GRO1"), "TBL"), "TG1"))
                                      S.Click(S.Tile(S.Find(S.Find(Dlg, "CTR_OTL1"), "TBL"), "T02"))
                                      S.Cell(Dlg, "var_itemname", 1)
                                      S.Click(S.Find(Dlg, "B_OK"))
