@@ -128,6 +128,46 @@ Namespace CustomClass
             MyBase.OnCellParsing(e)
         End Sub
 
+        ' Mono raises CellValueChanged again when a handler sets a cell to an equal value (a new box), .NET does not:
+        ' the screens' handlers that copy a row onto itself would recurse without end. A value set from code on the
+        ' cell being edited (a lookup's pick) goes into its editing control, or Mono's EndEdit writes the typed text back.
+        Private _InCellValueChanged As Boolean
+        Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
+            If _InCellValueChanged Then Exit Sub
+            _InCellValueChanged = True
+            Try
+                ' Mono shows a number in a check box cell (a tinyint read through COALESCE) unchecked, .NET checked when not 0.
+                Dim Chk = If(e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0, TryCast(Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewCheckBoxCell), Nothing)
+                If Chk IsNot Nothing AndAlso IsNumeric(Chk.Value) AndAlso Not TypeOf Chk.Value Is Boolean Then Chk.Value = CDbl(Chk.Value) <> 0
+                If EditingControl IsNot Nothing AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso CurrentCell.ColumnIndex = e.ColumnIndex Then RefreshEdit()
+                MyBase.OnCellValueChanged(e)
+            Finally
+                _InCellValueChanged = False
+            End Try
+        End Sub
+
+        ' A click on a check box: Mono only toggles what the cell shows; .NET commits it as the cell's value when the cell
+        ' is left or the grid's edit ends, raising CellValueChanged. The value is set here.
+        Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
+            Dim C = TryCast(Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewCheckBoxCell)
+            If C IsNot Nothing AndAlso Not C.ReadOnly Then C.Value = C.EditingCellFormattedValue
+        End Sub
+
+        ' Mono binds a bound grid again when its handle is made (the form shown) and makes its columns anew, losing what
+        ' the screen set on them; .NET keeps them.
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            Dim Kept = Columns.Cast(Of DataGridViewColumn).Select(Function(c) New With {c.Name, c.HeaderText, c.Width, c.ReadOnly, c.AutoSizeMode, c.SortMode}).ToList
+            MyBase.OnHandleCreated(e)
+            If DataSource Is Nothing Then Exit Sub
+            For Each k In Kept.Where(Function(x) Columns.Contains(x.Name))
+                With Columns(k.Name)
+                    .HeaderText = k.HeaderText : .Width = k.Width : .ReadOnly = k.ReadOnly : .AutoSizeMode = k.AutoSizeMode : .SortMode = k.SortMode
+                End With
+            Next
+        End Sub
+
         Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
             e.Control.Tag = Columns(CurrentCell.ColumnIndex).Name
             RemoveHandler e.Control.KeyPress, AddressOf EditingControl_KeyPress
