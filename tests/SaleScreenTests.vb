@@ -27,17 +27,17 @@ Public Class SaleScreenTests
         Click(Tile(Frm.OTL.TBL, Id))
     End Sub
 
-    Private Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
+    Friend Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
         Dim DGV As DataGridView = Find(Frm, "DGV")
         DGV.CurrentCell = DGV.Rows(Row).Cells(Column)
         GetType(DataGridView).GetMethod("OnCellClick", NonPublic).Invoke(DGV, {New DataGridViewCellEventArgs(DGV.Columns(Column).Index, Row)})
     End Sub
 
-    Private Shared Sub Config(Key As String, Value As String)
+    Friend Shared Sub Config(Key As String, Value As String)
         UpdateTable("ame_sys_config", {"var_id", "=", Key}, "var_name", Value)
     End Sub
 
-    Private Shared Function Lines(Otl As String) As DataRow()
+    Friend Shared Function Lines(Otl As String) As DataRow()
         Return GetTable("pos_bill_det", "*", "int_line", {"var_otlid", "=", Otl}).Rows.Cast(Of DataRow).ToArray
     End Function
 
