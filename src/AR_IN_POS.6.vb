@@ -16,9 +16,9 @@ Partial Public Class AR_IN_POS
         Dim SVC_AMT_FOR As Double = ToDouble(T_SVC.T_1.Text.Trim, P_DEC_AMT_FOR)
 
         Dim DIS_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
-        Dim VAT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
-        Dim WHT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
-        Dim SVC_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(10).Value, P_DEC_PER_SYS) > 0).LastOrDefault
+        Dim VAT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(13).Value, P_DEC_PER_SYS) > 0).LastOrDefault
+        Dim WHT_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(14).Value, P_DEC_PER_SYS) > 0).LastOrDefault
+        Dim SVC_ROW As DataGridViewRow = (From row As DataGridViewRow In DGV.Rows Where ToDouble(row.Cells(15).Value, P_DEC_PER_SYS) > 0).LastOrDefault
 
         ' A rate of zero or less is treated as 1, so functional amounts then equal the foreign
         ' amounts.
