@@ -20,6 +20,7 @@ Namespace SYSMAIN
             plMenu.Height = MAIN.GetPreferredSize(Size.Empty).Height
             plMenu.Dock = DockStyle.Top
             LST_WINDOWS.Dock = DockStyle.Fill
+            LST_WINDOWS.DisplayMember = "Value"
             plLeft.Controls.Add(LST_WINDOWS)
             plLeft.Width = 180
             plLeft.Dock = DockStyle.Left
@@ -30,23 +31,17 @@ Namespace SYSMAIN
             AddHandler LST_WINDOWS.DoubleClick, AddressOf LST_WINDOWS_DoubleClick
         End Sub
 
-        ''' <summary>Lists a window opened as a child of F until it closes; a double-click on it brings it back to the front.</summary>
+        ''' <summary>Lists a child of F (found by its Name and Tag) until it closes; a double-click on it brings it back to the front.</summary>
         Public Sub AddToOpenWindows(Name As String, Tag As Object, Text As String)
-            Dim Item As New KeyValuePair(Of String, String)(Name, Text)
+            Dim Child As Form = MdiChildren.LastOrDefault(Function(x) x.Name = Name AndAlso Equals(x.Tag, Tag))
+            If Child Is Nothing Then Exit Sub
+            Dim Item As New KeyValuePair(Of Form, String)(Child, Text)
             LST_WINDOWS.Items.Add(Item)
-            LST_WINDOWS.DisplayMember = "Value"
-            Dim Child As Form = MdiChildren.LastOrDefault(Function(x) x.Name = Name)
-            If Child IsNot Nothing Then AddHandler Child.FormClosed, Sub() LST_WINDOWS.Items.Remove(Item)
+            AddHandler Child.FormClosed, Sub() LST_WINDOWS.Items.Remove(Item)
         End Sub
 
         Private Sub LST_WINDOWS_DoubleClick(sender As Object, e As EventArgs)
-            If LST_WINDOWS.SelectedItem Is Nothing Then Exit Sub
-            Dim Child As Form = MdiChildren.FirstOrDefault(Function(x) x.Name = LST_WINDOWS.SelectedItem.Key)
-            If Child Is Nothing Then
-                LST_WINDOWS.Items.Remove(LST_WINDOWS.SelectedItem)
-            Else
-                Child.Activate()
-            End If
+            If LST_WINDOWS.SelectedItem IsNot Nothing Then LST_WINDOWS.SelectedItem.Key.Activate()
         End Sub
     End Class
 End Namespace

@@ -122,7 +122,8 @@ BEGIN
   WHERE var_groupid = P1 AND COALESCE(tin_inactive, 0) = 0;
 END //
 
--- The add-ons of item P1, priced in the default location customer's price code and currency; RN numbers the tiles.
+-- The add-ons of item P1, one tile each (its first unit), priced in the default location customer's price code and
+-- currency; RN numbers the tiles.
 CREATE PROCEDURE POS_PRO_LOAD_MENU_ITE_ADDON_NEW(IN P1 VARCHAR(50))
 BEGIN
   SELECT ROW_NUMBER() OVER (ORDER BY T1.int_sort, T1.var_addonid) AS RN, T1.var_addonid AS Id, T2.var_name, T3.var_uomid,
@@ -132,7 +133,8 @@ BEGIN
     INNER JOIN ame_mt_ite_pri T3 ON T3.var_id = T2.var_id
     INNER JOIN (SELECT C.var_pricecode, C.var_cur FROM ame_mt_loc L INNER JOIN ame_mt_cus C ON L.var_cusid = C.var_id
       WHERE L.tin_default = 1 LIMIT 1) T4 ON T3.var_pricecode = T4.var_pricecode AND T3.var_cur = T4.var_cur
-  WHERE T1.var_itemid = P1
+  WHERE T1.var_itemid = P1 AND T3.var_uomid = (SELECT MIN(P.var_uomid) FROM ame_mt_ite_pri P
+    WHERE P.var_id = T3.var_id AND P.var_pricecode = T3.var_pricecode AND P.var_cur = T3.var_cur)
   ORDER BY T1.int_sort, T1.var_addonid;
 END //
 DELIMITER ;

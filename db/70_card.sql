@@ -116,7 +116,7 @@ BEGIN
   UPDATE pos_card_tran SET int_jid = J, var_status = 'Posted' WHERE var_id = P1;
 END //
 
--- P3 = 1 writes posted transaction P1's journal entry again; P3 = 0 deletes it and the transaction (its
+-- P3 = 1 writes posted transaction P1's journal entry again; P3 = 0 deletes the entry and marks the transaction Deleted (its
 -- effect on the cards is already undone by the caller).
 CREATE PROCEDURE POS_PRO_POST_CARD_TRAN_2(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
 BEGIN

@@ -16,7 +16,7 @@ Public Class POS_SHIFT_OPEN
                                        "T1.var_status", "=", "Open"})
         If DT.Rows.Count > 0 Then
             MsgBox("The User: '" & UID & "' already Open a shift.", MsgBoxStyle.Exclamation, "WARNING")
-            Close()
+            Close() : Exit Sub
         End If
         ' The order of names here fixes the Da and Ds.Tables indexes used when saving.
         Da = CustomClass.CustomModule.MySqlDataAdapter({"pos_shift", "pos_shift_in_amt", "pos_shift_out_amt"}, "POS_SHIFT", New String() {}, Ds)

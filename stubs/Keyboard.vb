@@ -72,7 +72,10 @@ Namespace DevComponents.DotNetBar.Keyboard
         End Property
 
         Private Sub BuildKeys()
-            Controls.Clear()
+            Tips.RemoveAll()
+            For Each Old As Control In Controls.Cast(Of Control).ToList
+                Old.Dispose()
+            Next
             If _Keyboard Is Nothing OrElse _Keyboard.Layouts.Count = 0 Then Exit Sub
             Dim Keys As List(Of Key) = _Keyboard.Layouts(Current).Keys
             Dim W As Integer = Math.Max(1, Keys.Max(Function(k) k.X + k.Width))
@@ -155,7 +158,4 @@ Namespace DevComponents.DotNetBar.Keyboard
             MyBase.Dispose(disposing)
         End Sub
     End Class
-End Namespace
-
-Namespace DevComponents.DotNetBar.Controls
 End Namespace

@@ -17,7 +17,9 @@ Module Program
         Console.WriteLine("Delivery tasks on http://127.0.0.1:" & Port & "/ are written to " & Path.GetFullPath(TaskFile))
         Do
             Using Client As TcpClient = Listener.AcceptTcpClient(), Stream As NetworkStream = Client.GetStream(), Reader As New StreamReader(Stream)
-                Dim Request As String() = Reader.ReadLine().Split(" "c)
+                Dim First As String = Reader.ReadLine()
+                If First Is Nothing Then Continue Do
+                Dim Request As String() = First.Split(" "c)
                 Dim Headers As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                 Dim Line As String = Reader.ReadLine()
                 Do Until String.IsNullOrEmpty(Line)

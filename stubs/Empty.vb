@@ -1,2 +1,0 @@
-Namespace DevComponents.DotNetBar
-End Namespace
