@@ -182,4 +182,6 @@ CREATE TABLE ame_ar_so (
   var_shipid VARCHAR(50), var_shipaddr VARCHAR(500), var_po VARCHAR(255),
   PRIMARY KEY (var_id));
 CREATE TABLE ame_ar_in (var_id VARCHAR(50) NOT NULL, PRIMARY KEY (var_id));
-CREATE TABLE ame_gl_je (var_id VARCHAR(50) NOT NULL, PRIMARY KEY (var_id));
+CREATE TABLE ame_gl_je (
+  var_id VARCHAR(50) NOT NULL, dat_date DATETIME, var_ref VARCHAR(255), var_desc VARCHAR(500),
+  PRIMARY KEY (var_id));

@@ -32,12 +32,12 @@ INSERT INTO ame_sys_type (var_type, var_name, int_sort) VALUES
   ('POS_CARD_TRAN', 'Refill Amount', 1), ('POS_CARD_TRAN', 'Refund Amount', 2), ('POS_CARD_TRAN', 'Transfer Amount', 3),
   ('POS_CARD_TRAN', 'Refill Point', 4), ('POS_CARD_TRAN', 'Refund Point', 5), ('POS_CARD_TRAN', 'Transfer Point', 6);
 
--- GridProperty: the columns of a grid, in order (int_width in pixels, 0 = hidden).
+-- GridProperty: the columns of a grid, in order (int_width in pixels, 0 = hidden; tin_button 1 = the lookup button, F5).
 CREATE TABLE ame_sys_grid (var_keyword VARCHAR(50) NOT NULL, int_line INT NOT NULL, var_name VARCHAR(100), var_header VARCHAR(100),
-  int_width INT, tin_check TINYINT(1), tin_readonly TINYINT(1), PRIMARY KEY (var_keyword, int_line));
-INSERT INTO ame_sys_grid (var_keyword, int_line, var_name, var_header, int_width, tin_check, tin_readonly) VALUES
-  ('POS_CUR_NOTE', 1, 'Notes Name', 'Notes Name', 150, 0, 0), ('POS_CUR_NOTE', 2, 'Description', 'Description', 200, 0, 0),
-  ('POS_CUR_NOTE', 3, 'Currency Code', 'Currency Code', 100, 0, 0), ('POS_CUR_NOTE', 4, 'Notes Conversion', 'Notes Conversion', 120, 0, 0),
-  ('POS_CUR_NOTE', 5, 'Inactive', 'Inactive', 60, 1, 0),
-  ('pos_loc_ite', 1, 'Item Id', 'Item Id', 120, 0, 0), ('pos_loc_ite', 2, 'Item Name', 'Item Name', 250, 0, 1),
-  ('pos_loc_ite', 3, 'Stock Location Id', 'Stock Location Id', 150, 0, 0);
+  int_width INT, tin_check TINYINT(1), tin_readonly TINYINT(1), tin_button TINYINT(1) DEFAULT 0, PRIMARY KEY (var_keyword, int_line));
+INSERT INTO ame_sys_grid (var_keyword, int_line, var_name, var_header, int_width, tin_check, tin_readonly, tin_button) VALUES
+  ('POS_CUR_NOTE', 1, 'Notes Name', 'Notes Name', 150, 0, 0, 0), ('POS_CUR_NOTE', 2, 'Description', 'Description', 200, 0, 0, 0),
+  ('POS_CUR_NOTE', 3, 'Currency Code', 'Currency Code', 100, 0, 0, 1), ('POS_CUR_NOTE', 4, 'Notes Conversion', 'Notes Conversion', 120, 0, 0, 0),
+  ('POS_CUR_NOTE', 5, 'Inactive', 'Inactive', 60, 1, 0, 0),
+  ('pos_loc_ite', 1, 'Item Id', 'Item Id', 120, 0, 0, 1), ('pos_loc_ite', 2, 'Item Name', 'Item Name', 250, 0, 1, 0),
+  ('pos_loc_ite', 3, 'Stock Location Id', 'Stock Location Id', 150, 0, 0, 1);

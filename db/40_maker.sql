@@ -1,17 +1,15 @@
 -- What the maker's forms (CustomClass: MT_UPLOAD, MT_EXC_RAT, GL_JE) keep: the attachment root and
--- the functional currency (ame_sys_config), journal entry header columns and lines, and exchange rates
+-- the functional currency (ame_sys_config), journal entry lines, and exchange rates
 -- with the routines that read them.
 INSERT INTO ame_sys_config (var_id, var_name) VALUES ('ATTACH_PATH', 'File\\ATTACH'), ('FUN_CUR', 'USD');
 
-ALTER TABLE ame_gl_je ADD COLUMN IF NOT EXISTS dat_date DATETIME, ADD COLUMN IF NOT EXISTS var_ref VARCHAR(255),
-  ADD COLUMN IF NOT EXISTS var_desc VARCHAR(500);
-CREATE TABLE IF NOT EXISTS ame_gl_je_det (
+CREATE TABLE ame_gl_je_det (
   var_id VARCHAR(50) NOT NULL, int_line INT NOT NULL, var_accid VARCHAR(50), var_desc VARCHAR(500), dou_debit DOUBLE,
   dou_credit DOUBLE,
   PRIMARY KEY (var_id, int_line));
 
 -- dou_rate: units of the functional currency for one unit of var_cur, from dat_date on.
-CREATE TABLE IF NOT EXISTS ame_mt_cur_rate (
+CREATE TABLE ame_mt_cur_rate (
   var_cur VARCHAR(50) NOT NULL, dat_date DATE NOT NULL, dou_rate DOUBLE,
   PRIMARY KEY (var_cur, dat_date));
 

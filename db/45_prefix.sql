@@ -5,9 +5,10 @@ CREATE TABLE ame_sys_prefix (
   var_id VARCHAR(50) NOT NULL, var_module VARCHAR(50), var_format VARCHAR(50), int_next INT DEFAULT 1, tin_default TINYINT(1),
   PRIMARY KEY (var_id));
 CREATE TABLE ame_sys_prefix_loop (var_module VARCHAR(50) NOT NULL, var_prefix VARCHAR(50) NOT NULL, int_next INT, PRIMARY KEY (var_module, var_prefix));
+-- CUS starts at 3: 50_sale.sql seeds the customers C00001 and C00002.
 INSERT INTO ame_sys_prefix (var_id, var_module, var_format, int_next, tin_default) VALUES
   ('INV', 'AR-POS', 'INV-', 1, 1), ('CARD', 'POS-CARD', 'CARD-', 1, 1), ('CTR', 'POS-CARD-TRAN', 'CTR-', 1, 1),
-  ('CUS', 'MT-CUS', 'C', 1, 1);
+  ('CUS', 'MT-CUS', 'C', 3, 1);
 
 DELIMITER //
 -- T0: "Module Id" (the prefix id), "Format" (shown), "Type" (the module).

@@ -4,7 +4,7 @@
 CREATE TABLE pos_otl (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), var_groupid VARCHAR(50), int_sort INT, tin_inactive TINYINT(1),
   PRIMARY KEY (var_id));
 CREATE TABLE pos_ite_gro (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), var_img VARCHAR(255), int_sort INT, tin_inactive TINYINT(1),
-  PRIMARY KEY (var_id));
+  var_ite_otlid VARCHAR(50), PRIMARY KEY (var_id));
 CREATE TABLE pos_ite_addon (var_itemid VARCHAR(50) NOT NULL, var_addonid VARCHAR(50) NOT NULL, int_sort INT, PRIMARY KEY (var_itemid, var_addonid));
 
 -- Every change of a bill header is logged; each user's poll (POS_PRO_SYS_OTL_REFRESH_GET) reads what came since its last one.
@@ -140,7 +140,6 @@ END //
 DELIMITER ;
 
 -- Seed rows: the default customer and price code, taxes, line types, approvals, table groups and tables, the menu.
-UPDATE ame_sys_prefix SET int_next = 3 WHERE var_id = 'CUS';
 INSERT INTO ame_mt_pri_cod (var_id, tin_inactive) VALUES ('Retail', 0), ('VIP', 0);
 INSERT INTO ame_mt_cus (var_id, var_name, var_cur, var_pricecode, var_tel1, var_addr, tin_inactive) VALUES
   ('C00001', 'General', 'USD', 'Retail', '', '', 0), ('C00002', 'Sok Dara', 'USD', 'VIP', '012345678', '12 Riverside', 0);
@@ -158,7 +157,8 @@ INSERT INTO pos_otl_gro (var_id, var_name, int_sort, tin_inactive) VALUES ('TG1'
 INSERT INTO pos_otl (var_id, var_name, var_groupid, int_sort, tin_inactive) VALUES
   ('T01', 'Table 1', 'TG1', 1, 0), ('T02', 'Table 2', 'TG1', 2, 0), ('T03', 'Table 3', 'TG1', 3, 0), ('T04', 'Table 4', 'TG1', 4, 0),
   ('T05', 'Table 5', 'TG2', 1, 0), ('T06', 'Table 6', 'TG2', 2, 0);
-INSERT INTO pos_ite_gro (var_id, var_name, int_sort, tin_inactive) VALUES ('01', 'Food', 1, 0), ('02', 'Drinks', 2, 0), ('03', 'Extras', 3, 0);
+INSERT INTO pos_ite_gro (var_id, var_name, int_sort, tin_inactive, var_ite_otlid) VALUES
+  ('01', 'Food', 1, 0, 'K1'), ('02', 'Drinks', 2, 0, 'B1'), ('03', 'Extras', 3, 0, 'K1');
 INSERT INTO ame_mt_ite (var_id, var_name, tin_inactive, tin_no_disc, var_groupid, tin_vat, tin_sct, tin_svc) VALUES
   ('I001', 'Fried Rice', 0, 0, '01', 0, 0, 0), ('I002', 'Noodle Soup', 0, 0, '01', 1, 0, 1),
   ('I003', 'Iced Coffee', 0, 0, '02', 0, 0, 0), ('I004', 'Beer', 0, 1, '02', 1, 1, 0),

@@ -1,11 +1,10 @@
 -- The bill actions of the restaurant sale screen: kitchen tickets for the unsent quantities, marking them sent, and
 -- merging the bills of a table.
 
--- Kitchen printer groups (var_type 'Merge Item': one ticket for the group; otherwise one per line), and the group each
--- item group's lines go to.
+-- Kitchen printer groups (var_type 'Merge Item': one ticket for the group; otherwise one per line); pos_ite_gro.var_ite_otlid
+-- is the group each item group's lines go to.
 CREATE TABLE pos_ite_otl (var_id VARCHAR(50) NOT NULL, var_name VARCHAR(255), var_printer VARCHAR(255), var_type VARCHAR(50),
   int_noc INT, PRIMARY KEY (var_id));
-ALTER TABLE pos_ite_gro ADD var_ite_otlid VARCHAR(50);
 
 DELIMITER //
 -- The unsent part of bill P2 of table or order P1: T0 its lines (var_ite_otlid the printer group), T1 one row per
@@ -61,7 +60,6 @@ BEGIN
 END //
 DELIMITER ;
 
--- Seed rows: the kitchen and the bar; food and extras print in the kitchen (one ticket), drinks at the bar (one per line).
+-- Seed rows: the kitchen (one ticket) and the bar (one per line).
 INSERT INTO pos_ite_otl (var_id, var_name, var_printer, var_type, int_noc) VALUES
   ('K1', 'Kitchen', 'KITCHEN', 'Merge Item', 1), ('B1', 'Bar', 'BAR', 'Item', 1);
-UPDATE pos_ite_gro SET var_ite_otlid = IF(var_id = '02', 'B1', 'K1');

@@ -5,12 +5,12 @@
 -- and dou_point. A transfer gives the other card (var_cardid_to) -dou_amt and -dou_point.
 
 -- Currencies with rates (MT_EXC_RAT's caller checks item 4 of the currency list), their decimals; KHR is a POS currency.
-INSERT IGNORE INTO ame_mt_cur (var_id, var_name, var_symbol, tin_pos, tin_inactive) VALUES
+INSERT INTO ame_mt_cur (var_id, var_name, var_symbol, tin_pos, tin_inactive) VALUES
   ('CNY', 'Yuan Renminbi', 'CNY', 0, 0), ('EUR', 'Euro', 'EUR', 0, 0), ('GBP', 'Pound Sterling', 'GBP', 0, 0),
   ('JPY', 'Yen', 'JPY', 0, 0), ('KHR', 'Riel', 'KHR', 1, 0);
-INSERT IGNORE INTO ame_sys_decimal (var_id, int_qty, int_price, int_amt, int_per, int_rate) VALUES
+INSERT INTO ame_sys_decimal (var_id, int_qty, int_price, int_amt, int_per, int_rate) VALUES
   ('CNY', 2, 2, 2, 2, 6), ('EUR', 2, 2, 2, 2, 6), ('GBP', 2, 2, 2, 2, 6), ('JPY', 2, 0, 0, 2, 6), ('KHR', 2, 0, 0, 2, 8);
-INSERT IGNORE INTO ame_mt_cur_rate (var_cur, dat_date, dou_rate) VALUES
+INSERT INTO ame_mt_cur_rate (var_cur, dat_date, dou_rate) VALUES
   ('CNY', '2000-01-01', 0.14), ('EUR', '2000-01-01', 1.08), ('GBP', '2000-01-01', 1.27), ('JPY', '2000-01-01', 0.0067),
   ('KHR', '2000-01-01', 0.00025);
 

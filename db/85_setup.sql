@@ -81,8 +81,3 @@ BEGIN
   SELECT CEIL(COUNT(*) / 20) FROM pos_sys_auth WHERE var_name LIKE CONCAT('%', COALESCE(P1, ''), '%');
 END //
 DELIMITER ;
-
--- The grid columns that get the lookup button (F5): POS_CUR_NOTE's currency, POS_LOC_ITE's item and stock location.
-ALTER TABLE ame_sys_grid ADD COLUMN tin_button TINYINT(1) DEFAULT 0;
-UPDATE ame_sys_grid SET tin_button = 1
-WHERE (var_keyword = 'POS_CUR_NOTE' AND var_name = 'Currency Code') OR (var_keyword = 'pos_loc_ite' AND var_name IN ('Item Id', 'Stock Location Id'));
