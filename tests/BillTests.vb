@@ -27,23 +27,16 @@ Public Class BillTests
         Return GetTable("pos_bill_det", Columns, "int_billid,int_line", {"var_otlid", "=", Otl}).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray
     End Function
 
-    ' The supervisor approves as ADMIN.
-    Private Shared Function Approve(Dlg As Form) As Boolean
-        S.Find(Dlg, "T_USER").Text = "ADMIN" : S.Find(Dlg, "T_PWD").Text = "admin" : S.Find(Dlg, "T_REASON").Text = "ok"
-        S.Click(S.Find(Dlg, "B_OK"))
-        Return True
-    End Function
-
     <Fact>
     Public Sub Discount_TenPercentIsSpreadOverTheLines_WithApproval()
         Bill("T01", 1, {"I004", 1, 100, 2, 10, 1}, {"I001", 1, 50, 0, 0, 2})
         S.Sale("CASHIER", Sub(Frm)
                               S.Table(Frm, "TG1", "T01")
-                              S.Click(S.Find(Frm, "B_DIS"))
+                              Click(Ctl(Frm, "B_DIS"))
                           End Sub, Function(Dlg)
                                        If Dlg.Name = "POS_CHECK_ADMIN" Then Return Approve(Dlg)
-                                       S.Click(S.Find(Dlg, "L_10"))
-                                       S.Click(S.Find(Dlg, "B_OK"))
+                                       Click(Ctl(Dlg, "L_10"))
+                                       Click(Ctl(Dlg, "B_OK"))
                                        Return Dlg.Name = "POS_CHANGE_DIS_INV"
                                    End Function)
         ' VAT is taken on the amount after discount plus ST.
@@ -57,11 +50,11 @@ Public Class BillTests
         Bill("T01", 1, {"I001", 1, 4, 0, 0, 1}, {"I002", 1, 5, 0, 10, 2})
         S.Sale("ADMIN", Sub(Frm)
                             S.Table(Frm, "TG1", "T01")
-                            S.Click(S.Find(Frm, "B_SPL_BILL"))
+                            Click(Ctl(Frm, "B_SPL_BILL"))
                         End Sub, Function(Dlg)
                                      S.Cell(Dlg, "var_itemname", 1)
-                                     S.Click(S.Find(Dlg, "B_NEW"))
-                                     S.Click(S.Find(Dlg, "B_OK"))
+                                     Click(Ctl(Dlg, "B_NEW"))
+                                     Click(Ctl(Dlg, "B_OK"))
                                      Return Dlg.Name = "POS_SPL_BILL"
                                  End Function)
         Assert.Equal({"1 I001", "2 I002"}, Show("T01", "int_billid,var_itemid"))
@@ -74,12 +67,12 @@ Public Class BillTests
         Bill("T01", 1, {"I001", 1, 4, 0, 0, 1}, {"I002", 1, 5, 0, 10, 2})
         S.Sale("ADMIN", Sub(Frm)
                             S.Table(Frm, "TG1", "T01")
-                            S.Click(S.Find(Frm, "B_TSF_ITE"))
+                            Click(Ctl(Frm, "B_TSF_ITE"))
                         End Sub, Function(Dlg)
-                                     S.Click(S.Tile(S.Find(S.Find(Dlg, "CTR_OTL_GRO1"), "TBL"), "TG1"))
-                                     S.Click(S.Tile(S.Find(S.Find(Dlg, "CTR_OTL1"), "TBL"), "T02"))
+                                     Click(S.Tile(Ctl(Ctl(Dlg, "CTR_OTL_GRO1"), "TBL"), "TG1"))
+                                     Click(S.Tile(Ctl(Ctl(Dlg, "CTR_OTL1"), "TBL"), "T02"))
                                      S.Cell(Dlg, "var_itemname", 1)
-                                     S.Click(S.Find(Dlg, "B_OK"))
+                                     Click(Ctl(Dlg, "B_OK"))
                                      Return Dlg.Name = "POS_TRF_ITE"
                                  End Function)
         Assert.Equal({"I001"}, Show("T01", "var_itemid"))
@@ -93,9 +86,9 @@ Public Class BillTests
         Bill("T01", 2, {"I001", 2, 4, 0, 0, 1}, {"A001", 1, 0.5, 0, 0, 1})
         S.Sale("ADMIN", Sub(Frm)
                             S.Table(Frm, "TG1", "T01")
-                            S.Click(S.Find(Frm, "B_MER_BILL"))
+                            Click(Ctl(Frm, "B_MER_BILL"))
                             S.Cell(Frm, "var_itemname", 1)
-                            S.Click(S.Find(Frm, "B_BREAK_ITE"))
+                            Click(Ctl(Frm, "B_BREAK_ITE"))
                         End Sub)
         ' The add-on follows the first of the new lines.
         Assert.Equal({"1 1 1 I004 1", "1 3 4 A001 1", "1 4 4 I001 1", "1 5 5 I001 1"}, Show("T01", "int_billid,int_line,int_line_main,var_itemid,dou_qty"))
@@ -104,13 +97,12 @@ Public Class BillTests
 
     <Fact>
     Public Sub SendOrder_PrintsTheTicketsOfEachPrinterGroupOnce_AndMarksTheQuantitySent()
-        Dim Spool As String = Path.Combine(Path.GetTempPath, "pos-spool-" & Guid.NewGuid.ToString("N"))
-        Environment.SetEnvironmentVariable("POS_SPOOL", Spool)
+        Dim Spool As String = NewSpool()
         Bill("T02", 1, {"I001", 2, 4, 0, 0, 1}, {"I004", 1, 2.5, 0, 0, 2})
         S.Sale("ADMIN", Sub(Frm)
                             S.Table(Frm, "TG1", "T02")
-                            S.Click(S.Find(Frm, "LBL_ORDER"))
-                            S.Click(S.Find(Frm, "LBL_ORDER"))
+                            Click(Ctl(Frm, "LBL_ORDER"))
+                            Click(Ctl(Frm, "LBL_ORDER"))
                         End Sub)
         Environment.SetEnvironmentVariable("POS_SPOOL", Nothing)
         Dim Tickets = Directory.GetFiles(Spool).Select(Function(f) File.ReadAllText(f).Split(vbLf).Take(4)).OrderBy(Function(t) t(0)).Select(Function(t) String.Join("|", t))
@@ -120,13 +112,12 @@ Public Class BillTests
 
     <Fact>
     Public Sub PrintBill_PrintsTheBillReport_AndMarksTheBillPrinted()
-        Dim Spool As String = Path.Combine(Path.GetTempPath, "pos-spool-" & Guid.NewGuid.ToString("N"))
-        Environment.SetEnvironmentVariable("POS_SPOOL", Spool)
+        Dim Spool As String = NewSpool()
         S.Config("POS_PRINT_OPT", "Print") : S.Config("POS_BILL_PRINTER", "FRONT")
         Bill("T02", 1, {"I001", 1, 4, 0, 0, 1})
         S.Sale("ADMIN", Sub(Frm)
                             S.Table(Frm, "TG1", "T02")
-                            S.Click(S.Find(Frm, "B_BILL"))
+                            Click(Ctl(Frm, "B_BILL"))
                         End Sub)
         S.Config("POS_PRINT_OPT", "Preview") : S.Config("POS_BILL_PRINTER", "")
         Environment.SetEnvironmentVariable("POS_SPOOL", Nothing)
@@ -137,7 +128,7 @@ Public Class BillTests
     <Fact>
     Public Sub Drawer_OpensAfterApproval_TheMissingPrinterDriverIsReported()
         Dim Boxes As New List(Of String)
-        S.Sale("CASHIER", Sub(Frm) S.Click(S.Find(Frm, "B_DRAWER")),
+        S.Sale("CASHIER", Sub(Frm) Click(Ctl(Frm, "B_DRAWER")),
                Function(Dlg)
                    If Dlg.Name = "POS_CHECK_ADMIN" Then Return Approve(Dlg)
                    Boxes.Add(Dlg.Text)

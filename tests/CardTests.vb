@@ -1,39 +1,8 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 
 ' Membership cards: card types, cards, card transactions and POS_CARD_BAL, driven through their screens.
 <Collection("db")>
 Public Class CardTests
-
-    Private Shared Function Ctl(Frm As Form, Name As String) As Object
-        Return Frm.Controls.Find(Name, True)(0)
-    End Function
-
-    Private Shared Sub Menu(Frm As Form, Name As String)
-        Frm.MainMenuStrip.Items.Find(Name, True)(0).PerformClick()
-    End Sub
-
-    ' Runs Act while a timer answers the newest modal window: a message box with Yes (its text goes to the list
-    ' returned), any other window through OnModal (which must not open a modal window itself: the timer does not
-    ' tick again until OnModal returns).
-    Private Shared Function Answer(Act As Action, Optional OnModal As Action(Of Form) = Nothing) As List(Of String)
-        Dim Said As New List(Of String)
-        Using Tm As New Timer With {.Interval = 50}
-            AddHandler Tm.Tick, Sub()
-                                    Dim Frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.DialogResult = DialogResult.None)
-                                    If Frm Is Nothing Then Exit Sub
-                                    If Frm.GetType.Name = "MessageBoxForm" Then
-                                        Said.Add(Frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm))
-                                        Frm.DialogResult = DialogResult.Yes
-                                    ElseIf OnModal IsNot Nothing Then
-                                        OnModal(Frm)
-                                    End If
-                                End Sub
-            Tm.Start()
-            Act()
-        End Using
-        Return Said
-    End Function
 
     ' A card transaction saved on POS_CARD_TRAN, its cards picked with Enter in their boxes.
     Private Shared Function Tran(Type As String, Amount As String, Card1 As String, Optional Card2 As String = "") As List(Of String)

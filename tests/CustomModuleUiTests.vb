@@ -28,22 +28,16 @@ Public Class CustomModuleUiTests
     Public Sub MyPermission_DeniesAPlainUserAndAllowsPosAdmin()
         InsertTable("ame_user_app", "var_id", "ADMIN1", "var_appid", "POS ADMIN")
         InsertTable("ame_user_right", "var_id", "CASHIER1", "var_form", "POS_SHIFT", "var_action", "Add")
-        Dim Boxes As Integer = 0
-        Using Tm As New Timer With {.Interval = 100}
-            AddHandler Tm.Tick, Sub()
-                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).ToList
-                                        Boxes += 1 : Box.Close()
-                                    Next
-                                End Sub
-            Tm.Start()
-            UID = "CASHIER1"
-            Assert.False(MyPermission(FrmRep.POS, Permission.Add, "POS_SHIFT"))
-            Assert.True(MyPermission(FrmRep.POS, Permission.Edit, "POS_SHIFT"))
-            Assert.Equal(1, Boxes)
-            UID = "ADMIN1"
-            Assert.False(MyPermission(FrmRep.POS, Permission.Delete, "POS_SHIFT"))
-            Assert.Equal(1, Boxes)
-        End Using
+        Dim Boxes As New List(Of String)
+        Answer(Sub()
+                   UID = "CASHIER1"
+                   Assert.False(MyPermission(FrmRep.POS, Permission.Add, "POS_SHIFT"))
+                   Assert.True(MyPermission(FrmRep.POS, Permission.Edit, "POS_SHIFT"))
+                   Assert.Equal(1, Boxes.Count)
+                   UID = "ADMIN1"
+                   Assert.False(MyPermission(FrmRep.POS, Permission.Delete, "POS_SHIFT"))
+                   Assert.Equal(1, Boxes.Count)
+               End Sub, , DialogResult.Cancel, Boxes)
     End Sub
 
     <Fact>

@@ -1,11 +1,9 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 
 ' The POS sales invoice (AR_IN_POS): lines and totals, discount, payment, posting.
 <Collection("db")>
 Public Class InvoiceTests
     Private Shared Seeded As Boolean
-    Private ReadOnly Messages As New List(Of String)
 
     Public Sub New()
         UID = "ADMIN"
@@ -29,41 +27,12 @@ Public Class InvoiceTests
         InsertTable("ame_stock_bal", "var_locid", "MAIN", "var_iteid", "ARI1", "dou_qty", 50)
     End Sub
 
-    ' Runs Action while a timer answers the dialogs it opens: Yes/OK to message boxes (their text kept in
-    ' Messages), and Answer for the others.
-    Private Sub Answering(Action As Action, Optional Answer As Action(Of Form) = Nothing)
-        Using Tm As New Timer With {.Interval = 100}
-            AddHandler Tm.Tick, Sub()
-                                    For Each Frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                        Dim Text As FieldInfo = Frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                        If Text IsNot Nothing Then
-                                            Messages.Add(Text.GetValue(Frm))
-                                            Frm.DialogResult = If(Messages.Last.EndsWith("?"), DialogResult.Yes, DialogResult.OK)
-                                        ElseIf Answer IsNot Nothing Then
-                                            Answer(Frm)
-                                        End If
-                                    Next
-                                End Sub
-            Tm.Start()
-            Action()
-        End Using
-    End Sub
-
-    Private Shared Function Ctl(Frm As Form, Name As String) As Object
-        Return Frm.Controls.Find(Name, True)(0)
-    End Function
-
-    Private Shared Function Menu(Frm As AR_IN_POS, Name As String) As ToolStripMenuItem
-        Dim Items = Frm.MAIN.Items.OfType(Of ToolStripMenuItem)
-        Return Items.Concat(Items.SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem))).First(Function(m) m.Name = Name)
-    End Function
-
     ' A new invoice for ARC1 with Qty of each item, entered as a user does: Enter on the header boxes, the
     ' item button in the grid, then the quantity.
     Private Function NewInvoice(ParamArray Lines() As Object) As AR_IN_POS
         Dim Frm As New AR_IN_POS
         Frm.Show()
-        Menu(Frm, "M_NEW").PerformClick()
+        Menu(Frm, "M_NEW")
         For Each Box In {"T_CUS=ARC1", "T_EMP=ARE1", "T_LOC=MAIN"}
             Ctl(Frm, Box.Split("=")(0)).Text = Box.Split("=")(1)
             Frm.TextBox_KeyPress(Ctl(Frm, Box.Split("=")(0)), New KeyPressEventArgs(Chr(13)))
@@ -72,7 +41,7 @@ Public Class InvoiceTests
             Dim Item As String = Lines(i)
             Frm.DGV.CurrentCell = Frm.DGV.Rows(Frm.DGV.RowCount - 1).Cells(0)
             Frm.DGV.att_Button.Tag = "Item Id"
-            Answering(Sub() Frm.BTN_GRID_Click(Nothing, Nothing),
+            Answer(Sub() Frm.BTN_GRID_Click(Nothing, Nothing),
                       Sub(Dlg)
                           Dim Grid As DataGridView = Dlg.Controls("dgv")
                           Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = Item).Selected = True
@@ -87,22 +56,12 @@ Public Class InvoiceTests
 
     ' Pays through the tender: Amounts of the payment methods, typed into its grid.
     Private Sub Pay(Frm As AR_IN_POS, ParamArray Amounts() As String)
-        Answering(Sub() Ctl(Frm, "B_PAID").PerformClick(), Sub(Dlg)
-                                                               Dim Grid As CustomDataGridView = Ctl(Dlg, "DGV")
-                                                               For i As Integer = 0 To Amounts.Length - 1 Step 2
-                                                                   Dim Method As String = Amounts(i)
-                                                                   Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = Method).Cells("Amount")
-                                                                   Grid.BeginEdit(True)
-                                                                   Grid.EditingControl.Text = Amounts(i + 1)
-                                                                   Grid.EndEdit()
-                                                               Next
-                                                               Ctl(Dlg, "B_OK").PerformClick()
-                                                           End Sub)
+        Answer(Sub() Ctl(Frm, "B_PAID").PerformClick(), Sub(Dlg) Tender(Dlg, Amounts))
     End Sub
 
     Private Function Saved(Frm As AR_IN_POS) As String
-        Answering(Sub() Menu(Frm, "M_SAVE").PerformClick())
-        Assert.True(Messages.Last.StartsWith("Saved successfully"), String.Join(" | ", Messages))
+        Dim Said = Answer(Sub() Menu(Frm, "M_SAVE"))
+        Assert.True(Said.Last.StartsWith("Saved successfully"), String.Join(" | ", Said))
         Return Ctl(Frm, "T_ID").Text
     End Function
 
@@ -129,7 +88,7 @@ Public Class InvoiceTests
     <Fact>
     Public Sub TenPercentDiscount_ThroughSysDisc_GoesOnEachLine()
         Using Frm = NewInvoice("ARI1", 2, "ARI2", 3)
-            Answering(Sub() Ctl(Frm, "B_DISC").PerformClick(), Sub(Dlg)
+            Answer(Sub() Ctl(Frm, "B_DISC").PerformClick(), Sub(Dlg)
                                                            CType(Dlg, SYS_DISC).T_PER.Text = "10"
                                                            Dlg.DialogResult = DialogResult.OK
                                                        End Sub)
@@ -158,14 +117,14 @@ Public Class InvoiceTests
         Using Frm = NewInvoice("ARI1", 2, "ARI2", 3)
             Pay(Frm, "ARCASH1", "10")
             Dim ID As String = Saved(Frm)
-            Answering(Sub() Menu(Frm, "M_ACTION_1").PerformClick())
+            Answer(Sub() Menu(Frm, "M_ACTION_1"))
             Dim JE As String = GetTable("pos_ar_in", "int_jid", , {"var_id", "=", ID, "AND", "var_status", "=", "Posted"})(0)(0).ToString
             ' Debit the 10 paid; credit the 9.50 sold and the 0.50 change.
             Dim Lines As DataTable = GetTable("ame_gl_je_det", "var_desc,dou_debit,dou_credit", "int_line", {"var_id", "=", JE})
             Assert.Equal({"Cash USD", 10.0, 0.0, "Cash", 0.0, 0.5, "Revenue", 0.0, 9.5}, Lines.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray))
             Assert.Equal(48.0, GetTable("ame_stock_bal", "dou_qty", , {"var_locid", "=", "MAIN", "AND", "var_iteid", "=", "ARI1"})(0)(0))
 
-            Answering(Sub() Menu(Frm, "M_ACTION_2").PerformClick())
+            Answer(Sub() Menu(Frm, "M_ACTION_2"))
             Assert.Equal("Open", Ctl(Frm, "L_STATUS").Text)
             Assert.Equal(0, GetTable("ame_gl_je_det", "var_id", , {"var_id", "=", JE}).Rows.Count)
             Assert.Equal(50.0, GetTable("ame_stock_bal", "dou_qty", , {"var_locid", "=", "MAIN", "AND", "var_iteid", "=", "ARI1"})(0)(0))

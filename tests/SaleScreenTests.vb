@@ -9,14 +9,6 @@ Imports POS
 Public Class SaleScreenTests
     Private Const NonPublic As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    Friend Shared Sub Click(C As Control)
-        GetType(Control).GetMethod("OnClick", NonPublic).Invoke(C, {EventArgs.Empty})
-    End Sub
-
-    Friend Shared Function Find(Frm As Control, Name As String) As Control
-        Return Frm.Controls.Find(Name, True)(0)
-    End Function
-
     ' The tile of a table group, table, item group, item or order: its Name is the id.
     Friend Shared Function Tile(Parent As Control, Id As String) As Control
         Return Parent.Controls(Id)
@@ -28,7 +20,7 @@ Public Class SaleScreenTests
     End Sub
 
     Friend Shared Sub Cell(Frm As Form, Column As String, Row As Integer)
-        Dim DGV As DataGridView = Find(Frm, "DGV")
+        Dim DGV As DataGridView = Ctl(Frm, "DGV")
         DGV.CurrentCell = DGV.Rows(Row).Cells(Column)
         GetType(DataGridView).GetMethod("OnCellClick", NonPublic).Invoke(DGV, {New DataGridViewCellEventArgs(DGV.Columns(Column).Index, Row)})
     End Sub
@@ -104,9 +96,9 @@ Public Class SaleScreenTests
         Sale("ADMIN", Sub(Frm)
                           Table(Frm, "TG1", "T03")
                           For Each Item In {"I001", "I002", "I001"}
-                              Click(Tile(Find(Frm.ITE, "TBL"), Item))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), Item))
                           Next
-                          Assert.Equal("13.75", Find(Frm, "T_NET").Text)
+                          Assert.Equal("13.75", Ctl(Frm, "T_NET").Text)
                       End Sub)
         Config("POS_SPL_ITE", "FALSE")
         Assert.Equal({"I001 2 8 8", "I002 1 5 5.75"}, Lines("T03").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_qty"), r("dou_sub"), r("dou_net"))))
@@ -121,17 +113,17 @@ Public Class SaleScreenTests
             Threading.Thread.Sleep(1500)
             Config("POS_DELIVERY", "TRUE") : Config("DELIVERY_API", "http://127.0.0.1:8797")
             Sale("ADMIN", Sub(Frm)
-                              Click(Find(Frm, "B_TAKE_AWAY"))
+                              Click(Ctl(Frm, "B_TAKE_AWAY"))
                               Click(Frm.TBL_TAKE_AWAY.Controls.OfType(Of Panel).First.Controls(0))
-                              Click(Tile(Find(Frm.ITE, "TBL"), "I001"))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
                               Click(Tile(Frm.ITE_GRO.TBL, "02"))
-                              Click(Tile(Find(Frm.ITE, "TBL"), "I003"))
-                              Click(Find(Frm, "L_DONE"))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I003"))
+                              Click(Ctl(Frm, "L_DONE"))
                               CType(Tile(Frm.TAKE_AWAY.TBL, "00001"), MyTakeAway).Performclick()
-                              Assert.Equal("00001", Find(Frm, "T_OTL").Text)
-                              Assert.Equal(2, CType(Find(Frm, "DGV"), DataGridView).Rows.Count)
+                              Assert.Equal("00001", Ctl(Frm, "T_OTL").Text)
+                              Assert.Equal(2, CType(Ctl(Frm, "DGV"), DataGridView).Rows.Count)
                           End Sub, Function(Dlg)
-                                       Click(Find(Dlg, "MyUom2"))
+                                       Click(Ctl(Dlg, "MyUom2"))
                                        Return Dlg.Name = "POS_CHANGE_UOM"
                                    End Function)
         Finally
@@ -147,12 +139,12 @@ Public Class SaleScreenTests
     Public Sub EditLine_QuantityRewritesTheLine_ADeleteNeedingApprovalIsRefusedWithoutIt()
         Sale("CASHIER", Sub(Frm)
                             Table(Frm, "TG1", "T04")
-                            Click(Tile(Find(Frm.ITE, "TBL"), "I002"))
+                            Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
                             Cell(Frm, "dou_qty", 0)
                             Cell(Frm, "IMG", 0)
                         End Sub, Function(Dlg)
-                                     If Dlg.Name = "POS_CHANGE_QTY" Then Find(Dlg, "T_QTY").Text = "3" : Click(Find(Dlg, "B_OK")) : Return True
-                                     Click(Find(Dlg, "B_CANCEL"))
+                                     If Dlg.Name = "POS_CHANGE_QTY" Then Ctl(Dlg, "T_QTY").Text = "3" : Click(Ctl(Dlg, "B_OK")) : Return True
+                                     Click(Ctl(Dlg, "B_CANCEL"))
                                      Return Dlg.Name = "POS_CHECK_ADMIN"
                                  End Function)
         Assert.Equal({"I002 3 15 17.25"}, Lines("T04").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_qty"), r("dou_sub"), r("dou_net"))))
@@ -167,8 +159,8 @@ Public Class SaleScreenTests
                           Table(Frm, "TG2", "T05")
                           ' On Mono the first line of a bill enters the grid before its values do, so the
                           ' add-ons come with the second line here.
-                          Click(Tile(Find(Frm.ITE, "TBL"), "I002"))
-                          Click(Tile(Find(Frm.ITE, "TBL"), "I001"))
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
                           Assert.Equal({"Extra Egg", "Extra Cheese"}, Frm.TBL_ADD_ON.Controls.Cast(Of MyAddOn).Select(Function(x) x.ItemName))
                           Click(Frm.TBL_ADD_ON.Controls(0))
                       End Sub)
@@ -181,13 +173,13 @@ Public Class SaleScreenTests
     Public Sub Search_ItemFromTheListAndCustomerGoOnTheBill()
         Sale("ADMIN", Sub(Frm)
                           Table(Frm, "TG2", "T06")
-                          Click(Find(Frm, "B_SEARCH"))
-                          Click(Find(Frm, "B_CUS_SEARCH"))
-                          Assert.Equal("Sok Dara", Find(Frm, "T_CUS").Text)
+                          Click(Ctl(Frm, "B_SEARCH"))
+                          Click(Ctl(Frm, "B_CUS_SEARCH"))
+                          Assert.Equal("Sok Dara", Ctl(Frm, "T_CUS").Text)
                       End Sub, Function(Dlg)
-                                   Dim Grid As DataGridView = Find(Dlg, "DGV")
+                                   Dim Grid As DataGridView = Ctl(Dlg, "DGV")
                                    Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) {"I004", "C00002"}.Contains(r.Cells("var_id").Value)).Selected = True
-                                   Click(Find(Dlg, "B_OK"))
+                                   Click(Ctl(Dlg, "B_OK"))
                                    Return Dlg.Name.StartsWith("POS_DIALOG")
                                End Function)
         Assert.Equal({"I004 2.5 0.05 0.26 2.81"}, Lines("T06").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_sub"), r("dou_taxdol1"), r("dou_taxdol"), r("dou_net"))))

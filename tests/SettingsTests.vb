@@ -4,25 +4,6 @@ Imports MySql.Data.MySqlClient
 ' The settings screens: language font, tile layout, printers, the sync server's connection and the master-data pull.
 <Collection("db")>
 Public Class SettingsTests
-    Private Boxes As Integer
-
-    ' Runs Act with every message box closed as it comes up; Boxes counts them.
-    Private Sub WithBoxesClosed(Act As Action)
-        Using Tm As New Timer With {.Interval = 100}
-            AddHandler Tm.Tick, Sub()
-                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                        Boxes += 1 : Box.Close()
-                                    Next
-                                End Sub
-            Tm.Start()
-            Act()
-        End Using
-    End Sub
-
-    Private Shared Function Ctl(Frm As Control, Name As String) As Object
-        Return Frm.Controls.Find(Name, True)(0)
-    End Function
-
     Private Shared Function SyncServer() As MySqlConnectionStringBuilder
         Dim B As New MySqlConnectionStringBuilder(ConString)
         B.Database &= "_sync"
@@ -41,7 +22,7 @@ Public Class SettingsTests
                 FontName = C.SelectedItem
             Next
             CType(Ctl(Frm, "T_SIZE2"), TextBox).Text = "14"
-            WithBoxesClosed(Sub() CType(Ctl(Frm, "B_OK"), Button).PerformClick())
+            Answer(Sub() CType(Ctl(Frm, "B_OK"), Button).PerformClick(), , DialogResult.Cancel)
         End Using
         Using Frm As New Form With {.Name = "LANG_FONT"}
             POS.POS_MODULE.Load_Language(Frm)
@@ -58,7 +39,7 @@ Public Class SettingsTests
         Using Frm As New POS.POS_LAYOUT_SET
             Frm.Show()
             CType(Ctl(Frm, "T_OTL_GRO_COL"), TextBox).Text = "3"
-            WithBoxesClosed(Sub() CType(Ctl(Frm, "B_OK"), Button).PerformClick())
+            Answer(Sub() CType(Ctl(Frm, "B_OK"), Button).PerformClick(), , DialogResult.Cancel)
         End Using
         Using Strip As New POS.CTR_OTL_GRO
             Strip.LOAD_PAGE_COUNT()
@@ -73,7 +54,7 @@ Public Class SettingsTests
         Using Frm As New POS.POS_PRINTER_SET
             Frm.Show()
             CType(Ctl(Frm, "T_BILL_PRINTER"), TextBox).Text = "Bar Printer"
-            WithBoxesClosed(Sub() CType(Ctl(Frm, "B_OK"), Button).PerformClick())
+            Answer(Sub() CType(Ctl(Frm, "B_OK"), Button).PerformClick(), , DialogResult.Cancel)
         End Using
         Using Frm As New POS.POS_PRINTER_SET
             Assert.Equal("Bar Printer", CType(Ctl(Frm, "T_BILL_PRINTER"), TextBox).Text)
@@ -92,7 +73,7 @@ Public Class SettingsTests
                 CType(Ctl(Frm, "txtUsername"), TextBox).Text = S.UserID
                 CType(Ctl(Frm, "txtPassword"), TextBox).Text = S.Password
                 CType(Ctl(Frm, "cmbDatabase"), ComboBox).Text = S.Database
-                WithBoxesClosed(Sub() CType(Ctl(Frm, "MAIN"), MenuStrip).Items("M_SAVE").PerformClick())
+                Answer(Sub() Menu(Frm, "M_SAVE"), , DialogResult.Cancel)
             End Using
             Using Frm As New POS.POS_GET_MASTER
                 Frm.Show()
@@ -119,14 +100,15 @@ Public Class SettingsTests
             CType(Ctl(Frm, "txtUserName2"), TextBox).Text = S.UserID
             CType(Ctl(Frm, "txtPassword2"), TextBox).Text = S.Password
             CType(Ctl(Frm, "lblServerDB"), TextBox).Text = S.Database
-            WithBoxesClosed(Sub()
-                                CType(Ctl(Frm, "MAIN"), MenuStrip).Items("M_SAVE").PerformClick()
-                                ' The pull runs on its own thread and ends with a message box.
-                                Dim Until As Date = Now.AddSeconds(20)
-                                Do Until Boxes > 0 OrElse Now > Until
-                                    Application.DoEvents() : Threading.Thread.Sleep(20)
-                                Loop
-                            End Sub)
+            Dim Boxes As New List(Of String)
+            Answer(Sub()
+                       Menu(Frm, "M_SAVE")
+                       ' The pull runs on its own thread and ends with a message box.
+                       Dim Until As Date = Now.AddSeconds(20)
+                       Do Until Boxes.Count > 0 OrElse Now > Until
+                           Application.DoEvents() : Threading.Thread.Sleep(20)
+                       Loop
+                   End Sub, , DialogResult.Cancel, Boxes)
         End Using
         Assert.Equal({"SRV1"}, GetTable("pos_otl_gro", "var_id").AsEnumerable.Select(Function(r) CStr(r(0))).ToArray)
     End Sub

@@ -30,22 +30,20 @@ Public Class StartTests
         Dim Errors As New List(Of String), Opened As New List(Of String), Entries As New List(Of String)
         Dim OnError As Threading.ThreadExceptionEventHandler = Sub(s, e) Errors.Add(e.Exception.ToString)
         AddHandler Application.ThreadException, OnError
-        Using Main As Form = POS.Startup.MainWindow(), Tm As New Timer With {.Interval = 300}
+        Using Main As Form = POS.Startup.MainWindow()
             Main.Show()
-            ' A screen opened as a dialog is closed by the timer once it is up; the card lookup of an entry of
-            ' POS_CARD_BAL (one per action) takes its first card.
-            AddHandler Tm.Tick, Sub()
-                                    For Each Frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                        If TypeOf Frm Is DIALOG Then Frm.DialogResult = DialogResult.OK : Continue For
-                                        Opened.Add(Frm.Name) : Frm.Close()
-                                    Next
-                                End Sub
-            Tm.Start()
-            For Each Item As ToolStripItem In CType(Main.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems
-                Entries.Add(Item.Text.Split(" "c)(0))
-                Item.PerformClick()
-                Application.DoEvents()
-            Next
+            ' A screen opened as a dialog (or a message box) is closed by the timer once it is up; the card lookup of
+            ' an entry of POS_CARD_BAL (one per action) takes its first card.
+            Answer(Sub()
+                       For Each Item As ToolStripItem In CType(Main.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems
+                           Entries.Add(Item.Text.Split(" "c)(0))
+                           Item.PerformClick()
+                           Application.DoEvents()
+                       Next
+                   End Sub, Sub(Frm)
+                                If TypeOf Frm Is DIALOG Then Frm.DialogResult = DialogResult.OK : Exit Sub
+                                Opened.Add(Frm.Name) : Frm.Close()
+                            End Sub, DialogResult.None)
             Opened.AddRange(Main.MdiChildren.Select(Function(x) x.Name))
         End Using
         RemoveHandler Application.ThreadException, OnError

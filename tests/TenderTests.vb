@@ -17,12 +17,6 @@ Public Class TenderTests
         Return Dlg.GetType.Name = "MessageBoxForm"
     End Function
 
-    ' POS_CHECK_ADMIN approved by ADMIN, or cancelled.
-    Private Shared Sub Approve(Dlg As Form, Ok As Boolean)
-        Find(Dlg, "T_USER").Text = "ADMIN" : Find(Dlg, "T_PWD").Text = "admin" : Find(Dlg, "T_REASON").Text = "Asked"
-        Click(Find(Dlg, If(Ok, "B_OK", "B_CANCEL")))
-    End Sub
-
     <Fact>
     Public Sub Tender_TwoLinesPaidInTwoCurrencies_MakeOneInvoiceAndShowTheChange_TheBillIsGone()
         POS_DEF_LOC = "MAIN"
@@ -31,24 +25,17 @@ Public Class TenderTests
         Try
             Sale("ADMIN", Sub(Frm)
                               Table(Frm, "TG1", "T01")
-                              Click(Tile(Find(Frm.ITE, "TBL"), "I001"))
-                              Click(Tile(Find(Frm.ITE, "TBL"), "I002"))
-                              Click(Find(Frm, "B_TENDER"))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
+                              Click(Ctl(Frm, "B_TENDER"))
                           End Sub, Function(Dlg)
                                        If Dlg.Name = "POS_CHANGE_AMT" Then
-                                           Change.AddRange(CType(Find(Dlg, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(1).Value)))
-                                           Click(Find(Dlg, "B_OK"))
+                                           Change.AddRange(CType(Ctl(Dlg, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(1).Value)))
+                                           Click(Ctl(Dlg, "B_OK"))
                                            Return True
                                        End If
                                        ' 9.75 due: 5 USD and 20000 KHR (5 USD at 0.00025).
-                                       Dim Grid As DataGridView = Find(Dlg, "DGV")
-                                       For Each Pay In {"CASH-USD 5", "CASH-KHR 20000"}
-                                           Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = Pay.Split(" ")(0)).Cells("Amount")
-                                           Grid.BeginEdit(True)
-                                           Grid.EditingControl.Text = Pay.Split(" ")(1)
-                                           Grid.EndEdit()
-                                       Next
-                                       CType(Find(Dlg, "B_OK"), Button).PerformClick()
+                                       Tender(Dlg, "CASH-USD", "5", "CASH-KHR", "20000")
                                        Return TypeOf Dlg Is POS_TENDER_RES
                                    End Function)
         Finally
@@ -68,12 +55,12 @@ Public Class TenderTests
     <Fact>
     Public Sub Reprint_WithApproval_ShowsTheReceiptAgain()
         InsertTable("pos_ar_in", "var_id", "A-R9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
-        Sale("CASHIER", Sub(Frm) Click(Find(Frm, "B_REPRINT")), Function(Dlg)
-                                                                    If Dlg.Name = "POS_CHECK_ADMIN" Then Approve(Dlg, True) : Return True
-                                                                    Dim Grid As DataGridView = Find(Dlg, "DGV")
+        Sale("CASHIER", Sub(Frm) Click(Ctl(Frm, "B_REPRINT")), Function(Dlg)
+                                                                    If Dlg.Name = "POS_CHECK_ADMIN" Then Return Approve(Dlg)
+                                                                    Dim Grid As DataGridView = Ctl(Dlg, "DGV")
                                                                     Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "A-R9").Selected = True
-                                                                    Click(Find(Dlg, "B_OK"))
-                                                                    Click(Find(Dlg, "B_CANCEL"))
+                                                                    Click(Ctl(Dlg, "B_OK"))
+                                                                    Click(Ctl(Dlg, "B_CANCEL"))
                                                                     Return Dlg.Name = "POS_INV_LIST"
                                                                 End Function)
         Dim Receipt As Rep1.CrystalView = Previews().Single
@@ -87,16 +74,16 @@ Public Class TenderTests
         InsertTable("pos_ar_in", "var_id", "A-V9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
         Dim Approvals As Integer = 0
         Dim Status As String = ""
-        Sale("CASHIER", Sub(Frm) Click(Find(Frm, "B_VOID")), Function(Dlg)
+        Sale("CASHIER", Sub(Frm) Click(Ctl(Frm, "B_VOID")), Function(Dlg)
                                                                  If IsMessageBox(Dlg) Then Dlg.DialogResult = DialogResult.Yes : Return True
                                                                  If Dlg.Name = "POS_CHECK_ADMIN" Then Approvals += 1 : Approve(Dlg, Approvals = 2) : Return True
-                                                                 Dim Grid As DataGridView = Find(Dlg, "DGV")
+                                                                 Dim Grid As DataGridView = Ctl(Dlg, "DGV")
                                                                  Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "A-V9").Selected = True
-                                                                 Click(Find(Dlg, "B_OK"))
+                                                                 Click(Ctl(Dlg, "B_OK"))
                                                                  Status = GetTable("pos_ar_in", "var_status", Nothing, {"var_id", "=", "A-V9"})(0)(0)
                                                                  Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_id").Value = "A-V9").Selected = True
-                                                                 Click(Find(Dlg, "B_OK"))
-                                                                 Click(Find(Dlg, "B_CANCEL"))
+                                                                 Click(Ctl(Dlg, "B_OK"))
+                                                                 Click(Ctl(Dlg, "B_CANCEL"))
                                                                  Return Dlg.Name = "POS_INV_LIST"
                                                              End Function)
         Assert.Equal("Open", Status)
