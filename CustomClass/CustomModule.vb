@@ -27,7 +27,6 @@ Namespace CustomClass
             Dim Query As String = "SELECT " + Field + " FROM " + TableName + " "
             Dim ParamFields As New List(Of Object)
             Dim ParamNames As New List(Of String)
-            Dim SQL As String = ""
 
             Query = Query + WhereSQL(Cond, ParamNames, ParamFields)
 
@@ -35,22 +34,7 @@ Namespace CustomClass
                 Query += " GROUP BY " & GroupBy
             End If
 
-            If Not IsNothing(Having) Then
-                SQL = " HAVING "
-                Dim lastCtr As Integer = 0
-                For ctr As Integer = 0 To Having.Length - (Having.Length - 1) / 3 Step 3
-                    lastCtr += 1
-                    If ctr = 0 Then
-                        SQL += " " & Having(ctr) & " " & Having(ctr + 1) & "@Have" & lastCtr
-                    Else
-                        SQL += " " & Having(ctr + lastCtr - 2) & " " & Having(ctr - 1 + lastCtr) & " " & Having(ctr + lastCtr) & "@Have" & lastCtr
-                    End If
-                    ParamNames.Add("@Have" & lastCtr)
-                    ParamFields.Add(Having(ctr + lastCtr + 1))
-                Next
-
-                Query += SQL
-            End If
+            Query += WhereSQL(Having, ParamNames, ParamFields, " HAVING ", "@Have")
 
             If Not IsNothing(OrderBy) Then Query = Query & " ORDER BY " & OrderBy
 
@@ -66,70 +50,29 @@ Namespace CustomClass
             End Using
         End Function
 
-        ' The WHERE builder of GET_TABLE (POS_GET_MASTER.vb): flat triples {col, op, val, "AND", col, op, val ...},
-        ' IN / NOT IN take an array value; values become @FieldN parameters.
-        Private Function WhereSQL(Cond As Object(), ParamNames As List(Of String), ParamFields As List(Of Object)) As String
+        ' The WHERE (or HAVING) builder of GET_TABLE (POS_GET_MASTER.vb): flat triples {col, op, val, "AND", col, op, val ...},
+        ' IN / NOT IN take an array value; values become parameters named Prefix & N.
+        Private Function WhereSQL(Cond As Object(), ParamNames As List(Of String), ParamFields As List(Of Object), Optional Head As String = " WHERE ", Optional Prefix As String = "@Field") As String
             If IsNothing(Cond) OrElse Cond.Length = 0 Then Return ""
-            Dim SQL As String = " WHERE "
-            Dim CondCtr As Integer = 0
-            Dim lastCtr As Integer = 0
-            For ctr As Integer = 0 To Cond.Length - (Cond.Length - 1) / 3 Step 3
-                CondCtr = CondCtr + 1
-                lastCtr = lastCtr + 1
-                If ctr = 0 Then
-                    If UCase(Cond(ctr + 1)) = "IN" Or UCase(Cond(ctr + 1)) = "NOT IN" Then
-                        Dim Strings As Object() = Cond(ctr + 2)
-                        If Strings.Length > 0 Then
-                            For i As Integer = 0 To Strings.Length - 1
-                                If i = 0 Then
-                                    SQL = SQL & " " & Cond(ctr) & " " & Cond(ctr + 1) & "(@Field" & CondCtr
-                                    If i = Strings.Length - 1 Then SQL = SQL & ")"
-                                Else
-                                    If i = Strings.Length - 1 Then
-                                        SQL = SQL & ",@Field" & CondCtr & ")"
-                                    Else
-                                        SQL = SQL & ",@Field" & CondCtr
-                                    End If
-                                End If
-                                ParamNames.Add("@Field" & CondCtr)
-                                ParamFields.Add(Strings(i))
-                                CondCtr = CondCtr + 1
-                            Next
-                        Else
-                            SQL = SQL & " " & Cond(ctr) & " IN ('')"
-                        End If
-                    Else
-                        SQL = SQL & " " & Cond(ctr) & " " & Cond(ctr + 1) & " @Field" & CondCtr
-                        ParamNames.Add("@Field" & CondCtr)
-                        ParamFields.Add(Cond(ctr + 2))
-                    End If
+            Dim SQL As String = Head
+            For k As Integer = 0 To (Cond.Length + 1) \ 4 - 1
+                Dim i As Integer = 4 * k
+                Dim Lead As String = If(k = 0, " ", " " & Cond(i - 1) & " ") & Cond(i) & " "
+                Dim Op As String = Cond(i + 1)
+                If UCase(Op) = "IN" Or UCase(Op) = "NOT IN" Then
+                    Dim Strings As Object() = Cond(i + 2)
+                    ' An empty list becomes IN ('') as the first condition and LIKE '%%' after it, as in GET_TABLE.
+                    If Strings.Length = 0 Then SQL &= Lead & If(k = 0, "IN ('')", "LIKE '%%'") : Continue For
+                    Dim Names As New List(Of String)
+                    For Each S In Strings
+                        Names.Add(Prefix & (ParamNames.Count + 1))
+                        ParamNames.Add(Names.Last) : ParamFields.Add(S)
+                    Next
+                    SQL &= Lead & Op & "(" & String.Join(",", Names) & ")"
                 Else
-                    If UCase(Cond(ctr + lastCtr)) = "IN" Or UCase(Cond(ctr + lastCtr)) = "NOT IN" Then
-                        Dim Strings As Object() = Cond(ctr + lastCtr + 1)
-                        If Strings.Length > 0 Then
-                            For i As Integer = 0 To Strings.Length - 1
-                                If i = 0 Then
-                                    SQL = SQL & " " & Cond(ctr + lastCtr - 2) & " " & Cond(ctr - 1 + lastCtr) & " " & Cond(ctr + lastCtr) & "(@Field" & CondCtr
-                                    If i = Strings.Length - 1 Then SQL = SQL & ")"
-                                Else
-                                    If i = Strings.Length - 1 Then
-                                        SQL = SQL & ",@Field" & CondCtr & ")"
-                                    Else
-                                        SQL = SQL & ",@Field" & CondCtr
-                                    End If
-                                End If
-                                ParamNames.Add("@Field" & CondCtr)
-                                ParamFields.Add(Strings(i))
-                                CondCtr = CondCtr + 1
-                            Next
-                        Else
-                            SQL = SQL & " " & Cond(ctr + lastCtr - 2) & " " & Cond(ctr - 1 + lastCtr) & " LIKE '%%'"
-                        End If
-                    Else
-                        SQL = SQL & " " & Cond(ctr + lastCtr - 2) & " " & Cond(ctr - 1 + lastCtr) & " " & Cond(ctr + lastCtr) & " @Field" & CondCtr
-                        ParamNames.Add("@Field" & CondCtr)
-                        ParamFields.Add(Cond(ctr + lastCtr + 1))
-                    End If
+                    ParamNames.Add(Prefix & (ParamNames.Count + 1))
+                    ParamFields.Add(Cond(i + 2))
+                    SQL &= Lead & Op & " " & ParamNames.Last
                 End If
             Next
             Return SQL
