@@ -16,8 +16,8 @@ Namespace IE
         End Enum
 
         Public Enum FORM_NAME
-            EMPLOYEE
             POS_CARD
+            POS_CARD_TRAN
             POS_CARD_TYPE
             POS_LOC_ITE
             POS_OUTLET_GROUP
@@ -27,8 +27,8 @@ Namespace IE
         End Enum
 
         Private Shared ReadOnly TABLES As New Dictionary(Of FORM_NAME, String()) From {
-            {FORM_NAME.EMPLOYEE, {"ame_mt_emp"}},
             {FORM_NAME.POS_CARD, {"pos_card"}},
+            {FORM_NAME.POS_CARD_TRAN, {"pos_card_tran"}},
             {FORM_NAME.POS_CARD_TYPE, {"pos_card_type", "pos_card_ite_dis", "pos_card_ite_pmt", "pos_card_point_conv", "pos_card_ite_pri_point"}},
             {FORM_NAME.POS_LOC_ITE, {"pos_loc_ite"}},
             {FORM_NAME.POS_OUTLET_GROUP, {"pos_otl_gro"}},

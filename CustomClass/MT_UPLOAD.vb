@@ -47,9 +47,12 @@ Namespace MT
         End Sub
 
         Private Sub B_OPEN_Click(sender As Object, e As EventArgs) Handles B_OPEN.Click, L_FILE.DoubleClick
-            For Each f As String In L_FILE.SelectedItems
-                Process.Start(Path.Combine(Dir, f))
-            Next
+            Try
+                For Each f As String In L_FILE.SelectedItems
+                    Process.Start(Path.Combine(Dir, f))
+                Next
+            Catch ex As Exception
+            End Try
         End Sub
 
         Private Sub B_REMOVE_Click(sender As Object, e As EventArgs) Handles B_REMOVE.Click

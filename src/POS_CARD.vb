@@ -213,7 +213,7 @@ Public Class POS_CARD
                         ' today's date. The first row of the result is read without a count check.
                         Dim DS As DataSet = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC_NEW", "P1", T_BAL.T_2.Text.Trim, "P2", "POS", "P3", Now.Date.ToString("yyyy-MM-dd"))
                         P_DEC_AMT_FOR = ToDouble(DS.Tables(0)(0)("C_DEC_AMT"), 2)
-                        Dim RATE As Double = ToDouble(DS.Tables(0)(0)("C_RATE"), 2)
+                        Dim RATE As Double = ToDouble(DS.Tables(0)(0)("C_RATE"), P_DEC_RATE_FOR)
                         Dim VALUE As Double = ToDouble(DS.Tables(0)(0)("C_VALUE"), 2)
                         ' The functional amount is the card-currency amount times the rate, e.g.
                         ' 50 at rate 4.25 gives 212.5, rounded to P_DEC_AMT_FUN places.

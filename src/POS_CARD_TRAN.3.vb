@@ -203,13 +203,13 @@ Partial Public Class POS_CARD_TRAN
                 M_NEW.PerformClick()
             End If
         ElseIf sender Is M_IMPORT Then
-            Dim frm As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.PROC_IMPORT, IE.SYS_IE.FORM_NAME.EMPLOYEE, "Membership Card Transaction")
+            Dim frm As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.PROC_IMPORT, IE.SYS_IE.FORM_NAME.POS_CARD_TRAN, "Membership Card Transaction")
             With frm
                 .Text = "Membership Card Transaction"
                 .ShowDialog()
             End With
         ElseIf sender Is M_EXPORT Then
-            Dim frm As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.PROC_EXPORT, IE.SYS_IE.FORM_NAME.EMPLOYEE, "Membership Card Transaction")
+            Dim frm As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.PROC_EXPORT, IE.SYS_IE.FORM_NAME.POS_CARD_TRAN, "Membership Card Transaction")
             With frm
                 .Text = "Membership Card Transaction"
                 .ShowDialog()

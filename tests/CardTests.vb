@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Windows.Forms
 
 ' Membership cards: card types, cards, card transactions and POS_CARD_BAL, driven through their screens.
@@ -25,6 +26,22 @@ Public Class CardTests
 
     Private Shared Function Balance(Card As String) As Double
         Return GetTable("pos_card", "dou_amt", , {"var_id", "=", Card}).Rows(0)(0)
+    End Function
+
+    ' A new card saved on POS_CARD for the customer and type, after Fill has set the screen's other boxes; its ID.
+    Private Shared Function SaveCard(Cus As String, Type As String, Fill As Action(Of Form)) As String
+        Using Frm As New POS.POS_CARD
+            Frm.Show()
+            Menu(Frm, "M_NEW")
+            Ctl(Frm, "T_CUS").Text = Cus
+            Ctl(Frm, "T_LOC").Text = "MAIN"
+            Ctl(Frm, "T_TYPE").Text = Type
+            Ctl(Frm, "C_STATUS").SelectedIndex = 0
+            Fill(Frm)
+            Dim Said = Answer(Sub() Menu(Frm, "M_SAVE"))
+            Assert.Equal({"Saved successfully: membership card " & Ctl(Frm, "T_ID").Text}, Said)
+            Return Ctl(Frm, "T_ID").Text
+        End Using
     End Function
 
     <Fact>
@@ -71,20 +88,10 @@ Public Class CardTests
         UID = "ADMIN"
         InsertTable("ame_mt_cus", "var_id", "CPCUS", "var_name", "Pin Customer", "var_cur", "USD", "tin_inactive", 0)
         InsertTable("pos_card_type", "var_id", "CPTYPE", "var_name", "Pin Type", "tin_inactive", 0)
-        Dim ID As String
-        Using Frm As New POS.POS_CARD
-            Frm.Show()
-            Menu(Frm, "M_NEW")
-            Ctl(Frm, "T_CUS").Text = "CPCUS"
-            Ctl(Frm, "T_LOC").Text = "MAIN"
-            Ctl(Frm, "T_TYPE").Text = "CPTYPE"
-            Ctl(Frm, "C_STATUS").SelectedIndex = 0
-            Ctl(Frm, "T_PIN").Text = "4321"
-            Ctl(Frm, "T_PIN_CONFIRM").Text = "4321"
-            Dim Said = Answer(Sub() Menu(Frm, "M_SAVE"))
-            ID = Ctl(Frm, "T_ID").Text
-            Assert.Equal({"Saved successfully: membership card " & ID}, Said)
-        End Using
+        Dim ID As String = SaveCard("CPCUS", "CPTYPE", Sub(Frm)
+                                                           Ctl(Frm, "T_PIN").Text = "4321"
+                                                           Ctl(Frm, "T_PIN_CONFIRM").Text = "4321"
+                                                       End Sub)
         Assert.NotEqual("4321", GetTable("pos_card", "var_pin", , {"var_id", "=", ID}).Rows(0)(0))
         Using Frm As New POS.POS_CARD
             Frm.Show()
@@ -140,5 +147,37 @@ Public Class CardTests
         Assert.Equal({"Invalid Pin Number!"}, Said)
         Assert.Equal(50.0, Balance("BALPIN"))
         Assert.Equal(0L, GetTable("pos_card_tran", "COUNT(*)", , {"var_cardid", "=", "BALPIN"}).Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub Card_OpeningRefillInKhr_StoresTheRateAndTheFunctionalAmountItImplies()
+        UID = "ADMIN"
+        InsertTable("ame_mt_cus", "var_id", "KHRCUS", "var_name", "Riel Customer", "var_cur", "KHR", "tin_inactive", 0)
+        InsertTable("pos_card_type", "var_id", "KHRTYPE", "var_name", "Riel Type", "tin_inactive", 0)
+        Dim ID As String = SaveCard("KHRCUS", "KHRTYPE", Sub(Frm)
+                                                             Ctl(Frm, "T_BAL").T_2.Text = "KHR"
+                                                             Ctl(Frm, "T_BAL").T_1.Text = "40000"
+                                                         End Sub)
+        Dim Refill As DataRow = GetTable("pos_card_tran", "dou_amt, dou_rate, dou_funamt", , {"var_cardid", "=", ID}).Rows(0)
+        Assert.Equal({40000.0, 0.00025, 10.0}, Refill.ItemArray.Select(Function(v) CDbl(v)))
+    End Sub
+
+    <Fact>
+    Public Sub CardTran_ExportWritesItsTransactions_AndImportReadsThemBack()
+        UID = "ADMIN"
+        InsertTable("pos_card_tran", "var_id", "IETRAN", "var_cardid", "IECARD", "var_type", "Refill Amount", "dou_amt", 15, "var_status", "Open")
+        Dim FileName As String = Path.GetTempFileName
+        Using Frm As New POS.POS_CARD_TRAN
+            Frm.Show()
+            Dim Run As Action(Of Form) = Sub(Dlg)
+                                             Ctl(Dlg, "T_PATH").Text = FileName
+                                             Ctl(Dlg, "B_OK").PerformClick()
+                                         End Sub
+            Answer(Sub() Menu(Frm, "M_EXPORT"), Run)
+            Assert.Contains("[pos_card_tran]", File.ReadAllLines(FileName))
+            DeleteTable("pos_card_tran", "var_id", "=", "IETRAN")
+            Answer(Sub() Menu(Frm, "M_IMPORT"), Run)
+        End Using
+        Assert.Equal(15.0, GetTable("pos_card_tran", "dou_amt", , {"var_id", "=", "IETRAN"}).Rows(0)(0))
     End Sub
 End Class
