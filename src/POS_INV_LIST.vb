@@ -138,7 +138,7 @@ Public Class POS_INV_LIST
     ''' <summary>
     ''' Every keystroke or date change reloads the list from the database.
     ''' </summary>
-    Private Sub search_TextChanged(sender As Object, e As EventArgs) Handles T_ID.TextChanged, D_FROM.TextChanged, D_TO.TextChanged
+    Private Sub search_TextChanged(sender As Object, e As EventArgs) Handles T_ID.TextChanged, D_FROM.ValueChanged, D_TO.ValueChanged
         Call Load_INV()
     End Sub
 

@@ -29,7 +29,7 @@ Public Class POS_SHIFT_LIST
     ''' Every keystroke and every date change re-runs the procedure and rebinds the grid, so a slow
     ''' query delays typing.
     ''' </summary>
-    Private Sub search_TextChanged(sender As Object, e As EventArgs) Handles D_TO.TextChanged, D_FROM.TextChanged, T_ID.TextChanged
+    Private Sub search_TextChanged(sender As Object, e As EventArgs) Handles D_TO.ValueChanged, D_FROM.ValueChanged, T_ID.TextChanged
 
         ' Keep these arguments identical to the load call, or the first view and the filtered view
         ' will disagree.

@@ -53,8 +53,14 @@ Public Class POS_TENDER_RES
         Dim NET As Double = Fun(DT_BILL(0)("dou_net"))
         Dim REC As Double = 0
         DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) REC += ToDouble(r.Cells("Total").Value, POS_DEC_AMT))
+        Dim CHA As Double = ToDouble(REC - NET, POS_DEC_AMT)
+        ' As AR_IN_POS refuses to save a POS invoice whose change is negative.
+        If CHA < 0 Then
+            MsgBox("Pay amount is not enough!", vbExclamation, vbNullString)
+            Exit Sub
+        End If
         If Not Print_Setting() Then Exit Sub
-        Save_Invoice(REC, ToDouble(REC - NET, POS_DEC_AMT))
+        Save_Invoice(REC, CHA)
         OK_Click(sender, e)
     End Sub
 

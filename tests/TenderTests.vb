@@ -53,6 +53,55 @@ Public Class TenderTests
     End Sub
 
     <Fact>
+    Public Sub Tender_ShortOfTheBill_IsRefused_NoInvoiceIsSavedAndTheBillStays()
+        POS_DEF_LOC = "MAIN"
+        InsertTable("pos_shift", "var_id", "TS8", "var_uid_in", "ADMIN", "dat_in", Now, "var_status", "Open")
+        Dim Said As New List(Of String), StillOpen As Boolean
+        Try
+            Sale("ADMIN", Sub(Frm)
+                              Table(Frm, "TG1", "T01")
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
+                              Click(Ctl(Frm, "B_TENDER"))
+                          End Sub, Function(Dlg)
+                                       If IsMessageBox(Dlg) Then
+                                           Said.Add(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
+                                           Dlg.DialogResult = DialogResult.OK
+                                           Return True
+                                       End If
+                                       ' 9.75 due, 5 paid.
+                                       Tender(Dlg, "CASH-USD", "5")
+                                       StillOpen = Dlg.Visible
+                                       Dlg.Close()
+                                       Return TypeOf Dlg Is POS_TENDER_RES
+                                   End Function)
+            Assert.Equal({"Pay amount is not enough!"}, Said)
+            Assert.True(StillOpen)
+            Assert.Empty(GetTable("pos_ar_in", "var_id", Nothing, {"var_otlid", "=", "T01"}).Rows)
+            Assert.Equal(9.75, GetTable("pos_bill", "dou_net", Nothing, {"var_otlid", "=", "T01"})(0)(0))
+        Finally
+            DeleteTable("pos_shift", "var_id", "=", "TS8")
+            DeleteTable("pos_bill", "var_otlid", "=", "T01") : DeleteTable("pos_bill_det", "var_otlid", "=", "T01")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InvList_ADateChangeReloadsTheList_WithoutTheInvoicesOutsideTheRange()
+        InsertTable("pos_ar_in", "var_id", "A-D1", "dat_date", Now.AddDays(-5), "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
+        InsertTable("pos_ar_in", "var_id", "A-D2", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
+        Dim Listed As New List(Of String)
+        Sale("ADMIN", Sub(Frm) Click(Ctl(Frm, "B_REPRINT")), Function(Dlg)
+                                                                  Ctl(Dlg, "D_FROM").Value = Today.AddDays(-6)
+                                                                  Ctl(Dlg, "D_TO").Value = Today.AddDays(-4)
+                                                                  Listed.AddRange(CType(Ctl(Dlg, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("var_id").Value)))
+                                                                  Click(Ctl(Dlg, "B_CANCEL"))
+                                                                  Return Dlg.Name = "POS_INV_LIST"
+                                                              End Function)
+        Assert.Contains("A-D1", Listed)
+        Assert.DoesNotContain("A-D2", Listed)
+    End Sub
+
+    <Fact>
     Public Sub Reprint_WithApproval_ShowsTheReceiptAgain()
         InsertTable("pos_ar_in", "var_id", "A-R9", "dat_date", Now, "var_status", "Open", "dou_net", 5, "var_create", "ADMIN")
         Sale("CASHIER", Sub(Frm) Click(Ctl(Frm, "B_REPRINT")), Function(Dlg)
