@@ -17,30 +17,35 @@ Public Class TenderTests
         Return Dlg.GetType.Name = "MessageBoxForm"
     End Function
 
-    <Fact>
-    Public Sub Tender_TwoLinesPaidInTwoCurrencies_MakeOneInvoiceAndShowTheChange_TheBillIsGone()
+    ' Table 1 billed I001 and I002 (9.75) and tendered by ADMIN in an open shift, the tender's dialogs answered by Answer.
+    Private Shared Sub TenderTable1(Answer As Func(Of Form, Boolean))
         POS_DEF_LOC = "MAIN"
         InsertTable("pos_shift", "var_id", "TS9", "var_uid_in", "ADMIN", "dat_in", Now, "var_status", "Open")
-        Dim Change As New List(Of String)
         Try
             Sale("ADMIN", Sub(Frm)
                               Table(Frm, "TG1", "T01")
                               Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
                               Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
                               Click(Ctl(Frm, "B_TENDER"))
-                          End Sub, Function(Dlg)
-                                       If Dlg.Name = "POS_CHANGE_AMT" Then
-                                           Change.AddRange(CType(Ctl(Dlg, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(1).Value)))
-                                           Click(Ctl(Dlg, "B_OK"))
-                                           Return True
-                                       End If
-                                       ' 9.75 due: 5 USD and 20000 KHR (5 USD at 0.00025).
-                                       Tender(Dlg, "CASH-USD", "5", "CASH-KHR", "20000")
-                                       Return TypeOf Dlg Is POS_TENDER_RES
-                                   End Function)
+                          End Sub, Answer)
         Finally
             DeleteTable("pos_shift", "var_id", "=", "TS9")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Tender_TwoLinesPaidInTwoCurrencies_MakeOneInvoiceAndShowTheChange_TheBillIsGone()
+        Dim Change As New List(Of String)
+        TenderTable1(Function(Dlg)
+                         If Dlg.Name = "POS_CHANGE_AMT" Then
+                             Change.AddRange(CType(Ctl(Dlg, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(1).Value)))
+                             Click(Ctl(Dlg, "B_OK"))
+                             Return True
+                         End If
+                         ' 9.75 due: 5 USD and 20000 KHR (5 USD at 0.00025).
+                         Tender(Dlg, "CASH-USD", "5", "CASH-KHR", "20000")
+                         Return TypeOf Dlg Is POS_TENDER_RES
+                     End Function)
         Dim Inv As DataRow = GetTable("pos_ar_in", "*", Nothing, {"var_otlid", "=", "T01"}).Rows.Cast(Of DataRow).Single
         Dim ID As String = Inv("var_id")
         Assert.Equal({"Open", "MAIN", "TS9", "9.75", "10", "0.25", "0.5", "0.25"}, {"var_status", "var_locid", "var_shiftid", "dou_funnet", "dou_funpaid", "dou_funchange", "dou_funtaxdol", "dou_funsvcdol"}.Select(Function(c) Inv(c).ToString))
@@ -54,33 +59,25 @@ Public Class TenderTests
 
     <Fact>
     Public Sub Tender_ShortOfTheBill_IsRefused_NoInvoiceIsSavedAndTheBillStays()
-        POS_DEF_LOC = "MAIN"
-        InsertTable("pos_shift", "var_id", "TS8", "var_uid_in", "ADMIN", "dat_in", Now, "var_status", "Open")
         Dim Said As New List(Of String), StillOpen As Boolean
         Try
-            Sale("ADMIN", Sub(Frm)
-                              Table(Frm, "TG1", "T01")
-                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
-                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
-                              Click(Ctl(Frm, "B_TENDER"))
-                          End Sub, Function(Dlg)
-                                       If IsMessageBox(Dlg) Then
-                                           Said.Add(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
-                                           Dlg.DialogResult = DialogResult.OK
-                                           Return True
-                                       End If
-                                       ' 9.75 due, 5 paid.
-                                       Tender(Dlg, "CASH-USD", "5")
-                                       StillOpen = Dlg.Visible
-                                       Dlg.Close()
-                                       Return TypeOf Dlg Is POS_TENDER_RES
-                                   End Function)
+            TenderTable1(Function(Dlg)
+                             If IsMessageBox(Dlg) Then
+                                 Said.Add(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
+                                 Dlg.DialogResult = DialogResult.OK
+                                 Return True
+                             End If
+                             ' 9.75 due, 5 paid.
+                             Tender(Dlg, "CASH-USD", "5")
+                             StillOpen = Dlg.Visible
+                             Dlg.Close()
+                             Return TypeOf Dlg Is POS_TENDER_RES
+                         End Function)
             Assert.Equal({"Pay amount is not enough!"}, Said)
             Assert.True(StillOpen)
             Assert.Empty(GetTable("pos_ar_in", "var_id", Nothing, {"var_otlid", "=", "T01"}).Rows)
             Assert.Equal(9.75, GetTable("pos_bill", "dou_net", Nothing, {"var_otlid", "=", "T01"})(0)(0))
         Finally
-            DeleteTable("pos_shift", "var_id", "=", "TS8")
             DeleteTable("pos_bill", "var_otlid", "=", "T01") : DeleteTable("pos_bill_det", "var_otlid", "=", "T01")
         End Try
     End Sub
