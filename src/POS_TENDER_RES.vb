@@ -21,8 +21,10 @@ Public Class POS_TENDER_RES
         ' POS_TENDER's Load reads both: the POS currencies and their rates, and no earlier payment.
         DT_CUR = GetProcedure("POS_PRO_LOAD_CUR").Tables(0)
         temp_prev_met = New DataTable
-        ' B_OK_Click saves the invoice before it lets POS_TENDER's OK_Click return OK.
+        ' B_OK_Click saves the invoice before it lets POS_TENDER's OK_Click return OK; B_OK's own DialogResult
+        ' (Cancel) would close the form at the click (Mono closes a modal form as soon as it is set).
         RemoveHandler B_OK.Click, AddressOf OK_Click
+        B_OK.DialogResult = Windows.Forms.DialogResult.None
     End Sub
 
     Private Sub Form_Load_Bill(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -48,8 +50,6 @@ Public Class POS_TENDER_RES
     End Function
 
     Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
-        ' B_OK's own DialogResult (Cancel) would close the form; None keeps it open.
-        Me.DialogResult = Windows.Forms.DialogResult.None
         Dim NET As Double = Fun(DT_BILL(0)("dou_net"))
         Dim REC As Double = 0
         DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) REC += ToDouble(r.Cells("Total").Value, POS_DEC_AMT))

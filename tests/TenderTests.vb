@@ -68,8 +68,10 @@ Public Class TenderTests
                                  Return True
                              End If
                              ' 9.75 due, 5 paid.
+                             Dim Closed As Boolean
+                             AddHandler Dlg.FormClosed, Sub() Closed = True
                              Tender(Dlg, "CASH-USD", "5")
-                             StillOpen = Dlg.Visible
+                             StillOpen = Not Closed
                              Dlg.Close()
                              Return TypeOf Dlg Is POS_TENDER_RES
                          End Function)
