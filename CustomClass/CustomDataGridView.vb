@@ -81,7 +81,17 @@ Namespace CustomClass
             _Button.BringToFront()
         End Sub
 
+        ' Mono raises RowEnter at each move of the current cell, also to another column of the same row; .NET only when
+        ' the row changes. EnteredRow is the row entered last, -1 once no cell is current (rows cleared).
+        Private EnteredRow As Integer = -1
+        Protected Overrides Sub OnRowEnter(e As DataGridViewCellEventArgs)
+            If e.RowIndex = EnteredRow Then Exit Sub
+            EnteredRow = e.RowIndex
+            MyBase.OnRowEnter(e)
+        End Sub
+
         Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
+            If CurrentCell Is Nothing Then EnteredRow = -1
             MyBase.OnCurrentCellChanged(e)
             PlaceButton()
         End Sub

@@ -129,6 +129,9 @@ Partial Public Class POS_SALE_RES
             ITE.P_CUR = POS_DEF_CUR
             ITE.P_PRICE_CODE = POS_DEF_PRICECODE
         End If
+        ' The bill shown keeps its customer, price code and currency: UpdateDT_BILL_OTL writes these over its header.
+        TEMP_CUS_ID = If(IsNothing(myRow), POS_DEF_CUS_ID, NullOK(myRow("var_cusid")))
+        TEMP_CUS_NAME = T_CUS.Text : TEMP_PRICE_CODE = ITE.P_PRICE_CODE : TEMP_CUR = ITE.P_CUR
         LOAD_DATA_TO_DGV()
         SetTotalToTextbox()
         Dim _myGroup As MyGroup = (From p As MyGroup In ITE_GRO.TBL.Controls

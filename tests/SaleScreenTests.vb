@@ -185,4 +185,32 @@ Public Class SaleScreenTests
         Assert.Equal({"I004 2.5 0.05 0.26 2.81"}, Lines("T06").Select(Function(r) String.Join(" ", r("var_itemid"), r("dou_sub"), r("dou_taxdol1"), r("dou_taxdol"), r("dou_net"))))
         Assert.Equal("C00002", GetTable("pos_bill", "var_cusid", Nothing, {"var_otlid", "=", "T06"})(0)(0))
     End Sub
+
+    <Fact>
+    Public Sub ReopenedBill_KeepsItsCustomerAndPriceCodeWhenAnItemIsAdded()
+        InsertTable("pos_otl", "var_id", "T07", "var_name", "Table 7", "var_groupid", "TG2", "int_sort", 3, "tin_inactive", 0)
+        InsertTable("pos_bill", "var_otlid", "T07", "int_billid", 1, "var_type", "Dine In", "var_cusid", "C00002", "var_cusname", "Sok Dara",
+                    "var_pricecode", "VIP", "var_cur", "USD", "int_cus_count", 1, "tin_print", 0, "dat_date", Now)
+        Sale("ADMIN", Sub(Frm)
+                          Table(Frm, "TG2", "T07")
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
+                      End Sub)
+        Assert.Equal({"C00002", "Sok Dara", "VIP"}, GetTable("pos_bill", "var_cusid,var_cusname,var_pricecode", Nothing, {"var_otlid", "=", "T07"})(0).ItemArray)
+        Assert.Equal(3.5, Lines("T07").Single()("dou_price"))
+    End Sub
+
+    ' Mono raised RowEnter at each change of column, and the screen took the tap as entering the line.
+    <Fact>
+    Public Sub FirstTapOnALinesPlus_ChangesNoRowAndAddsOne()
+        InsertTable("pos_otl", "var_id", "T08", "var_name", "Table 8", "var_groupid", "TG2", "int_sort", 4, "tin_inactive", 0)
+        Sale("ADMIN", Sub(Frm)
+                          Table(Frm, "TG2", "T08")
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
+                          Dim Entered As Integer
+                          AddHandler CType(Ctl(Frm, "DGV"), DataGridView).RowEnter, Sub() Entered += 1
+                          Cell(Frm, "QTY_PLUS", 0)
+                          Assert.Equal(0, Entered)
+                      End Sub)
+        Assert.Equal(2.0, Lines("T08").Single()("dou_qty"))
+    End Sub
 End Class
