@@ -4,6 +4,7 @@
 ''' </summary>
 Public Class POS_BLUR
     Inherits Form
+    Implements IMessageFilter
 
     Public Sub New()
         FormBorderStyle = FormBorderStyle.None
@@ -12,5 +13,30 @@ Public Class POS_BLUR
         Bounds = Screen.PrimaryScreen.Bounds
         BackColor = Color.Black
         Opacity = 0.5
+    End Sub
+
+    ' Under a window manager Mono's ShowDialog makes the active window, this layer just shown, the owner of a dialog shown
+    ' without one. The screen closes this layer but never disposes its dialogs: each kept the closed layer as its owner and
+    ' let go of it only in its finalizer (Form.Dispose(False) sets Owner to Nothing), off the UI thread, when its fonts may
+    ' be finalized already. The dialogs that get messages while this layer is up let go of it here when it closes.
+    Private ReadOnly Owned As New HashSet(Of Form)
+
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        Dim f As Form = TryCast(Control.FromHandle(m.HWnd)?.TopLevelControl, Form)
+        If f IsNot Nothing AndAlso f.Owner Is Me Then Owned.Add(f)
+        Return False
+    End Function
+
+    Protected Overrides Sub OnShown(e As EventArgs)
+        Application.AddMessageFilter(Me)
+        MyBase.OnShown(e)
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        Application.RemoveMessageFilter(Me)
+        For Each f As Form In Owned
+            f.Owner = Nothing
+        Next
+        MyBase.OnFormClosed(e)
     End Sub
 End Class
