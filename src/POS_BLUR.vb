@@ -15,15 +15,15 @@ Public Class POS_BLUR
         Opacity = 0.5
     End Sub
 
-    ' Under a window manager Mono's ShowDialog makes the active window, this layer just shown, the owner of a dialog shown
-    ' without one. The screen closes this layer but never disposes its dialogs: each kept the closed layer as its owner and
-    ' let go of it only in its finalizer (Form.Dispose(False) sets Owner to Nothing), off the UI thread, when its fonts may
-    ' be finalized already. The dialogs that get messages while this layer is up let go of it here when it closes.
+    ' Mono's ShowDialog makes the active window the owner of a dialog shown without one: this layer, or a dialog under it
+    ' that shows another. The screens never dispose their dialogs, so each kept that owner and let go of it only in its
+    ' finalizer (Form.Dispose(False) sets Owner to Nothing), off the UI thread, when the owner's fonts may be finalized
+    ' already. The dialogs that get messages while this layer is up let go of their owner here, once closed, when it closes.
     Private ReadOnly Owned As New HashSet(Of Form)
 
     Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         Dim f As Form = TryCast(Control.FromHandle(m.HWnd)?.TopLevelControl, Form)
-        If f IsNot Nothing AndAlso f.Owner Is Me Then Owned.Add(f)
+        If f IsNot Nothing AndAlso f.Owner IsNot Nothing Then Owned.Add(f)
         Return False
     End Function
 
@@ -34,7 +34,7 @@ Public Class POS_BLUR
 
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
         Application.RemoveMessageFilter(Me)
-        For Each f As Form In Owned
+        For Each f As Form In Owned.Where(Function(x) Not x.Visible)
             f.Owner = Nothing
         Next
         MyBase.OnFormClosed(e)
