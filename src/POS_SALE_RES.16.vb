@@ -309,6 +309,9 @@ Partial Public Class POS_SALE_RES
         T_CARD.Text = ""
         ITE.P_CUR = TAKE_AWAY.OTL_SELECTED.DS.Tables(0)(0).Item("var_cur")
         ITE.P_PRICE_CODE = TAKE_AWAY.OTL_SELECTED.DS.Tables(0)(0).Item("var_pricecode")
+        ' The order keeps its customer, price code and currency: UpdateDT_BILL_TAKE_AWAY writes these over its header.
+        TEMP_CUS_ID = NullOK(TAKE_AWAY.OTL_SELECTED.DS.Tables(0)(0).Item("var_cusid"))
+        TEMP_CUS_NAME = T_CUS.Text : TEMP_PRICE_CODE = ITE.P_PRICE_CODE : TEMP_CUR = ITE.P_CUR
         TBL_TAKE_AWAY.Visible = False
         TBL_ITE.Visible = True
         L_DONE.Visible = True
