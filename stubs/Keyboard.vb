@@ -102,11 +102,7 @@ Namespace DevComponents.DotNetBar.Keyboard
 
         Private Sub Key_Click(sender As Object, e As EventArgs)
             Dim k As Key = sender.Tag
-            If k.Info <> "" AndAlso Target IsNot Nothing Then
-                Target.FindForm()?.Activate()
-                Target.Focus()
-                SendKeys.SendWait(k.Info)
-            End If
+            If k.Info <> "" AndAlso Target IsNot Nothing Then TypeKey(k.Info)
             Dim NextLayout As Integer = If(k.Layout2 >= 0 AndAlso LastKey IsNot Nothing AndAlso LastKey.Caption = k.Caption AndAlso
                 (Now - LastTime).TotalMilliseconds <= SystemInformation.DoubleClickTime, k.Layout2, k.Layout)
             LastKey = k : LastTime = Now
@@ -117,36 +113,65 @@ Namespace DevComponents.DotNetBar.Keyboard
                 BuildKeys()
             End If
         End Sub
+
+        ' Sends a key as the messages of a real one (key down, its character, key up) to the control that has the focus
+        ' inside the target, the target itself when it is that control, so its KeyDown, KeyPress and KeyUp handlers run
+        ' before it takes the key: SendKeys finds no active window under Xvfb with no window manager. Keys with Ctrl,
+        ' Shift or Alt still go through SendKeys.
+        Private Sub TypeKey(Info As String)
+            Dim C As Control = Target
+            Do While TypeOf C Is ContainerControl AndAlso CType(C, ContainerControl).ActiveControl IsNot Nothing
+                C = CType(C, ContainerControl).ActiveControl
+            Loop
+            Dim Named As Keys
+            If "^+%".Contains(Info(0)) Then
+                C.Focus() : SendKeys.SendWait(Info)
+            ElseIf Info Like "{*}" AndAlso [Enum].TryParse(Info.Trim("{"c, "}"c).Replace("BACKSPACE", "Back"), True, Named) Then
+                Send(C, Named, If(Named = Keys.Back OrElse Named = Keys.Enter, ChrW(Named), ""))
+            Else
+                For Each Ch As Char In System.Text.RegularExpressions.Regex.Replace(Info, "{(.)}", "$1")
+                    Send(C, Keys.None, Ch)
+                Next
+            End If
+        End Sub
+
+        Private Shared Sub Send(C As Control, Key As Keys, Ch As String)
+            For Each Msg As Integer In If(Ch = "", {&H100, &H101}, {&H100, &H102, &H101}) ' WM_KEYDOWN, WM_CHAR, WM_KEYUP
+                Dim M As Message = Message.Create(C.Handle, Msg, New IntPtr(If(Msg = &H102, AscW(Ch), CInt(Key))), IntPtr.Zero)
+                C.WindowTarget.OnMessage(M)
+            Next
+        End Sub
     End Class
 
     ''' <summary>The keyboard component of a form: ShowKeyboard floats it at FloatingLocation.</summary>
     Public Class TouchKeyboard
         Inherits System.ComponentModel.Component
 
-        Public ReadOnly KeyboardControl As New KeyboardControl With {.Dock = DockStyle.Fill}
+        Public ReadOnly KeyboardControl As New KeyboardControl
         Public Property FloatingSize As New Size(770, 310)
         Public Property FloatingLocation As Point
         Public Property Location As Point
         Public Property Text As String = ""
-        Private ReadOnly Host As New Form With {.FormBorderStyle = FormBorderStyle.None, .ShowInTaskbar = False, .TopMost = True, .StartPosition = FormStartPosition.Manual}
+        ' A drop-down, not a form: under Mono a modal screen lets no click through to another form, and a tap on a
+        ' drop-down leaves the focus where it is.
+        Private ReadOnly Host As New ToolStripDropDown With {.AutoClose = False, .Padding = Padding.Empty}
 
         Public Sub New()
-            Host.Controls.Add(KeyboardControl)
+            Host.Items.Add(New ToolStripControlHost(KeyboardControl) With {.AutoSize = False, .ControlAlign = ContentAlignment.TopLeft, .Margin = Padding.Empty, .Padding = Padding.Empty})
+            Host.PerformLayout() ' parents the keys to the drop-down: KeyboardControl.Visible, which screens test, reads False until shown
         End Sub
 
         Public Sub ShowKeyboard(target As Control, Optional style As TouchKeyboardStyle = TouchKeyboardStyle.Default)
             KeyboardControl.Target = target
-            Host.Bounds = New Rectangle(FloatingLocation, FloatingSize)
-            Host.Show()
+            Host.Items(0).Size = FloatingSize
+            Host.Show(FloatingLocation)
             Dim Frm As Form = target.FindForm()
             If Frm IsNot Nothing Then RemoveHandler Frm.FormClosed, AddressOf Owner_Closed : AddHandler Frm.FormClosed, AddressOf Owner_Closed
-            Frm?.Activate()
-            target.Focus()
         End Sub
 
         ' The keyboard goes with the form it types into.
         Private Sub Owner_Closed(sender As Object, e As FormClosedEventArgs)
-            Host.Close()
+            Host.Dispose()
         End Sub
 
         Public Sub HideKeyboard()

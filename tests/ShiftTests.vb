@@ -32,6 +32,22 @@ Public Class ShiftTests
     End Sub
 
     <Fact>
+    Public Sub ShiftOpen_KeypadKeysReachTheFocusedAmountThroughItsKeyPress()
+        UID = "ADMIN"
+        Using Frm As New POS.POS_SHIFT_OPEN
+            Frm.Show()
+            Dim Box As TextBox = Frm.Controls.Find("USD", True).OfType(Of TextBox).First
+            Box.Focus()
+            Dim Keys As Control = Ctl(Frm, "TouchKeyboard1").KeyboardControl
+            ' The second dot is refused by the screen's KeyPress handler, Bcks takes the last 0 off.
+            For Each Caption In {"5", ".", ".", "00", "Bcks"}
+                Keys.Controls.Cast(Of Button).First(Function(b) b.Text = Caption).PerformClick()
+            Next
+            Assert.Equal("5.0", Box.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ShiftListEdit_WritesTheCountedCashAndClosesTheShift()
         UID = "ADMIN"
         InsertTable("pos_shift", "var_id", "T_S1", "var_uid_in", UID, "dat_in", Now, "var_status", "Open", "dou_in_total", 10)
