@@ -186,9 +186,18 @@ Namespace CustomClass
 
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
             If e.KeyCode = Keys.Delete AndAlso IsAllowUserToDeleteCells AndAlso Not IsCurrentCellInEditMode Then
-                For Each c As DataGridViewCell In SelectedCells
-                    If Not c.ReadOnly AndAlso Not c.OwningRow.IsNewRow Then c.Value = Nothing
-                Next
+                ' Whole rows selected (by their headers) go; otherwise the selected cells are cleared. A bound row goes from
+                ' its list: Mono's Rows.Remove takes a bound grid's last row and leaves the data.
+                If SelectedRows.Count > 0 Then
+                    For Each r As DataGridViewRow In SelectedRows
+                        If r.IsNewRow Then Continue For
+                        If DataSource Is Nothing Then Rows.Remove(r) Else CType(BindingContext(DataSource, DataMember), CurrencyManager).RemoveAt(r.Index)
+                    Next
+                Else
+                    For Each c As DataGridViewCell In SelectedCells
+                        If Not c.ReadOnly AndAlso Not c.OwningRow.IsNewRow Then c.Value = Nothing
+                    Next
+                End If
             End If
             MyBase.OnKeyDown(e)
         End Sub

@@ -59,6 +59,24 @@ Public Class SetupTests
     End Sub
 
     <Fact>
+    Public Sub PosLocIte_DeleteOnASelectedLine_RemovesItAndTheSaveWritesOneLineFewer()
+        UID = "ADMIN"
+        InsertTable("pos_loc_ite", "var_locid", "MAIN", "var_itemid", "I001", "var_locid_ite", "MAIN")
+        InsertTable("pos_loc_ite", "var_locid", "MAIN", "var_itemid", "I002", "var_locid_ite", "MAIN")
+        Using Frm As New POS.POS_LOC_ITE
+            Frm.Show()
+            Ctl(Frm, "T_ID").Text = "MAIN"
+            Frm.Load_Item()
+            Dim DGV As DataGridView = Ctl(Frm, "DGV")
+            DGV.Rows(0).Selected = True
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(DGV, {New KeyEventArgs(Keys.Delete)})
+            Assert.Equal(1, Answer(Sub() Menu(Frm, "M_SAVE")).Count)
+        End Using
+        Assert.Equal({"I002"}, GetTable("pos_loc_ite", "var_itemid", , {"var_locid", "=", "MAIN"}).AsEnumerable.Select(Function(r) r(0)))
+        DeleteTable("pos_loc_ite", "var_locid", "=", "MAIN")
+    End Sub
+
+    <Fact>
     Public Sub PosOtlGro_NewThenGridEdit_ReadsBackInGridOrder()
         UID = "ADMIN"
         Using Frm As New POS.POS_OTL_GRO
