@@ -6,7 +6,7 @@ CREATE TABLE ame_stock_move (var_doc VARCHAR(50) NOT NULL, var_locid VARCHAR(50)
   dou_qty DOUBLE, PRIMARY KEY (var_doc, var_locid, var_iteid));
 
 -- The invoice grid, in the column order the form reads by index: 0-10 the line (AR_IN_POS.6.vb Calculate_Detail),
--- 13-15 the tax bases Calculate_Tax copies, 16 the SCT flag it groups by, 18-28 what Insert_Detail saves.
+-- 13-15 the tax bases Calculate_Tax copies (AR_IN_POS.11.vb sets them), 16 the SCT flag it groups by, 18-28 what Insert_Detail saves.
 INSERT INTO ame_sys_grid (var_keyword, int_line, var_name, var_header, int_width, tin_check, tin_readonly) VALUES
   ('AR-IN-POS', 1, 'Item Id', 'Item Id', 100, 0, 0), ('AR-IN-POS', 2, 'Item Name', 'Item Name', 180, 0, 1),
   ('AR-IN-POS', 3, 'Description', 'Description', 150, 0, 0), ('AR-IN-POS', 4, 'Uom Id', 'UOM', 60, 0, 0),

@@ -58,10 +58,20 @@ Partial Public Class AR_IN_POS
     ''' Item and unit status of a line (1 when it exists, 0 when not), which the save checks; a line
     ''' on an account needs no item. A new line starts with no discount, service, taxes or order
     ''' (Insert_Detail saves these cells into number columns, which take no empty value).
+    ''' Calculate_Tax copies cells 7-9 (here Disc %, Disc and SVC %) into the VAT, SCT and SVC Base
+    ''' cells 13-15, and Insert_Detail puts each total on the last line whose base is above 0: a base
+    ''' becomes what the line adds to that total in Calculate_Tax (SCT from lines with SCT ticked,
+    ''' VAT and service charge from the others).
     ''' </summary>
     Private Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
         If e.RowIndex < 0 OrElse COL_STA Is Nothing Then Exit Sub
         Dim Name As String = DGV.Columns(e.ColumnIndex).Name
+        If Name.EndsWith(" Base") Then
+            With DGV.Rows(e.RowIndex)
+                Dim Sct As Boolean = ToBoolean(.Cells("WHT").Value)
+                .Cells(e.ColumnIndex).Value = If(Sct = (Name = "SCT Base"), ToDouble(.Cells(If(Sct = Tax_Bf_Disc, Col_Net, Col_Sub)).Value, P_DEC_AMT_FOR), 0.0)
+            End With
+        End If
         If Name <> "Item Id" AndAlso Name <> "Uom Id" AndAlso Name <> "Account Id" Then Exit Sub
         With DGV.Rows(e.RowIndex)
             Dim Ite As String = NullOK(.Cells(COL_ITE_ID.Index).Value).Trim

@@ -77,7 +77,7 @@ Partial Public Class AR_IN_POS
         End If
 
         ' A Double in an If is true when it is non-zero. The whole invoice VAT in functional
-        ' currency is added to the detail row of the last grid line with a positive net.
+        ' currency is added to the detail row of the last grid line with a positive VAT base (cell 13).
         If VAT_AMT_FOR Then
             Dim TAX_DR As DataRow = (From dr As DataRow In Ds.Tables(1).Rows Where dr.Item("int_row") = VAT_ROW.Index).LastOrDefault
             If Not IsNothing(TAX_DR) Then TAX_DR.Item("dou_funtaxdol") = ToDouble(ToDouble(TAX_DR.Item("dou_funtaxdol")) + VAT_AMT_FUN, P_DEC_AMT_FUN)

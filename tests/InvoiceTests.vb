@@ -99,6 +99,27 @@ Public Class InvoiceTests
     End Sub
 
     <Fact>
+    Public Sub VatAndServiceCharge_SaveOnTheLines_AndPostBalanced()
+        Using Frm = NewInvoice("ARI2", 3, "ARI2", 1)
+            For Each Tax In {"B_VAT=10", "B_SVC=5"}
+                Answer(Sub() Ctl(Frm, Tax.Split("=")(0)).PerformClick(), Sub(Dlg)
+                                                                          CType(Dlg, SYS_DISC).T_PER.Text = Tax.Split("=")(1)
+                                                                          Dlg.DialogResult = DialogResult.OK
+                                                                      End Sub)
+            Next
+            Pay(Frm, "ARCASH1", "7")
+            Dim ID As String = Saved(Frm)
+            ' 10 % VAT and 5 % service charge of the 6.00 sold, on the detail rows as in the header and the journal.
+            Assert.Equal({0.6, 0.3}, GetTable("pos_ar_in_det", "SUM(dou_funtaxdol),SUM(dou_funsvcdol)", , {"var_id", "=", ID})(0).ItemArray)
+            Answer(Sub() Menu(Frm, "M_ACTION_1"))
+            Dim JE As String = GetTable("pos_ar_in", "int_jid", , {"var_id", "=", ID})(0)(0).ToString
+            Dim Lines As DataTable = GetTable("ame_gl_je_det", "var_desc,dou_debit,dou_credit", "int_line", {"var_id", "=", JE})
+            Assert.Equal({"Cash USD", 7.0, 0.0, "Cash", 0.0, 0.1, "Revenue", 0.0, 6.0, "VAT", 0.0, 0.6, "Service charge", 0.0, 0.3},
+                         Lines.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PaymentInTwoCurrencies_IsKeptWithTheRates()
         Using Frm = NewInvoice("ARI1", 2, "ARI2", 3)
             ' 5 USD and 20000 KHR (5 USD at 0.00025).
