@@ -128,6 +128,14 @@ Namespace CustomClass
             MyBase.OnCellParsing(e)
         End Sub
 
+        ' Mono commits typed text with the converter of the cell's current value, not through CellParsing: a whole number
+        ' set from code (0) refuses 2.25 and the cell stays in edit mode. A decimal column's number is edited as a Double.
+        Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
+            MyBase.OnCellBeginEdit(e)
+            Dim C As DataGridViewCell = Rows(e.RowIndex).Cells(e.ColumnIndex)
+            If Not e.Cancel AndAlso IsNumberDoubleIndex.Contains(e.ColumnIndex) AndAlso IsNumeric(C.Value) AndAlso Not TypeOf C.Value Is Double Then C.Value = CDbl(C.Value)
+        End Sub
+
         ' Mono raises CellValueChanged again when a handler sets a cell to an equal value (a new box), .NET does not:
         ' the screens' handlers that copy a row onto itself would recurse without end. A value set from code on the
         ' cell being edited (a lookup's pick) goes into its editing control, or Mono's EndEdit writes the typed text back.

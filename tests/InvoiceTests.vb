@@ -120,6 +120,18 @@ Public Class InvoiceTests
     End Sub
 
     <Fact>
+    Public Sub DecimalPrice_TypedInTheGrid_IsTheLinesPrice()
+        ' I003 has no price in the customer's price code: its line starts at 0.
+        Using Frm = NewInvoice("I003", 2)
+            Frm.DGV.CurrentCell = Frm.DGV.Rows(0).Cells("Price")
+            Frm.DGV.BeginEdit(True)
+            Frm.DGV.EditingControl.Text = "2.25"
+            Frm.DGV.EndEdit()
+            Assert.Equal({2.25, 4.5}, {Frm.DGV.Rows(0).Cells("Price").Value, Frm.DGV.Rows(0).Cells("Amount").Value})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PaymentInTwoCurrencies_IsKeptWithTheRates()
         Using Frm = NewInvoice("ARI1", 2, "ARI2", 3)
             ' 5 USD and 20000 KHR (5 USD at 0.00025).
