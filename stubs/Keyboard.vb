@@ -115,14 +115,17 @@ Namespace DevComponents.DotNetBar.Keyboard
         End Sub
 
         ' Sends a key as the messages of a real one (key down, its character, key up) to the control that has the focus
-        ' inside the target, the target itself when it is that control, so its KeyDown, KeyPress and KeyUp handlers run
-        ' before it takes the key: SendKeys finds no active window under Xvfb with no window manager. Keys with Ctrl,
-        ' Shift or Alt still go through SendKeys.
+        ' (when none of the program has it, to the one inside the target, the target itself when it is that control), so
+        ' its KeyDown, KeyPress and KeyUp handlers run before it takes the key: SendKeys finds no active window under Xvfb
+        ' with no window manager. Keys with Ctrl, Shift or Alt still go through SendKeys.
         Private Sub TypeKey(Info As String)
-            Dim C As Control = Target
-            Do While TypeOf C Is ContainerControl AndAlso CType(C, ContainerControl).ActiveControl IsNot Nothing
-                C = CType(C, ContainerControl).ActiveControl
-            Loop
+            Dim C As Control = FocusedControl()
+            If C Is Nothing Then
+                C = Target
+                Do While TypeOf C Is ContainerControl AndAlso CType(C, ContainerControl).ActiveControl IsNot Nothing
+                    C = CType(C, ContainerControl).ActiveControl
+                Loop
+            End If
             Dim Named As Keys
             If "^+%".Contains(Info(0)) Then
                 C.Focus() : SendKeys.SendWait(Info)
@@ -134,6 +137,16 @@ Namespace DevComponents.DotNetBar.Keyboard
                 Next
             End If
         End Sub
+
+        <System.Runtime.InteropServices.DllImport("user32")>
+        Private Shared Function GetFocus() As IntPtr
+        End Function
+
+        ' The control that has the keyboard focus: user32's GetFocus, kept by Mono's Windows Forms in its XplatUI.
+        Private Shared Function FocusedControl() As Control
+            Dim Xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+            Return Control.FromHandle(If(Xplat Is Nothing, GetFocus(), CType(Xplat.GetMethod("GetFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing), IntPtr)))
+        End Function
 
         Private Shared Sub Send(C As Control, Key As Keys, Ch As String)
             For Each Msg As Integer In If(Ch = "", {&H100, &H101}, {&H100, &H102, &H101}) ' WM_KEYDOWN, WM_CHAR, WM_KEYUP
@@ -153,11 +166,16 @@ Namespace DevComponents.DotNetBar.Keyboard
         Public Property Location As Point
         Public Property Text As String = ""
         ' A drop-down, not a form: under Mono a modal screen lets no click through to another form, and a tap on a
-        ' drop-down leaves the focus where it is.
+        ' drop-down leaves the focus where it is. Its bar above the keys has the keyboard's own Close.
         Private ReadOnly Host As New ToolStripDropDown With {.AutoClose = False, .Padding = Padding.Empty}
 
         Public Sub New()
-            Host.Items.Add(New ToolStripControlHost(KeyboardControl) With {.AutoSize = False, .ControlAlign = ContentAlignment.TopLeft, .Margin = Padding.Empty, .Padding = Padding.Empty})
+            Dim Bar As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+            Bar.Items.Add(New ToolStripButton("Close", Nothing, Sub() HideKeyboard()) With {.Alignment = ToolStripItemAlignment.Right})
+            Dim Frame As New Panel
+            KeyboardControl.Dock = DockStyle.Fill
+            Frame.Controls.AddRange({KeyboardControl, Bar})
+            Host.Items.Add(New ToolStripControlHost(Frame) With {.AutoSize = False, .ControlAlign = ContentAlignment.TopLeft, .Margin = Padding.Empty, .Padding = Padding.Empty})
             Host.PerformLayout() ' parents the keys to the drop-down: KeyboardControl.Visible, which screens test, reads False until shown
         End Sub
 

@@ -213,4 +213,21 @@ Public Class SaleScreenTests
                       End Sub)
         Assert.Equal(2.0, Lines("T08").Single()("dou_qty"))
     End Sub
+
+    ' The note drop-down sits outside the item grid that the keyboard is shown for: the keys go to the focused note box.
+    <Fact>
+    Public Sub LineNote_TypedOnTheKeyboardKeys_IsSavedByDone()
+        InsertTable("pos_otl", "var_id", "T09", "var_name", "Table 9", "var_groupid", "TG2", "int_sort", 5, "tin_inactive", 0)
+        Sale("ADMIN", Sub(Frm)
+                          Table(Frm, "TG2", "T09")
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
+                          Cell(Frm, "var_desc", 0)
+                          Dim Keys As Control = Ctl(Frm, "TouchKeyboard1").KeyboardControl
+                          For Each Caption In {"n", "o", " ", "i", "c", "e"}
+                              Keys.Controls.Cast(Of Button).First(Function(b) b.Text = Caption).PerformClick()
+                          Next
+                          Click(Ctl(Frm, "popup2").Items(0).Control.Controls.Find("DONE", True)(0))
+                      End Sub)
+        Assert.Equal("no ice", Lines("T09").Single()("var_desc"))
+    End Sub
 End Class
