@@ -183,6 +183,10 @@ Namespace DevComponents.DotNetBar.Keyboard
             KeyboardControl.Target = target
             Host.Items(0).Size = FloatingSize
             Host.Show(FloatingLocation)
+            ' Under Mono a shown drop-down takes the keyboard (Application.KeyboardCapture) and drops the real keys of a
+            ' focused control that is not on a tool strip; the keys here are tapped, so the real ones stay with the focus.
+            Dim Active As Reflection.PropertyInfo = GetType(ToolStrip).GetProperty("KeyboardActive", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If Active IsNot Nothing Then Active.SetValue(Host, False)
             Dim Frm As Form = target.FindForm()
             If Frm IsNot Nothing Then RemoveHandler Frm.FormClosed, AddressOf Owner_Closed : AddHandler Frm.FormClosed, AddressOf Owner_Closed
         End Sub
