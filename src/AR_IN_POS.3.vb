@@ -93,10 +93,10 @@ Partial Public Class AR_IN_POS
                     IN_ID = T_ID.Text.Trim
                 Else
                     ' P3 = 0 gives the candidate ID for the chosen prefix. If it already exists in
-                    ' ame_ar_in the save stops; otherwise P3 = 1 fetches the ID that is stored.
+                    ' pos_ar_in the save stops; otherwise P3 = 1 fetches the ID that is stored.
                     IN_ID = GetFunction("AME_FUN_PREFIX_CUSTOM", "P1", C_PREFIX.SelectedValue, "P2", "AR-POS", "P3", 0)
 
-                    If Exist("ame_ar_in", "var_id", _
+                    If Exist("pos_ar_in", "var_id", _
                          New Object() {"var_id", "=", IN_ID}, New String() {"sales", IN_ID}, True) = True Then Exit Sub
                     IN_ID = GetFunction("AME_FUN_PREFIX_CUSTOM", "P1", C_PREFIX.SelectedValue, "P2", "AR-POS", "P3", 1)  ' Get ID Max+1
                 End If
