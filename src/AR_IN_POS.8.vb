@@ -159,7 +159,7 @@ Partial Public Class AR_IN_POS
                         D.Pro_Param.Add(TXT_GRID.Text.Trim)
                         D.Pro_Param.Add("TRUE")
                     Case "Location Id"
-                        Me.CTRL = CTRL_KEYPRESS.T_LOC
+                        Me.CTRL = CTRL_KEYPRESS.T_LOC_DET
                         D.Pro_ProcedureName = "AME_PRO_DIALOG_MT_LOC"
                         D.Pro_Param.Add(TXT_GRID.Text.Trim)
                         D.Pro_Param.Add("TRUE")
@@ -305,8 +305,8 @@ Partial Public Class AR_IN_POS
                     Me.T_STA_NAME.Text = rowSelect.Cells(1).Value
                     F.Close()
                 Case CTRL_KEYPRESS.T_LOC_DET
-                    Me.T_LOC.Text = rowSelect.Cells(0).Value
-                    Me.T_LOC_NAME.Text = rowSelect.Cells(1).Value
+                    Dim ROW As DataGridViewRow = Me.DGV.Rows(Me.DGV.CurrentCell.RowIndex)
+                    ROW.Cells("Location Id").Value = rowSelect.Cells(0).Value
                     F.Close()
                 Case CTRL_KEYPRESS.T_ITE
                     ' Fills the row the same way as the Item Id case of BTN_GRID_Click. Change
