@@ -63,7 +63,7 @@ Public Class CTR_ITE
 
             ' The add order fixes each tile's index in TBL.Controls, which MyPage1_Click_Page uses
             ' to pair tiles with data rows.
-            TBL.Controls.Add(CTR, _ITE - 1, 0)
+            TBL.Controls.Add(CTR, (_ITE - 1) Mod COL_COUNT, (_ITE - 1) \ COL_COUNT)
         Next
     End Sub
 
