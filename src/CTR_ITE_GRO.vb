@@ -47,7 +47,7 @@ Public Class CTR_ITE_GRO
             MyPage1.PAGE_COUNT = PAGE_COUNT
             MyPage1_Click_Page(1, PAGE_COUNT)
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -93,6 +93,7 @@ Public Class CTR_ITE_GRO
                 MyPage1.Visible = True
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
