@@ -65,7 +65,7 @@ Public Class CTR_OTL
             otl.Text = "ITE_" & i
             otl.Image = Nothing
             otl.Dock = DockStyle.Fill
-            TBL.Controls.Add(otl, i - 1, 0)
+            TBL.Controls.Add(otl, (i - 1) Mod COL_COUNT, (i - 1) \ COL_COUNT)
 
         Next
         If PAGE_COUNT = 1 Then
