@@ -53,6 +53,7 @@ Public Class CTR_OTL_GRO
                 MyPage1.Visible = True
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -88,6 +89,7 @@ Public Class CTR_OTL_GRO
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
