@@ -58,7 +58,7 @@ Public Class CTR_TAKE_AWAY
             CTR.Text = "ITE_" & I
             CTR.Image = Nothing
             CTR.Dock = DockStyle.Fill
-            TBL.Controls.Add(CTR, I - 1, 0)
+            TBL.Controls.Add(CTR, (I - 1) Mod COL_COUNT, (I - 1) \ COL_COUNT)
         Next
         ' With one page the pager is hidden and the bottom padding stands in for it.
         If PAGE_COUNT = 1 Then
