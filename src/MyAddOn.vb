@@ -1,6 +1,13 @@
 Public Class MyAddOn
     Inherits Label
     Private IsEnter As Boolean = False
+    Private _OWN_FONT As Font = Nothing
+    Private Sub Apply_Font_Style(ByVal style As FontStyle)
+        Dim oldFont As Font = _OWN_FONT
+        _OWN_FONT = New Font(Font.FontFamily, Font.Size, style)
+        Font = _OWN_FONT
+        If oldFont IsNot Nothing Then oldFont.Dispose()
+    End Sub
     Public No_Disc As Boolean = False
     Public Is_VAT As Boolean = False
     Public Is_SCT As Boolean = False
@@ -25,7 +32,7 @@ Public Class MyAddOn
     End Sub
     Protected Overrides Sub OnMouseEnter(e As EventArgs)
         ' Each hover creates a new bold Font from the current family and size.
-        Font = New Font(Font.FontFamily, Font.Size, FontStyle.Bold)
+        Apply_Font_Style(FontStyle.Bold)
         IsEnter = True
         BackColor = POS_COLOR1
         ForeColor = Color.White
@@ -53,7 +60,7 @@ Public Class MyAddOn
         IsEnter = False
         BackColor = Color.White
         ForeColor = POS_COLOR2
-        Font = New Font(Font.FontFamily, Font.Size, FontStyle.Regular)
+        Apply_Font_Style(FontStyle.Regular)
         MyBase.OnMouseLeave(e)
     End Sub
     Private _TEXT_COLOR1 As System.Drawing.Color = Color.White
