@@ -33,7 +33,9 @@ Public Class MyOtl
                 If Menu.OTL_SELECTED.Name = Me.Name Then CL_CLOR = POS_COLOR1
             End If
         End If
-        pe.Graphics.DrawRectangle(New Pen(CL_CLOR), 0, 0, Me.Width - 1, Me.Height - 1)
+        Using pn As New Pen(CL_CLOR)
+            pe.Graphics.DrawRectangle(pn, 0, 0, Me.Width - 1, Me.Height - 1)
+        End Using
         ' The bottom three text heights are reserved: one for the name and two for the time. With
         ' Height 150 and text height 20, the name band starts at y 88 and the time band at y 108,
         ' 40 high.
@@ -42,15 +44,20 @@ Public Class MyOtl
         ' A default DateTime start means the table is free. The same colour is used again for the
         ' time text.
         If DAT_START = New DateTime Then CL_CLOR = POS_COLOR2 Else CL_CLOR = POS_COLOR1
-        pe.Graphics.FillRectangle(New SolidBrush(CL_CLOR), recText_Name)
-        pe.Graphics.DrawString(Me.Text, myFont, New SolidBrush(Color.White), recText_Name, _sf)
+        Using br As New SolidBrush(CL_CLOR)
+            pe.Graphics.FillRectangle(br, recText_Name)
+        End Using
+        pe.Graphics.DrawString(Me.Text, myFont, Brushes.White, recText_Name, _sf)
         Dim MITime As String = If(DAT_START = New DateTime, "Available", DAT_START.ToString("dd-MMM-yyyy hh:mm:ss tt"))
-        pe.Graphics.DrawString(MITime, myFont, New SolidBrush(CL_CLOR), recText_Time, _sf)
+        Using br As New SolidBrush(CL_CLOR)
+            pe.Graphics.DrawString(MITime, myFont, br, recText_Time, _sf)
+        End Using
         Dim IPath As String = If(DAT_START = New DateTime, Application.StartupPath + "\File\IMG\SYS_MENU\OTL_DEF.PNG", Application.StartupPath + "\File\IMG\SYS_MENU\OTL_DEF_BUSY.PNG")
         If FileExists(IPath) Then
             ' GET_IMG returns Nothing when scaling fails, and then nothing more is drawn.
-            Dim img As Bitmap = SafeImageFromFile(IPath)
-            img = GET_IMG(img)
+            Dim src As Bitmap = SafeImageFromFile(IPath)
+            Dim img As Bitmap = GET_IMG(src)
+            If Not IsNothing(src) Then src.Dispose()
             If Not IsNothing(img) Then
                 Dim X_img As Integer = (Me.Width - img.Width) / 2
                 ' The picture is centred in the area above the three reserved text rows.
@@ -61,11 +68,15 @@ Public Class MyOtl
                 If DAT_START <> New DateTime And CUS_COUNT > 0 Then
                     _sf.Alignment = StringAlignment.Far
                     _sf.LineAlignment = StringAlignment.Center
-                    pe.Graphics.DrawString(CUS_COUNT, New Font("Khmer OS System", POS_FONT.Size), New SolidBrush(POS_COLOR1), New Rectangle(0, Y_img, X_img, img.Height), _sf)
+                    Using br As New SolidBrush(POS_COLOR1)
+                        pe.Graphics.DrawString(CUS_COUNT, myFont, br, New Rectangle(0, Y_img, X_img, img.Height), _sf)
+                    End Using
                 End If
                 img.Dispose()
             End If
         End If
+        myFont.Dispose()
+        _sf.Dispose()
 
     End Sub
     ''' <summary>
@@ -96,6 +107,8 @@ Public Class MyOtl
             Dim gfx As Graphics = Graphics.FromImage(PIC2)
             gfx.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             gfx.DrawImage(pic, 0, 0, PIC2.Width, PIC2.Height)
+            gfx.Dispose()
+            pic.Dispose()
             Return PIC2
         Catch ex As Exception
         End Try
