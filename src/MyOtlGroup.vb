@@ -23,9 +23,9 @@ Public Class MyOtlGroup
         Dim REC_BG As New Rectangle(0, 1, Me.Width - 50, Me.Height)
         If Not IsNothing(Me.Image) Then
             ' Me.Image is stretched to Width - 50 by Height and used as a fill texture.
-            Dim t As New TextureBrush(GET_IMG)
-
-            pe.Graphics.FillRectangle(t, REC_BG)
+            Using bmp As Bitmap = GET_IMG(), t As New TextureBrush(bmp)
+                pe.Graphics.FillRectangle(t, REC_BG)
+            End Using
         Else
             If FileExists(Application.StartupPath & "\File\IMG\SYS_MENU\OTL_GRO_DEF.PNG") Then
                 Dim img As Bitmap = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\OTL_GRO_DEF.PNG")
@@ -37,8 +37,10 @@ Public Class MyOtlGroup
             End If
         End If
 
-        pe.Graphics.DrawString(Me.Text, New Font("Khmer OS System", POS_FONT.Size), New SolidBrush(If(IsEnter Or IsSelected, Me._ForeColor_Seleted, ForeColor)), RECTEXT, _sf)
-        pe.Graphics.DrawRectangle(New Pen(Color.FromArgb(30, 34, 43, 53)), 0, 0, Me.Width - 1, Me.Height - 1)
+        Using f As New Font("Khmer OS System", POS_FONT.Size), br As New SolidBrush(If(IsEnter Or IsSelected, Me._ForeColor_Seleted, ForeColor)), p As New Pen(Color.FromArgb(30, 34, 43, 53))
+            pe.Graphics.DrawString(Me.Text, f, br, RECTEXT, _sf)
+            pe.Graphics.DrawRectangle(p, 0, 0, Me.Width - 1, Me.Height - 1)
+        End Using
     End Sub
     Private Function GET_IMG() As Bitmap
         Dim pic As New Bitmap(Me.Image)
@@ -50,6 +52,8 @@ Public Class MyOtlGroup
         Dim gfx As Graphics = Graphics.FromImage(PIC2)
         gfx.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         gfx.DrawImage(pic, 0, 0, PIC2.Width, PIC2.Height)
+        gfx.Dispose()
+        pic.Dispose()
 
         Return PIC2
     End Function
