@@ -62,6 +62,7 @@ Public Class MyPage
         ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
         ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, Height * 2))
         Controls.Clear()
+        If TBL IsNot Nothing Then TBL.Dispose()
         TBL = New MyTableLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = False, .CellBorderStyle = TableLayoutPanelCellBorderStyle.None, .Margin = New Padding(0, 0, 0, 0)}
         Controls.Add(P_PRE, 0, 0)
         Controls.Add(P_NEXT, 2, 0)
