@@ -34,6 +34,7 @@ Public Class MyTakeAway
         ' A click inside REC_LOC only shows the address popup, below the tile and twice its width.
         ' Returning here leaves the order unselected.
         If REC_LOC.Contains(_Point) Then
+            If popup1 IsNot Nothing Then popup1.Dispose()
             popup1 = New ToolStripDropDown
             popup1.Items.Clear()
             Dim tbl1 As New MyTableLayoutPanel
@@ -60,6 +61,7 @@ Public Class MyTakeAway
             lbl1.Text = CUS_ADDR
             lbl1.TextAlign = System.Drawing.ContentAlignment.TopLeft
             lbl1.Font = New Font("Khmer OS System", 10)
+            AddHandler lbl1.Disposed, Sub() lbl1.Font.Dispose()
             tbl1.Controls.Add(lbl1, 0, 1)
 
             host1 = New ToolStripControlHost(tbl1)
@@ -95,6 +97,7 @@ Public Class MyTakeAway
         CTR.DAT_START = Me.DAT_START
         CTR.CUS_ID = Me.CUS_ID
         CTR.CUS_NAME = Me.CUS_NAME
+        CTR.CUS_TEL = Me.CUS_TEL
         CTR.CUS_ADDR = Me.CUS_ADDR
         CTR.DS = Me.DS
         CTR.BILL_SELECTED = Me.BILL_SELECTED
