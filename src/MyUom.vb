@@ -19,15 +19,16 @@ Public Class MyUom
         Me.Font = New Font("Khmer OS System", 12)
     End Sub
     Protected Overrides Sub OnPaint(pe As PaintEventArgs)
-        Dim f As New StringFormat()
-        f.Alignment = StringAlignment.Center
-        f.LineAlignment = StringAlignment.Center
-        ' The first line is the item name. The second is the currency symbol, the price with
-        ' POS_DEC_PRICE decimals, and the unit.
-        Dim TXT As String = ItemName & Chr(13) & Chr(10) & POS_CUR_SYM & " " & ToDoubleFormat(Price, POS_DEC_PRICE) & " / " & UomId
-        pe.Graphics.DrawString(TXT, Font, New SolidBrush(ForeColor), DisplayRectangle, f)
-        Dim r As Rectangle = New Rectangle(0, 0, Width - 1, Height - 1)
-        pe.Graphics.DrawRectangle(New Pen(POS_COLOR2), r)
+        Using f As New StringFormat(), b As New SolidBrush(ForeColor), p As New Pen(POS_COLOR2)
+            f.Alignment = StringAlignment.Center
+            f.LineAlignment = StringAlignment.Center
+            ' The first line is the item name. The second is the currency symbol, the price with
+            ' POS_DEC_PRICE decimals, and the unit.
+            Dim TXT As String = ItemName & Chr(13) & Chr(10) & POS_CUR_SYM & " " & ToDoubleFormat(Price, POS_DEC_PRICE) & " / " & UomId
+            pe.Graphics.DrawString(TXT, Font, b, DisplayRectangle, f)
+            Dim r As Rectangle = New Rectangle(0, 0, Width - 1, Height - 1)
+            pe.Graphics.DrawRectangle(p, r)
+        End Using
         ' Text is empty, so the base paint adds no second caption over this drawing.
         MyBase.OnPaint(pe)
     End Sub
