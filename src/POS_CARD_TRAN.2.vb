@@ -67,10 +67,10 @@ Partial Public Class POS_CARD_TRAN
             Return True
         End If
 
-        ' When M_SAVE.Tag is empty and a concrete ID was typed, a matching pos_card row blocks the
+        ' When M_SAVE.Tag is empty and a concrete ID was typed, a matching pos_card_tran row blocks the
         ' save.
         If M_SAVE.Tag = "" And T_ID.Text.Trim <> "***NEW***" Then
-            If Exist("pos_card", "var_id", New Object() {"var_id", "=", T_ID.Text.Trim}, New String() {"Membership Card ID", T_ID.Text.Trim}, True) Then
+            If Exist("pos_card_tran", "var_id", New Object() {"var_id", "=", T_ID.Text.Trim}, New String() {"Card Transaction ID", T_ID.Text.Trim}, True) Then
                 T_ID.Focus()
                 Return True
             End If
