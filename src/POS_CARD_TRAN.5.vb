@@ -42,7 +42,7 @@ Partial Public Class POS_CARD_TRAN
                 T_SVC_PER.Text = ToDoubleFormat(P_SVC_PER, P_DEC_PER)
                 T_SVC_DOL.Text = ToDoubleFormat(P_SVC_DOL * -1, P_DEC_AMT_FOR)
                 T_TOTAL.Text = ToDoubleFormat((P_AMT * -1) - P_SVC_DOL - P_DIS_DOL, P_DEC_AMT_FOR)
-                T_TOTAL_CASH.Text = ToDoubleFormat(P_AMT * -1, 2)
+                T_TOTAL_CASH.Text = ToDoubleFormat(P_AMT * -1, P_DEC_AMT_FOR)
             Case "Transfer Amount"
                 T_AMT.Text = ToDoubleFormat(P_AMT * -1, P_DEC_AMT_FOR)
                 T_DIS_PER.Text = ToDoubleFormat(P_DIS_PER, P_DEC_PER)
