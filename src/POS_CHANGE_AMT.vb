@@ -37,9 +37,9 @@ Public Class POS_CHANGE_AMT
                 DGV.Rows.Add("Change (" & r("var_cur") & ")", r("var_symbol") & " " & ToDoubleFormat(CurrencyAMT, r("int_amt")))
                 ' The suggested mix gives each currency in turn the whole-unit part of the
                 ' remaining change and passes the fraction on. Once less than one unit remains,
-                ' that row takes all of it. For 12.75 over two rates, the first gets 12 and the
-                ' second 0.75.
-                Change = If(RealChangeAMT_B4 < 1, RealChangeAMT_B4, Math.Floor(RealChangeAMT_B4))
+                ' or at the last row, that row takes all of it. For 12.75 over two rates, the first
+                ' gets 12 and the second 0.75.
+                Change = If(RealChangeAMT_B4 < 1 OrElse TB.Rows.IndexOf(r) = TB.Rows.Count - 1, RealChangeAMT_B4, Math.Floor(RealChangeAMT_B4))
                 RealChangeAMT_B4 = RealChangeAMT_B4 - Change
                 CurrencyAMT = ToDoubleRoundDown(Change / CurrentRate, r("int_amt"))
                 L.Text = L.Text & r("var_symbol") & " " & ToDoubleFormat(CurrencyAMT, r("int_amt"))
@@ -57,6 +57,7 @@ Public Class POS_CHANGE_AMT
             Dim FILENAME As String = Application.StartupPath & "\File\RPT\POS_AR_IN.rpt"
             If FileExists(FILENAME) = False Then
                 MsgBox("File not found.", MsgBoxStyle.Exclamation, AppMsg)
+                Exit Sub
             End If
             Dim ARCV_MODULE As New CrystalView
             With ARCV_MODULE
