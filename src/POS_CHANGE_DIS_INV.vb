@@ -9,7 +9,7 @@ Public Class POS_CHANGE_DIS_INV
     ''' Base for converting between percent and amount in both directions.
     ''' </summary>
     Public Total As Double = 0
-    Public ACTION As String = "DISCOUNT"
+    Public ACTION As String = "Discount"
     Public OLD_PER As Double = 0, OLD_DOL As Double = 0
     ''' <summary>
     ''' Selects the second auth code of each pair in the OK handler.
@@ -124,6 +124,7 @@ Public Class POS_CHANGE_DIS_INV
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
+                    Exit Sub
                 Finally
                     ' Runs on every exit from the Try, including the Exit Sub above, so the
                     ' overlay never outlives the approval dialog.
