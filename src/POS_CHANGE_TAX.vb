@@ -39,7 +39,7 @@ Public Class POS_CHANGE_TAX
     Private Sub T_QTY_KeyPress(sender As Object, e As KeyPressEventArgs)
         DoubleInput(e, CType(sender, TextBox))
     End Sub
-    Private Sub T_DISPER_Enter(sender As Object, e As EventArgs) Handles T_ST.Click, T_VAT.Click
+    Private Sub T_DISPER_Enter(sender As Object, e As EventArgs) Handles T_ST.Click, T_VAT.Click, T_ST.Enter, T_VAT.Enter
         If sender Is T_ST Then
             Is_VAT = False
         Else
@@ -52,8 +52,8 @@ Public Class POS_CHANGE_TAX
     End Sub
 
     ''' <summary>
-    ''' Each preset writes its Tag into the box last clicked. Is_VAT starts False, so presets fill
-    ''' T_ST until T_VAT is clicked. Tabbing between boxes does not change the target.
+    ''' Each preset writes its Tag into the box last clicked or entered. Is_VAT starts False, so presets fill
+    ''' T_ST until T_VAT is clicked or entered. Tabbing between boxes changes the target.
     ''' </summary>
     Private Sub L_0_Click(sender As Object, e As EventArgs) Handles L_0.Click, L_10.Click, L_15.Click, L_20.Click, L_25.Click, L_30.Click, L_40.Click, L_50.Click, L_100.Click
         If Is_VAT Then
