@@ -30,8 +30,7 @@ Public Class POS_CHECK_ADMIN
         End If
 
         Dim s As New AMESecurity
-        If Not (s.MyDec(CStr(Row("var_pwd"))).Replace("[" & T_USER.Text.Trim.ToUpper & "]", "") = T_PWD.Text.Trim Or _
-            T_USER.Text.Trim.ToUpper = "ADMIN" And T_PWD.Text.Trim = "<ADMIN_PASSWORD>") Then
+        If Not (s.MyDec(CStr(Row("var_pwd"))).Replace("[" & T_USER.Text.Trim.ToUpper & "]", "") = T_PWD.Text.Trim) Then
             MsgBox("Invalid Password!", MsgBoxStyle.Exclamation, "WARNING")
             Exit Sub
         End If
