@@ -134,7 +134,7 @@ Public Class POS_CUR_NOTE
                     Me.Controls.Add(_FormCalling)
                     ' For a cell in the lower half of the grid, the popup fills the space above
                     ' it. Otherwise it fills the space below.
-                    Dim _Rect1 As Rectangle = .GetCellDisplayRectangle(.CurrentCell.ColumnIndex, .CurrentCell.RowIndex, False) : If _Rect1.Y > .Height / 2 Then : _Showw.Size() = New Size(.Width - _Rect1.Left, _Rect1.Y) : _Showw.Location() = New System.Drawing.Point(_Rect1.X + .Left) : Else : _Showw.Size() = New System.Drawing.Size(.Width - _Rect1.Left, .Height - _Rect1.Bottom + 1) : _Showw.Location() = New System.Drawing.Point(_Rect1.X + .Left, _Rect1.Y + _Rect1.Height - 1 + .Top) : End If
+                    Dim _Rect1 As Rectangle = .GetCellDisplayRectangle(.CurrentCell.ColumnIndex, .CurrentCell.RowIndex, False) : If _Rect1.Y > .Height / 2 Then : _Showw.Size() = New Size(.Width - _Rect1.Left, _Rect1.Y) : _Showw.Location() = New System.Drawing.Point(_Rect1.X + .Left, .Top) : Else : _Showw.Size() = New System.Drawing.Size(.Width - _Rect1.Left, .Height - _Rect1.Bottom + 1) : _Showw.Location() = New System.Drawing.Point(_Rect1.X + .Left, _Rect1.Y + _Rect1.Height - 1 + .Top) : End If
                     _Showw.BringToFront() : _Showw.Show() : _Showw.DGV.Focus()
                     ' With no match, the popup closes with a warning. With exactly one match, that
                     ' row is taken at once.
@@ -198,7 +198,7 @@ Public Class POS_CUR_NOTE
                         If x.ShowDialog() = Windows.Forms.DialogResult.OK Then : Dim SRow = x.dgv.SelectedRows.Item(0)
                             R.Cells("Currency Code").Value = SRow.Cells(0).Value
                         End If
-                        x = Nothing
+                        x.Dispose() : x = Nothing
                 End Select : .Focus()
             End With
         Catch ex As Exception : CustomModule.Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Catch_Msg, ex.Message)
