@@ -57,7 +57,7 @@ Public Class POS_CUS
         If T_TEL1.Text.Trim <> "" Then
             If Exist("ame_mt_cus", "var_id", {"var_tel1", "=", T_TEL1.Text.Trim, "AND", "var_id", "<>", T_ID.Text.Trim}, {"customer Tel", T_TEL1.Text.Trim}, False) Then
                 If MsgBox("The customer tel: '" & T_TEL1.Text.Trim & "' is already existed." & vbCrLf & "Do you want to continue to save this tel?", vbQuestion + vbDefaultButton2 + vbYesNo, AppMsg) = vbNo Then
-                    T_NAME.Focus()
+                    T_TEL1.Focus()
                     Exit Sub
                 End If
             End If
