@@ -25,6 +25,11 @@ Public Class POS_DIALOG
     ''' edit to the search box or the dates replaces it with a fresh query result.
     ''' </summary>
     Public TEMP_DT As DataTable = Nothing
+    Private KHMER_FONT As System.Drawing.Font = Nothing
+    Private Function GetKhmerFont() As System.Drawing.Font
+        If IsNothing(KHMER_FONT) Then KHMER_FONT = New System.Drawing.Font("Khmer OS System", POS_FONT.Size)
+        Return KHMER_FONT
+    End Function
     ''' <summary>
     ''' The title-bar icon and B_CANCEL both close without setting DialogResult, so only B_OK
     ''' reports a selection.
@@ -137,7 +142,7 @@ Public Class POS_DIALOG
                             ' Fill makes the name column take whatever width the fixed-width
                             ' columns leave over.
                             i.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-                            i.DefaultCellStyle.Font = New System.Drawing.Font("Khmer OS System", POS_FONT.Size)
+                            i.DefaultCellStyle.Font = GetKhmerFont()
                             i.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                             i.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             temp = "Employee Name"
@@ -190,7 +195,7 @@ Public Class POS_DIALOG
                             i.HeaderText = temp
                         Case "var_name"
                             i.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-                            i.DefaultCellStyle.Font = New System.Drawing.Font("Khmer OS System", POS_FONT.Size)
+                            i.DefaultCellStyle.Font = GetKhmerFont()
                             i.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                             i.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             temp = "Customer Name"
@@ -227,7 +232,7 @@ Public Class POS_DIALOG
                             i.HeaderText = temp
                         Case "var_addr"
                             i.Width = 150
-                            i.DefaultCellStyle.Font = New System.Drawing.Font("Khmer OS System", POS_FONT.Size)
+                            i.DefaultCellStyle.Font = GetKhmerFont()
                             i.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                             i.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             temp = "Address"
@@ -256,7 +261,7 @@ Public Class POS_DIALOG
                             i.HeaderText = temp
                         Case "var_name"
                             i.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-                            i.DefaultCellStyle.Font = New System.Drawing.Font("Khmer OS System", POS_FONT.Size)
+                            i.DefaultCellStyle.Font = GetKhmerFont()
                             i.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                             i.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             temp = "Item Name"
