@@ -53,10 +53,11 @@ Public Class POS_GET_MASTER
 
                 CustomClass.CustomModule.DeleteTable(Data.Tables(i).TableName)
                 Adapter(i).Update(dt)
+                Dim TblName As String = Data.Tables(i).TableName
 
                 Me.BeginInvoke(Sub()
                                    PB.Value = PB.Value + 1
-                                   LBL.Text = "(" & Data.Tables(i).TableName & ") " & PB.Value & "/" & Data.Tables.Count
+                                   LBL.Text = "(" & TblName & ") " & PB.Value & "/" & Data.Tables.Count
                                End Sub)
                 Threading.Thread.Sleep(1)
             Next
@@ -88,6 +89,8 @@ Public Class POS_GET_MASTER
 
             MsgBox("Success", MsgBoxStyle.Information, "Mimetix POS")
         Catch ex As Exception
+            ' A closed screen has no handle left to re-enable the button on.
+            If IsHandleCreated Then Me.BeginInvoke(Sub() M_SAVE.Enabled = True)
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Mimetix POS")
         End Try
     End Sub
@@ -155,8 +158,12 @@ Public Class POS_GET_MASTER
             If IO.File.Exists(FilePath) Then
                 Dim stream As IO.Stream = New IO.FileStream(FilePath, IO.FileMode.Open)
                 Dim BinaryFormat As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                Dim POSConfig As clsPOSConfiguration = BinaryFormat.Deserialize(stream)
-                stream.Close()
+                Dim POSConfig As clsPOSConfiguration
+                Try
+                    POSConfig = BinaryFormat.Deserialize(stream)
+                Finally
+                    stream.Close()
+                End Try
 
                 txtServer2.Text = POSConfig.Server
                 txtPort2.Text = POSConfig.Port
