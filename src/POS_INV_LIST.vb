@@ -32,6 +32,7 @@ Public Class POS_INV_LIST
     Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         ' A grid row must be selected. Its var_id is the invoice number used for the log, the
         ' report and the void.
+        If DGV.SelectedRows.Count = 0 Then Exit Sub
         Dim m_staff_id As String = DGV.SelectedRows.Item(0).Cells("var_id").Value
         ' m_int_id keys both the DT_AUTH lookup and the log entry. Reprint uses 190 and void uses
         ' 180.
@@ -68,6 +69,7 @@ Public Class POS_INV_LIST
                         End If
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
+                        Exit Sub
                     Finally
                         m_blur.Close()
                     End Try
@@ -116,6 +118,7 @@ Public Class POS_INV_LIST
                                 End If
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
+                                Exit Sub
                             Finally
                                 m_blur.Close()
                             End Try
