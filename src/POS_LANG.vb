@@ -24,7 +24,7 @@ Public Class POS_LANG
                 MsgBox("Invalid Khmer Font Name", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "WARNING")
                 Exit Sub
             End If
-            If ToDouble(T_SIZE1.Text.Trim, 2) <= 0 Then
+            If ToDouble(T_SIZE1.Text.Trim, 0) <= 0 Then
                 MsgBox("Invalid Khmer Font Size", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "WARNING")
                 Exit Sub
             End If
@@ -32,7 +32,7 @@ Public Class POS_LANG
                 MsgBox("Invalid English Font Name", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "WARNING")
                 Exit Sub
             End If
-            If ToDouble(T_SIZE2.Text.Trim, 2) <= 0 Then
+            If ToDouble(T_SIZE2.Text.Trim, 0) <= 0 Then
                 MsgBox("Invalid English Font Size", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "WARNING")
                 Exit Sub
             End If
@@ -40,7 +40,7 @@ Public Class POS_LANG
                 MsgBox("Invalid Chinese Font Name", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "WARNING")
                 Exit Sub
             End If
-            If ToDouble(T_SIZE3.Text.Trim, 2) <= 0 Then
+            If ToDouble(T_SIZE3.Text.Trim, 0) <= 0 Then
                 MsgBox("Invalid Chinese Font Size", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "WARNING")
                 Exit Sub
             End If
@@ -144,5 +144,10 @@ Public Class POS_LANG
                 P_CHECK3.Image = B1
             End If
         End If
+    End Sub
+
+    Private Sub POS_LANG_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If B1 IsNot Nothing Then B1.Dispose()
+        If B2 IsNot Nothing Then B2.Dispose()
     End Sub
 End Class
