@@ -86,6 +86,7 @@ Public Class POS_LAYOUT_SET
 
             Loading_Message(CustomClass.CustomModule.MSG_TYPE.INFO, CustomClass.CustomModule.MSG_KEY.SAVE_DONE)
         Catch ex As Exception
+            Me.DialogResult = Windows.Forms.DialogResult.None
             Loading_Message(MSG_TYPE.EROR, MSG_KEY.LOAD_ERROR, ex.Message)
         End Try
     End Sub
