@@ -104,6 +104,11 @@ Public Class POS_LOC
             T_DIS_ID.Text = ""
             T_DIS_NAME.Text = ""
             T_NAME.Text = ""
+            T_NAME_KH.Text = ""
+            T_CUS.Text = ""
+            T_CUS_NAME.Text = ""
+            K_DEF.Checked = False
+            K_SERVER.Checked = False
             T_TEL1.Text = ""
             T_TEL2.Text = ""
             T_WIFI.Text = ""
