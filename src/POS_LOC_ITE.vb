@@ -63,7 +63,7 @@ Public Class POS_LOC_ITE
                     .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
                     .Location = New Point(x, sender.Bottom - 1)
                     ' The popup stretches from the textbox to the form's right edge.
-                    .Width = Me.Right - x
+                    .Width = Me.ClientSize.Width - x
                 End With
                 Dim oGRID As CustomDataGridView
                 With oSHOW
