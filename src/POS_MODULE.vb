@@ -657,6 +657,7 @@ Public Module POS_MODULE
             ' Write with a byte array sends the bytes exactly as given, so the Unicode Encoding
             ' set above does not change what reaches the display.
             serialPort.Open()
+            Try
             Dim sendChars() As Byte = {&HC}
             Dim aBuffer() As Byte = sendChars
             ' The 0x0C byte goes out twice: once from this array and once from the ASCII encoding
@@ -670,7 +671,9 @@ Public Module POS_MODULE
             Dim aBuffer2() As Byte = System.Text.Encoding.ASCII.GetBytes(ChrW(13) + Amt)
             serialPort.Write(aBuffer2, 0, aBuffer2.Count)
 
-            serialPort.Close()
+            Finally
+                serialPort.Close()
+            End Try
 
         Catch ex As Exception
 
