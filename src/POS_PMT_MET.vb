@@ -296,7 +296,7 @@ Public Class POS_PMT_MET
             End If
         Else : Pagination_GridView(DGV, T_Page, L_Page, 4, CInt(Val(T_Page.Text))) : End If
     End Sub
-    Public Sub T_ID_TextChanged(sender As Object, e As EventArgs) Handles T_ID.TextChanged, T_NAME.TextChanged, T_REMARK.TextChanged, T_ACC.TextChanged
+    Public Sub T_ID_TextChanged(sender As Object, e As EventArgs) Handles T_ID.TextChanged, T_NAME.TextChanged, T_REMARK.TextChanged, T_ACC.TextChanged, T_CUR.TextChanged, T_SORT.TextChanged
         ' Only changes typed by the user count. Text set by ClearCtrl or by Copy happens while the
         ' box is unfocused, so it does not mark the form as edited.
         If sender.Focused Then Edited = True
@@ -491,7 +491,7 @@ Public Class POS_PMT_MET
                 ' cell.
                 If rect.Y > grid.Height / 2 Then
                     view.Size = New Size(grid.Width - rect.Left, rect.Y)
-                    view.Location = New Point(rect.X + grid.Left + (Left), grid.Top + (Top) + (Top))
+                    view.Location = New Point(rect.X + grid.Left, grid.Top)
                 Else
                     view.Size = New Size(grid.Width - rect.Left, grid.Height - rect.Bottom + 1)
                     view.Location = New Point(rect.X + DGV.Left, rect.Y + rect.Height - 1 + DGV.Top)
