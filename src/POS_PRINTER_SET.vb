@@ -43,7 +43,7 @@ Public Class POS_PRINTER_SET
             UpdateTable("ame_sys_config", {"var_id", "=", "POS_PRINT_OPT"}, "var_name", C_PRINT_OPT.SelectedItem)
             UpdateTable("ame_sys_config", {"var_id", "=", "POS_PRINT_COUNT"}, "var_name", ToDouble(T_PRINT_COUNT.Text.Trim, 0))
             Loading_Message(MSG_TYPE.Prompt_Message, MSG_KEY.Sql_Update_Ok)
-        Catch ex As Exception : Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Sql_Save_Error, ex.Message) : End Try
+        Catch ex As Exception : DialogResult = DialogResult.None : Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Sql_Save_Error, ex.Message) : End Try
     End Sub
 
     Sub Form_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -61,8 +61,8 @@ Public Class POS_PRINTER_SET
     Sub M_SAVE_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles B_OK.Click
         If sender Is B_OK Then
             ' Counts of zero or less are refused before anything is written.
-            If ToDouble(T_PRINT_COUNT.Text.Trim, 0) <= 0 Then MsgBox("Number of Print can't be zero!", vbExclamation, "WARNING") : Exit Sub
-            If C_PRINT_OPT.SelectedIndex < 0 Then MsgBox("Invlaid Print Option!", vbExclamation, "WARNING") : Exit Sub
+            If ToDouble(T_PRINT_COUNT.Text.Trim, 0) <= 0 Then DialogResult = DialogResult.None : MsgBox("Number of Print can't be zero!", vbExclamation, "WARNING") : Exit Sub
+            If C_PRINT_OPT.SelectedIndex < 0 Then DialogResult = DialogResult.None : MsgBox("Invlaid Print Option!", vbExclamation, "WARNING") : Exit Sub
             MyInsert_Detail()
         Else : Me.Close()
         End If
