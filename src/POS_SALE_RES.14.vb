@@ -111,6 +111,7 @@ Partial Public Class POS_SALE_RES
 
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
+                    Exit Sub
                 Finally
                     CLS_BLUR.Close()
                 End Try
@@ -173,6 +174,7 @@ Partial Public Class POS_SALE_RES
         Dim REP_PATH As String = Application.StartupPath & "\File\RPT\POS_BILL.rpt"
         If Not FileExists(REP_PATH) Then
             MsgBox("File not found.", MsgBoxStyle.Exclamation, AppMsg)
+            Exit Sub
         End If
         Dim DT_PRINTER As DataTable = GetTable("ame_sys_config T1", "T1.var_id,COALESCE(T1.var_name,'') AS var_name", Nothing, New Object() {"T1.var_id", "IN", LST}, Nothing, Nothing)
         For Each DR_PRINTER As DataRow In DT_PRINTER.Rows
@@ -210,14 +212,14 @@ Partial Public Class POS_SALE_RES
                 CustomClass.CustomModule.UpdateTable("pos_bill", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", _
                                              "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED}, _
                                              New Object() {"tin_print", 1})
-                OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("tin_print") = 0).ToList.ForEach(Sub(x) x("tin_print") = 1)
+                OTL.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("tin_print") = 0 AndAlso x("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED).ToList.ForEach(Sub(x) x("tin_print") = 1)
             End If
         ElseIf SALE_STATUS = "Take Away" Then
             If Not IsNothing(TAKE_AWAY.OTL_SELECTED) Then
                 CustomClass.CustomModule.UpdateTable("pos_bill", New Object() {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", _
                                             "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED}, _
                                             New Object() {"tin_print", 1})
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("tin_print") = 0).ToList.ForEach(Sub(x) x("tin_print") = 1)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x("tin_print") = 0 AndAlso x("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList.ForEach(Sub(x) x("tin_print") = 1)
             End If
         End If
     End Sub
