@@ -7,6 +7,7 @@ Partial Public Class POS_SALE_RES
 
     Private Sub MY_PAINT(sender As Object, e As PaintEventArgs) Handles TBL_MID.Paint, TBL_MENU_TOTAL.Paint
         Dim X As Integer, Y As Integer
+        Using BorderPen As New Pen(COLOR_BORDER)
         If sender Is TBL_MID Then
             ' X is the grid's left margin edge, one pixel further left, measured from the right.
             ' Example: width 1000, P_DGV 400, margins 3+3 gives X = 593.
@@ -14,15 +15,16 @@ Partial Public Class POS_SALE_RES
             ' Measured up from the bottom, so Y is the top of P_TOTAL's margin box. The horizontal
             ' line below starts at X, so it separates the totals only under the grid.
             Y = TBL_MID.Height - P_TOTAL.Height - P_TOTAL.Margin.Top - P_TOTAL.Margin.Bottom
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), X, 0, X, TBL_MID.Height)
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), X, Y, TBL_MID.Width, Y)
+            e.Graphics.DrawLine(BorderPen, X, 0, X, TBL_MID.Height)
+            e.Graphics.DrawLine(BorderPen, X, Y, TBL_MID.Width, Y)
         ElseIf sender Is TBL_ITE Then
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), 0, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1, TBL_ITE.Width, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1)
+            e.Graphics.DrawLine(BorderPen, 0, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1, TBL_ITE.Width, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1)
         ElseIf sender Is TBL_MENU_TOTAL Then
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), 0, 0, 0, TBL_MENU_TOTAL.Height)
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), B_DIS.Width + B_DIS.Margin.Left, 0, B_DIS.Width + B_DIS.Margin.Left, TBL_MENU_TOTAL.Height)
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), 0, B_DIS.Height, TBL_MENU_TOTAL.Width, B_DIS.Height)
+            e.Graphics.DrawLine(BorderPen, 0, 0, 0, TBL_MENU_TOTAL.Height)
+            e.Graphics.DrawLine(BorderPen, B_DIS.Width + B_DIS.Margin.Left, 0, B_DIS.Width + B_DIS.Margin.Left, TBL_MENU_TOTAL.Height)
+            e.Graphics.DrawLine(BorderPen, 0, B_DIS.Height, TBL_MENU_TOTAL.Width, B_DIS.Height)
         End If
+        End Using
     End Sub
 #End Region
 
