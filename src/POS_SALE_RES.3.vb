@@ -157,10 +157,14 @@ Partial Public Class POS_SALE_RES
                     ' Ordering by date prints the oldest queued orders first.
                     Dim DT As DataTable = GetTable("pos_sys_print T1", "COALESCE(T1.var_otlid,'') AS var_otlid,COALESCE(T1.var_type,'') AS var_type,COALESCE(T1.int_billid,0) AS int_billid", "T1.dat_date")
                     For Each ROW In DT.Rows
-                        SENT_ORDER(ROW("var_otlid"), ROW("int_billid"))
-                        ' The queue entry is deleted only after SENT_ORDER returns. If sending
-                        ' throws, the entry stays and is retried on the next pass.
-                        DeleteTable("pos_sys_print", {"var_otlid", "=", ROW("var_otlid"), "AND", "int_billid", "=", ROW("int_billid")})
+                        Try
+                            SENT_ORDER(ROW("var_otlid"), ROW("int_billid"))
+                            ' The queue entry is deleted only after SENT_ORDER returns. If sending
+                            ' throws, the entry stays and is retried on the next pass.
+                            DeleteTable("pos_sys_print", {"var_otlid", "=", ROW("var_otlid"), "AND", "int_billid", "=", ROW("int_billid")})
+                        Catch ex As Exception
+
+                        End Try
                     Next
                 Catch ex As Exception
 
