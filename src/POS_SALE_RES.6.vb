@@ -30,11 +30,14 @@ Partial Public Class POS_SALE_RES
             request.Method = "POST"
             request.Headers.Add("x-profile", _Datatabase)
             request.Headers.Add("Authorization", "Basic <BASE64_CREDENTIALS>")
-            Dim responseStream As System.IO.Stream = request.GetResponse.GetResponseStream()
-            Dim responseReader As New System.IO.StreamReader(responseStream)
-            Dim result As String = responseReader.ReadToEnd()
-            responseReader.Close()
-            responseStream.Close()
+            Using response As System.Net.WebResponse = request.GetResponse
+                Dim responseStream As System.IO.Stream = response.GetResponseStream()
+                Using responseReader As New System.IO.StreamReader(responseStream)
+                    Dim result As String = responseReader.ReadToEnd()
+                    responseReader.Close()
+                    responseStream.Close()
+                End Using
+            End Using
         Catch ex As Exception
 
         End Try
