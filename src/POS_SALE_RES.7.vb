@@ -109,7 +109,7 @@ Partial Public Class POS_SALE_RES
             ' otherwise 40. Type 60 takes precedence once the bill header is marked printed.
             Dim old_qty As Double = CustomClass.ToDouble(CType(DGV, DataGridView).SelectedRows(0).Cells("dou_print").Value, POS_DEC_QTY)
             Dim DR_CHA_ITE As DataRow = (From C In OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow)()
-                                         Where C.Item("int_line") = DR.Item("int_line")).FirstOrDefault
+                                         Where C.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED And C.Item("int_line") = DR.Item("int_line")).FirstOrDefault
 
             ' This is False when the bill has no header row, because FirstOrDefault of Boolean
             ' returns False.
@@ -288,6 +288,10 @@ Partial Public Class POS_SALE_RES
                         "dou_svcdol_to", svc_dol,
                         "dou_net_to", CustomClass.ToDouble(price + tax_dol + tax_dol1 + svc_dol, POS_DEC_AMT))
             End If
+
+            ' Drops every in-memory row of the old line group on this bill, as the database
+            ' delete below does. The new row is not in the table yet, so it is spared.
+            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(C) C.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED And C.Item("int_line_main") = DR.Item("int_line_main")).ToList.ForEach(Sub(r) r.Table.Rows.Remove(r))
 
             ' Later rows on this bill with int_id 20 are given int_billid 2. This happens only in
             ' memory; the database update below saves DR alone.
