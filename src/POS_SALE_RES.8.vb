@@ -342,7 +342,7 @@ Partial Public Class POS_SALE_RES
                 ROW_GRID.Cells("dou_price").Value = ROWS.Item("dou_price")
                 ROW_GRID.Cells("dou_disdol").Value = ROWS.Item("dou_disdol")
                 ROW_GRID.Cells("dou_afterdis").Value = ROWS.Item("dou_afterdis")
-                Dim ROWS_DELETE As List(Of DataGridViewRow) = (From p As DataGridViewRow In DGV.Rows Where NullOK(p.Cells("int_line_main").Value) = ROWS.Item("int_line_main")).ToList
+                Dim ROWS_DELETE As List(Of DataGridViewRow) = (From p As DataGridViewRow In DGV.Rows Where p IsNot ROW_GRID AndAlso NullOK(p.Cells("int_line_main").Value) = ROWS.Item("int_line_main")).ToList
                 If IsNothing(ROWS_DELETE) = False Then
                     ROWS_DELETE.ForEach(Sub(r As DataGridViewRow)
                                             DGV.Rows.Remove(r)
