@@ -134,7 +134,7 @@ Partial Public Class POS_SALE_RES
             _ER_MAIN.Item("var_cardid") = POS_DEF_CARD_ID
             _ER_MAIN.Item("dou_sub") = ToDouble(_TotalPriceSubTotal, POS_DEC_AMT)
             _ER_MAIN.Item("dou_disper") = ToDouble(_TotalPriceDiscount / _TotalPriceSubTotal * 100, POS_DEC_PER)
-            _ER_MAIN.Item("dou_disdol") = ToDouble(_TotalPriceDiscount, POS_DEC_PER)
+            _ER_MAIN.Item("dou_disdol") = ToDouble(_TotalPriceDiscount, POS_DEC_AMT)
             _ER_MAIN.Item("dou_afterdis") = ToDouble(_TotalPriceSubTotal - _TotalPriceDiscount, POS_DEC_AMT)
             _ER_MAIN.Item("dou_taxper") = ToDouble(_TotalPriceTaxAfterDis / (_TotalPriceSubTotal - _TotalPriceDiscount + _TotalPriceTaxBeforDis) * 100, POS_DEC_PER)
             _ER_MAIN.Item("dou_taxdol") = ToDouble(_TotalPriceTaxAfterDis, POS_DEC_AMT)
@@ -233,7 +233,7 @@ Partial Public Class POS_SALE_RES
             _ER_MAIN.Item("var_cardid") = POS_DEF_CARD_ID
             _ER_MAIN.Item("dou_sub") = ToDouble(_TotalPriceSubTotal, POS_DEC_AMT)
             _ER_MAIN.Item("dou_disper") = ToDouble(_TotalPriceDiscount / _TotalPriceSubTotal * 100, POS_DEC_PER)
-            _ER_MAIN.Item("dou_disdol") = ToDouble(_TotalPriceDiscount, POS_DEC_PER)
+            _ER_MAIN.Item("dou_disdol") = ToDouble(_TotalPriceDiscount, POS_DEC_AMT)
             _ER_MAIN.Item("dou_afterdis") = ToDouble(_TotalPriceSubTotal - _TotalPriceDiscount, POS_DEC_AMT)
             _ER_MAIN.Item("dou_taxper") = ToDouble(_TotalPriceTaxAfterDis / (_TotalPriceSubTotal - _TotalPriceDiscount + _TotalPriceTaxBeforDis) * 100, POS_DEC_PER)
             _ER_MAIN.Item("dou_taxdol") = ToDouble(_TotalPriceTaxAfterDis, POS_DEC_AMT)
