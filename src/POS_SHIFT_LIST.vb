@@ -20,7 +20,7 @@ Public Class POS_SHIFT_LIST
 
         TouchKeyboard1.KeyboardControl.Keyboard = POS_MODULE.CreateDefaultKeyboard()
         TouchKeyboard1.FloatingSize = New Size(770, 310)
-        TouchKeyboard1.FloatingLocation = New Point(-6, Screen.PrimaryScreen.Bounds.Height - 303)
+        TouchKeyboard1.FloatingLocation = New Point(-6, Screen.PrimaryScreen.Bounds.Height - 310)
         TouchKeyboard1.ShowKeyboard(sender)
 
     End Sub
