@@ -268,9 +268,13 @@ Public Class POS_SPL_BILL
         If DGV.ColumnCount > 0 Then
             Dim row As DataGridViewRow = DirectCast(DGV.Rows, DataGridViewRowCollection).Cast(Of DataGridViewRow).FirstOrDefault(Function(r) Not ToBoolean(r.Cells("tin_select").Value) And Not ToBoolean(r.Cells("tin_addon").Value))
             If IsNothing(row) Then
-                e.Graphics.DrawImage(GET_IMG(IMG_SELECT), DGV.Width - DGV.Columns(12).Width, 0)
+                Using img As Bitmap = GET_IMG(IMG_SELECT)
+                    e.Graphics.DrawImage(img, DGV.Width - DGV.Columns(12).Width, 0)
+                End Using
             Else
-                e.Graphics.DrawImage(GET_IMG(IMG_UNSELECT), DGV.Width - DGV.Columns(12).Width, 0)
+                Using img As Bitmap = GET_IMG(IMG_UNSELECT)
+                    e.Graphics.DrawImage(img, DGV.Width - DGV.Columns(12).Width, 0)
+                End Using
             End If
         End If
     End Sub
@@ -279,11 +283,11 @@ Public Class POS_SPL_BILL
     ''' Scales to 35x35 to match ColumnHeadersHeight so the header icon fills the header row.
     ''' </summary>
     Private Function GET_IMG(ByVal B As Bitmap) As Bitmap
-        Dim bmp As New Bitmap(B)
         Dim newBitmap As Bitmap = New Bitmap(35, 35)
-        Dim g As Graphics = Graphics.FromImage(newBitmap)
-        g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
-        g.DrawImage(bmp, 0, 0, newBitmap.Width, newBitmap.Height)
+        Using bmp As New Bitmap(B), g As Graphics = Graphics.FromImage(newBitmap)
+            g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+            g.DrawImage(bmp, 0, 0, newBitmap.Width, newBitmap.Height)
+        End Using
         Return newBitmap
     End Function
 
