@@ -26,7 +26,7 @@ Public Class POS_SYN_CONFIG
                 End With
 
                 Dim Filename As String = Application.StartupPath & "\" & ConfigFilename
-                Dim Stream As Stream = New FileStream(Filename, FileMode.OpenOrCreate)
+                Dim Stream As Stream = New FileStream(Filename, FileMode.Create)
                 Dim formatter = New BinaryFormatter
                 formatter.Serialize(Stream, clsSaveConfig)
                 Stream.Close()
@@ -60,6 +60,7 @@ Public Class POS_SYN_CONFIG
         Catch ex As Exception
             Return False
         Finally
+            conn.Close()
             Me.Cursor = Cursors.Default
         End Try
     End Function
@@ -125,10 +126,11 @@ Public Class POS_SYN_CONFIG
         Dim Filename As String = Application.StartupPath & "\" & ConfigFilename
         Try
             If File.Exists(Filename) Then
-                Dim Stream As Stream = New FileStream(Filename, FileMode.Open)
-                Dim formatter = New BinaryFormatter
-                clsConfig = CType(formatter.Deserialize(Stream), clsPOSConfiguration)
-                Stream.Close()
+                Using Stream As Stream = New FileStream(Filename, FileMode.Open)
+                    Dim formatter = New BinaryFormatter
+                    clsConfig = CType(formatter.Deserialize(Stream), clsPOSConfiguration)
+                    Stream.Close()
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show("Error: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
