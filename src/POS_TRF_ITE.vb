@@ -7,6 +7,10 @@ Public Class POS_TRF_ITE
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
+    Private Sub POS_TRF_ITE_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If Not IsNothing(IMG_SELECT) Then IMG_SELECT.Dispose()
+        If Not IsNothing(IMG_UNSELECT) Then IMG_UNSELECT.Dispose()
+    End Sub
     Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The source table's DataSet is reloaded when the form opens. Tables(0) holds the bill
         ' masters and Tables(1) the item lines for each bill.
@@ -156,7 +160,7 @@ Public Class POS_TRF_ITE
             myMasterRow("var_cardid") = POS_DEF_CARD_ID
             myMasterRow("dou_sub") = ToDouble(SUM_SUB, POS_DEC_AMT)
             myMasterRow("dou_disper") = ToDouble(SUM_DIS / SUM_SUB * 100, POS_DEC_PER)
-            myMasterRow("dou_disdol") = ToDouble(SUM_DIS, POS_DEC_PER)
+            myMasterRow("dou_disdol") = ToDouble(SUM_DIS, POS_DEC_AMT)
             myMasterRow("dou_afterdis") = ToDouble(SUM_SUB - SUM_DIS, POS_DEC_AMT)
             myMasterRow("dou_taxper") = ToDouble(SUM_TAX / (SUM_SUB - SUM_DIS + SUM_TAX1) * 100, POS_DEC_PER)
             myMasterRow("dou_taxdol") = ToDouble(SUM_TAX, POS_DEC_AMT)
@@ -236,7 +240,7 @@ Public Class POS_TRF_ITE
                 myMasterRootRow("var_cardid") = POS_DEF_CARD_ID
                 myMasterRootRow("dou_sub") = ToDouble(SUM_SUB, POS_DEC_AMT)
                 myMasterRootRow("dou_disper") = ToDouble(SUM_DIS / SUM_SUB * 100, POS_DEC_PER)
-                myMasterRootRow("dou_disdol") = ToDouble(SUM_DIS, POS_DEC_PER)
+                myMasterRootRow("dou_disdol") = ToDouble(SUM_DIS, POS_DEC_AMT)
                 myMasterRootRow("dou_afterdis") = ToDouble(SUM_SUB - SUM_DIS, POS_DEC_AMT)
                 myMasterRootRow("dou_taxper") = ToDouble(SUM_TAX / (SUM_SUB - SUM_DIS + SUM_TAX1) * 100, POS_DEC_PER)
                 myMasterRootRow("dou_taxdol") = ToDouble(SUM_TAX, POS_DEC_AMT)
@@ -499,9 +503,13 @@ Public Class POS_TRF_ITE
         If DGV.ColumnCount > 0 Then
             Dim myrow As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) ToBoolean(r.Cells("tin_select").Value) = False And ToBoolean(r.Cells("tin_addon").Value) = False).FirstOrDefault
             If IsNothing(myrow) Then
-                e.Graphics.DrawImage(GET_IMG(IMG_SELECT), DGV.Width - DGV.Columns(12).Width, 0)
+                Using img As Bitmap = GET_IMG(IMG_SELECT)
+                    e.Graphics.DrawImage(img, DGV.Width - DGV.Columns(12).Width, 0)
+                End Using
             Else
-                e.Graphics.DrawImage(GET_IMG(IMG_UNSELECT), DGV.Width - DGV.Columns(12).Width, 0)
+                Using img As Bitmap = GET_IMG(IMG_UNSELECT)
+                    e.Graphics.DrawImage(img, DGV.Width - DGV.Columns(12).Width, 0)
+                End Using
             End If
         End If
     End Sub
@@ -514,6 +522,8 @@ Public Class POS_TRF_ITE
         Dim gf As Graphics = Graphics.FromImage(returnimg)
         gf.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         gf.DrawImage(ImageReturn, 0, 0, returnimg.Width, returnimg.Height)
+        gf.Dispose()
+        ImageReturn.Dispose()
         Return returnimg
     End Function
     ''' <summary>
