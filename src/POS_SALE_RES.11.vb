@@ -460,6 +460,7 @@ Partial Public Class POS_SALE_RES
                                 End If
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
+                                Exit Sub
                             Finally
                                 FRM_BLUR.Close()
                             End Try

@@ -198,6 +198,7 @@ Partial Public Class POS_SALE_RES
 
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
+                        Exit Sub
                     Finally
                         BLUR.Close()
 
