@@ -66,6 +66,7 @@ Public Class POS_CUR_SET
             Da(0).Update(Ds.Tables(0))
             Loading_Message(MSG_TYPE.Success, MSG_KEY.Save)
         Catch ex As Exception
+            DialogResult = Windows.Forms.DialogResult.None
             Loading_Message(MSG_TYPE.Danger, MSG_KEY.[Nothing], {ex.Message})
         End Try
     End Sub
