@@ -458,7 +458,7 @@ Public Class POS_CARD
                     .Pro_TextBox = sender
                     .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
                     .Location = New Point(sender.Left, sender.Bottom - 1)
-                    .Width = Me.Right - sender.Left
+                    .Width = Me.ClientSize.Width - sender.Left
                     Dim GRID As CustomClass.CustomDataGridView = TryCast(.Controls("dgv"), CustomClass.CustomDataGridView)
                     AddHandler .FormClosing, New FormClosingEventHandler(AddressOf Temp_Form_Closing)
                     AddHandler GRID.CellDoubleClick, New DataGridViewCellEventHandler(AddressOf Temp_GridView_CellDoubleClick)

@@ -273,7 +273,7 @@ Public Class POS_CARD_BAL
                     .Pro_TextBox = sender
                     .Anchor = AnchorStyles.Right Or AnchorStyles.Left Or AnchorStyles.Bottom Or AnchorStyles.Top
                     .Location = New Point(sender.Left, sender.Bottom - 1)
-                    .Width = Me.Right - sender.Left
+                    .Width = Me.ClientSize.Width - sender.Left
 
                     Dim DGV As CustomDataGridView = TryCast(.Controls.Item("dgv"), CustomDataGridView)
 

@@ -129,7 +129,7 @@ Partial Public Class POS_CARD_TRAN
                         ' The -1 makes the popup overlap the box's bottom edge by one pixel.
                         .Location = New Point(sender.Left + x, sender.Bottom - 1 + y)
                         ' The popup stretches from the box's left edge to the form's right edge.
-                        .Width = Me.Right - sender.Left
+                        .Width = Me.ClientSize.Width - sender.Left
                         ' cus is Nothing if the grid is not a CustomDataGridView. The AddHandler
                         ' lines would then throw into the Catch below.
                         Dim cus = TryCast(.Controls("dgv"), CustomDataGridView)

@@ -112,7 +112,7 @@ Partial Public Class POS_CARD_TYPE
                     ' The popup opens directly under the textbox, overlapping its bottom edge by 1
                     ' pixel.
                     .Location = New Point(sender.Left, sender.Bottom - 1)
-                    .Width = Me.Right - sender.Left
+                    .Width = Me.ClientSize.Width - sender.Left
 
                     Dim _DGVSHOW = TryCast(.Controls("dgv"), CustomClass.CustomDataGridView)
                     ' Handlers are attached to each new popup instance. The closing handler

@@ -339,7 +339,7 @@ Public Class POS_PMT_MET
                 view.Pro_TextBox = sender
                 view.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
                 view.Location = New Point(sender.Left + Y, X + sender.Bottom - 1)
-                view.Width = Me.Right - sender.Left - Y
+                view.Width = Me.ClientSize.Width - sender.Left - Y
                 With view
                     Dim sho = TryCast(.Controls.Item("dgv"), CustomDataGridView)
                     AddHandler .FormClosing, AddressOf Temp_Form_Closing

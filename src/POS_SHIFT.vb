@@ -337,7 +337,7 @@ Public Class POS_SHIFT
                 ' The lookup starts one pixel above the box's bottom edge and reaches the form's
                 ' right edge.
                 Temp_Form.Location = New Point(sender.Left, sender.Bottom - 1)
-                Temp_Form.Width = Me.Right - sender.Left
+                Temp_Form.Width = Me.ClientSize.Width - sender.Left
                 Dim Temp_Dgv As CustomDataGridView = Temp_Form.Controls("dgv")
                 AddHandler Temp_Form.FormClosing, AddressOf Temp_Form_Closing
                 AddHandler Temp_Dgv.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
