@@ -151,7 +151,7 @@ Partial Public Class AR_IN_POS
                                     "var_locid", T_LOC.Text.Trim, _
                                     "var_otlid", T_STA.Text.Trim, _
                                     "dat_from", D_FROM.Value, _
-                                    "dat_to", D_FROM.Value, _
+                                    "dat_to", D_TO.Value, _
                                     "var_shiftid", T_SHIFT.Text.Trim, _
                                     "var_cardid", "", _
                                     "int_cus_count", 0, _
