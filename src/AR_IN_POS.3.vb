@@ -148,7 +148,7 @@ Partial Public Class AR_IN_POS
                                                    "dou_taxper1", ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS), "dou_taxdol1", ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_svcper", ToDouble(TXT_HIDE(3).Text.Trim, P_DEC_PER_SYS), "dou_svcdol", ToDouble(T_SVC.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_net", ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_paid", ToDouble(T_REC.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_change", ToDouble(T_CHA.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_rate", ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR), "dou_rate1", ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR), _
                                                    "dou_funsub", SUB_F, "dou_fundisdol", DIS_F, "dou_funtaxdol", VAT_F, "dou_funtaxdol1", WHT_F, "dou_funsvcdol", SVC_F, "dou_funnet", NET_F, "dou_funpaid", REC_F, "dou_funchange", CHA_F, "tin_taxbfdisc", 0, "var_salmanid", T_SALE_MAN.Text.Trim, _
                                                    "var_macid", L_AME.GetDriveSerialNumber, _
-                                                   "var_locid", T_LOC.Text.Trim, "var_otlid", T_STA.Text.Trim, "dat_from", D_FROM.Value, "dat_to", D_FROM.Value, "var_shiftid", T_SHIFT.Text.Trim, "var_cardid", "", "int_cus_count", 0, "dou_rate_khr", GetExRate_KH)
+                                                   "var_locid", T_LOC.Text.Trim, "var_otlid", T_STA.Text.Trim, "dat_from", D_FROM.Value, "dat_to", D_TO.Value, "var_shiftid", T_SHIFT.Text.Trim, "var_cardid", "", "int_cus_count", 0, "dou_rate_khr", GetExRate_KH)
 
                 L_STATUS.Text = "Open"
 
@@ -176,7 +176,7 @@ Partial Public Class AR_IN_POS
                                                    "dou_sub", ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_disper", ToDouble(TXT_HIDE(0).Text.Trim, P_DEC_PER_SYS), "dou_disdol", ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_taxper", ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS), "dou_taxdol", ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), _
                                                    "dou_taxper1", ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS), "dou_taxdol1", ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_svcper", ToDouble(TXT_HIDE(3).Text.Trim, P_DEC_PER_SYS), "dou_svcdol", ToDouble(T_SVC.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_net", ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_paid", ToDouble(T_REC.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_change", ToDouble(T_CHA.T_1.Text.Trim, P_DEC_AMT_FOR), "dou_rate", ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR), "dou_rate1", ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR), _
                                                    "dou_funsub", SUB_F, "dou_fundisdol", DIS_F, "dou_funtaxdol", VAT_F, "dou_funtaxdol1", WHT_F, "dou_funsvcdol", SVC_F, "dou_funnet", NET_F, "dou_funpaid", REC_F, "dou_funchange", CHA_F, "tin_taxbfdisc", 0, "var_salmanid", T_SALE_MAN.Text.Trim, "var_macid", L_AME.GetDriveSerialNumber, _
-                                                   "var_locid", T_LOC.Text.Trim, "var_otlid", T_STA.Text.Trim, "dat_from", D_FROM.Value, "dat_to", D_FROM.Value, "var_shiftid", T_SHIFT.Text.Trim, "var_cardid", "", "int_cus_count", 0, "dou_rate_khr", GetExRate_KH})
+                                                   "var_locid", T_LOC.Text.Trim, "var_otlid", T_STA.Text.Trim, "dat_from", D_FROM.Value, "dat_to", D_TO.Value, "var_shiftid", T_SHIFT.Text.Trim, "var_cardid", "", "int_cus_count", 0, "dou_rate_khr", GetExRate_KH})
 
                 MyLog(ModuleType.POS_Order, ActionType.Edit, IN_ID)
 
