@@ -66,8 +66,8 @@ Public Class POS_DIALOG
         ' been hidden.
         TouchKeyboard1.FloatingSize = New System.Drawing.Size(770, 310)
         ' Pins the floating keyboard near the bottom-left corner of the primary screen. On a
-        ' 1080-pixel-high screen its top edge is at Y = 777.
-        TouchKeyboard1.FloatingLocation = New Point(-6, Screen.PrimaryScreen.Bounds.Height - 303)
+        ' 1080-pixel-high screen its top edge is at Y = 770.
+        TouchKeyboard1.FloatingLocation = New Point(-6, Screen.PrimaryScreen.Bounds.Height - 310)
         TouchKeyboard1.ShowKeyboard(sender, DevComponents.DotNetBar.Keyboard.TouchKeyboardStyle.Undock)
 
         ' ==== Load_language
