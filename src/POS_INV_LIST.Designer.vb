@@ -157,7 +157,7 @@ Partial Class POS_INV_LIST
         Me.L_TO.Name = "L_TO"
         Me.L_TO.Size = New System.Drawing.Size(100, 29)
         Me.L_TO.TabIndex = 39
-        Me.L_TO.Text = "From Date"
+        Me.L_TO.Text = "To Date"
         Me.L_TO.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'D_TO
