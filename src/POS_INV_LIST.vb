@@ -1,6 +1,7 @@
 Imports CustomClass
 
 Public Class POS_INV_LIST
+    Private KHMER_FONT As Font = Nothing
     ''' <summary>
     ''' Any value other than "REPRINT" selects the void path. Set it before the form loads, because
     ''' Load and Load_INV read it.
@@ -178,7 +179,8 @@ Public Class POS_INV_LIST
                     col.HeaderText = Header
                 Case "var_empname"
                     col.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-                    col.DefaultCellStyle.Font = New Font("Khmer OS System", 10)
+                    If IsNothing(KHMER_FONT) Then KHMER_FONT = New Font("Khmer OS System", 10)
+                    col.DefaultCellStyle.Font = KHMER_FONT
                     col.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                     col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     Header = "Employee"

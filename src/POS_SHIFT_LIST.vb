@@ -1,5 +1,6 @@
 Imports CustomClass.CustomModule
 Public Class POS_SHIFT_LIST
+    Private KHMER_FONT As Font = Nothing
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         Me.Close()
     End Sub
@@ -62,7 +63,8 @@ Public Class POS_SHIFT_LIST
                     C.Width = 150
                     ' Shift names use a Khmer font at the same size as POS_FONT so that script
                     ' renders correctly.
-                    C.DefaultCellStyle.Font = New Font("Khmer OS System", POS_FONT.Size)
+                    If IsNothing(KHMER_FONT) Then KHMER_FONT = New Font("Khmer OS System", POS_FONT.Size)
+                    C.DefaultCellStyle.Font = KHMER_FONT
                     C.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                     C.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     C.HeaderText = "Shift Name"
