@@ -26,10 +26,11 @@ Public Class POS_SYN_CONFIG
                 End With
 
                 Dim Filename As String = Application.StartupPath & "\" & ConfigFilename
-                Dim Stream As Stream = New FileStream(Filename, FileMode.Create)
-                Dim formatter = New BinaryFormatter
-                formatter.Serialize(Stream, clsSaveConfig)
-                Stream.Close()
+                Using Stream As Stream = New FileStream(Filename, FileMode.Create)
+                    Dim formatter = New BinaryFormatter
+                    formatter.Serialize(Stream, clsSaveConfig)
+                    Stream.Close()
+                End Using
                 MsgBox("Configuration Success!")
             ElseIf Not connChecked Then
                 MsgBox("Connection Failed!")
