@@ -229,7 +229,7 @@ Public Class POS_OTL_GRO
         Else : Call Pagination_GridView(DGV, T_Page, L_Page, 4, Val(T_Page.Text))
         End If
     End Sub
-    Sub T_ID_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles T_ID.TextChanged, T_NAME.TextChanged, T_REMARK.TextChanged
+    Sub T_ID_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles T_ID.TextChanged, T_NAME.TextChanged, T_REMARK.TextChanged, T_SORT.TextChanged
         ' Only changes made while the control has focus count. ClearCtrl and the Copy fill-in
         ' therefore do not mark the form as edited.
         If sender.Focused Then Edited = True
