@@ -29,9 +29,12 @@ Public Class MyGroup
         Else
             RT = Me.ClientRectangle
         End If
-        pe.Graphics.FillRectangle(New SolidBrush(If(IsEnter Or IsSelected, POS_COLOR1, Color.White)), RT)
-        pe.Graphics.DrawString(Text, New Font("Khmer OS System", POS_FONT.Size), New SolidBrush(If(IsEnter Or IsSelected, ForeColor_Seleted, Me.ForeColor)), RT, sf)
-        pe.Graphics.DrawRectangle(New Pen(Color.FromArgb(30, 34, 43, 53)), 0, 0, Me.Width - 1, Me.Height - 1)
+        Using bg As New SolidBrush(If(IsEnter Or IsSelected, POS_COLOR1, Color.White)), f As New Font("Khmer OS System", POS_FONT.Size), br As New SolidBrush(If(IsEnter Or IsSelected, ForeColor_Seleted, Me.ForeColor)), pn As New Pen(Color.FromArgb(30, 34, 43, 53))
+            pe.Graphics.FillRectangle(bg, RT)
+            pe.Graphics.DrawString(Text, f, br, RT, sf)
+            pe.Graphics.DrawRectangle(pn, 0, 0, Me.Width - 1, Me.Height - 1)
+        End Using
+        sf.Dispose()
     End Sub
     Private Function GET_IMG(ByVal B As Bitmap) As Bitmap
         Try
@@ -56,6 +59,8 @@ Public Class MyGroup
             Dim G As Graphics = Graphics.FromImage(NewImage)
             G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             G.DrawImage(Bit_Image, 0, 0, NewImage.Width, NewImage.Height)
+            G.Dispose()
+            Bit_Image.Dispose()
             Return NewImage
         Catch ex As Exception
             Return Nothing
@@ -154,13 +159,17 @@ Public Class MyItem
         Dim sf1 As New StringFormat
         sf1.Alignment = StringAlignment.Center
         sf1.LineAlignment = StringAlignment.Center
-        pe.Graphics.DrawString(Text, f, New SolidBrush(Me.ForeColor), iRec, sf1)
+        Using br As New SolidBrush(Me.ForeColor)
+            pe.Graphics.DrawString(Text, f, br, iRec, sf1)
+        End Using
 
         Dim Bit As Bitmap = Nothing
         If Not IsNothing(Image) Then
             Bit = GET_IMG(Image)
         ElseIf FileExists(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_DEF.PNG") Then
-            Bit = GET_IMG(SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_DEF.PNG"))
+            Using src As Bitmap = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_DEF.PNG")
+                Bit = GET_IMG(src)
+            End Using
         End If
         If Not IsNothing(Bit) Then
             Dim X As Integer = (Me.Width - Bit.Width) / 2
@@ -181,15 +190,24 @@ Public Class MyItem
             End If
             textSize = TextRenderer.MeasureText(PRICE_TXT, f)
             Dim iRec1 As New Rectangle(Me.Width - textSize.Width - 1, 1, textSize.Width, textSize.Height + 2)
-            pe.Graphics.FillRectangle(New SolidBrush(POS_COLOR1), iRec1)
-            pe.Graphics.DrawString(PRICE_TXT, f, New SolidBrush(Color.White), iRec1, sf)
+            Using br As New SolidBrush(POS_COLOR1)
+                pe.Graphics.FillRectangle(br, iRec1)
+            End Using
+            pe.Graphics.DrawString(PRICE_TXT, f, Brushes.White, iRec1, sf)
 
         End If
         If IsEnter Then
-            pe.Graphics.DrawRectangle(New Pen(POS_COLOR1, 2), 1, 1, Me.Width - 2, Me.Height - 2)
+            Using pn As New Pen(POS_COLOR1, 2)
+                pe.Graphics.DrawRectangle(pn, 1, 1, Me.Width - 2, Me.Height - 2)
+            End Using
         Else
-            pe.Graphics.DrawRectangle(New Pen(POS_COLOR3, 1), 0, 0, Me.Width - 1, Me.Height - 1)
+            Using pn As New Pen(POS_COLOR3, 1)
+                pe.Graphics.DrawRectangle(pn, 0, 0, Me.Width - 1, Me.Height - 1)
+            End Using
         End If
+        f.Dispose()
+        sf.Dispose()
+        sf1.Dispose()
     End Sub
     Private Function GET_IMG(ByVal B As Bitmap) As Bitmap
         Try
@@ -214,6 +232,8 @@ Public Class MyItem
             Dim G As Graphics = Graphics.FromImage(NewImage)
             G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             G.DrawImage(Bit_Image, 0, 0, NewImage.Width, NewImage.Height)
+            G.Dispose()
+            Bit_Image.Dispose()
             Return NewImage
         Catch ex As Exception
             Return Nothing
@@ -293,7 +313,10 @@ Public Class MyMenu
             pe.Graphics.DrawImage(Bit, X, Y)
             Bit.Dispose()
         End If
-        pe.Graphics.DrawString(Text, Me.Font, New SolidBrush(Me.ForeColor), iRec, sf)
+        Using br As New SolidBrush(Me.ForeColor)
+            pe.Graphics.DrawString(Text, Me.Font, br, iRec, sf)
+        End Using
+        sf.Dispose()
     End Sub
     Dim textSize As New Size
     Private Function GET_IMG(ByVal B As Bitmap) As Bitmap
@@ -319,6 +342,8 @@ Public Class MyMenu
             Dim G As Graphics = Graphics.FromImage(NewImage)
             G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             G.DrawImage(Bit_Image, 0, 0, NewImage.Width, NewImage.Height)
+            G.Dispose()
+            Bit_Image.Dispose()
             Return NewImage
         Catch ex As Exception
             Return Nothing
