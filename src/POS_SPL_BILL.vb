@@ -27,6 +27,10 @@ Public Class POS_SPL_BILL
         TryCast(TBL_BILL.Controls(0), MyMenu).Performclick()
         Load_Language(Me)
     End Sub
+    Private Sub POS_SPL_BILL_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If Not IsNothing(IMG_SELECT) Then IMG_SELECT.Dispose()
+        If Not IsNothing(IMG_UNSELECT) Then IMG_UNSELECT.Dispose()
+    End Sub
     Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         ' Setting DialogResult on a modal form closes it, so no explicit Close is needed here.
         Me.DialogResult = Windows.Forms.DialogResult.OK
