@@ -72,7 +72,7 @@ Partial Public Class POS_SALE_RES
                     TAXPER1 = ToDouble(.Item("dou_st"), POS_DEC_PER)
                     TAXPER = ToDouble(.Item("dou_vat"), POS_DEC_PER)
                     SVCPER = ToDouble(.Item("dou_svc"), POS_DEC_PER)
-                    TAXDOL1 = ToDouble(PRICE * TAXPER1 / 100, POS_DEC_PER)
+                    TAXDOL1 = ToDouble(PRICE * TAXPER1 / 100, POS_DEC_PRICE)
                     ' VAT is charged on the price plus the first tax, while service charge is
                     ' charged on the price alone. For example, price 100, dou_st 10, dou_vat 5 and
                     ' dou_svc 10 give TAXDOL1 10, TAXDOL 5.5, SVCDOL 10 and dou_net 125.5.
