@@ -105,7 +105,7 @@ Partial Public Class AR_IN_POS
                         B_N.PerformClick()
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_CUS Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -127,7 +127,7 @@ Partial Public Class AR_IN_POS
                         Calculate_Master()
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_EMP Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -141,7 +141,7 @@ Partial Public Class AR_IN_POS
                         Me.T_EMP_NAME.Text = DR.Cells(1).Value
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_SALE_MAN Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -156,7 +156,7 @@ Partial Public Class AR_IN_POS
                         Me.T_SALE_MAN.Text = DR.Cells(0).Value
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_PRI_COD Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -169,7 +169,7 @@ Partial Public Class AR_IN_POS
                         Me.T_PRI_COD.Text = DR.Cells(0).Value
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_SHIFT Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -182,7 +182,7 @@ Partial Public Class AR_IN_POS
                         Me.T_SHIFT.Text = DR.Cells(0).Value
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_LOC Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -196,7 +196,7 @@ Partial Public Class AR_IN_POS
                         Me.T_LOC_NAME.Text = DR.Cells(1).Value
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             ElseIf sender Is B_STA Then
                 Dim DLG As DIALOG
                 DLG = New DIALOG
@@ -210,7 +210,7 @@ Partial Public Class AR_IN_POS
                         Me.T_STA_NAME.Text = DR.Cells(1).Value
                     End If
                 End With
-                DLG = Nothing
+                DLG.Dispose() : DLG = Nothing
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Err, MSG_KEY.Biz, ex.Message)
