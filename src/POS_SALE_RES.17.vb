@@ -172,12 +172,13 @@ Partial Public Class POS_SALE_RES
                         DR!var_pricecode = .PRICECODE
                         DR!var_cur = .CURRENCY
                         DR!var_tel = .T_TEL1.Text.Trim
+                        DR!var_addr = .T_ADDR.Text.Trim
                         Me.T_CUS.Text = DR!var_cusname
 
                         If SALE_STATUS = "Dine In" Then
-                            UpdateTable("pos_bill", {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED}, {"var_cusid", DR!var_cusid, "var_cusname", DR!var_cusname, "var_pricecode", DR!var_pricecode, "var_cur", DR!var_cur, "var_tel", DR!var_tel})
+                            UpdateTable("pos_bill", {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED}, {"var_cusid", DR!var_cusid, "var_cusname", DR!var_cusname, "var_pricecode", DR!var_pricecode, "var_cur", DR!var_cur, "var_tel", DR!var_tel, "var_addr", DR!var_addr})
                         ElseIf SALE_STATUS = "Take Away" Then
-                            UpdateTable("pos_bill", {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED}, {"var_cusid", DR!var_cusid, "var_cusname", DR!var_cusname, "var_pricecode", DR!var_pricecode, "var_cur", DR!var_cur, "var_tel", DR!var_tel})
+                            UpdateTable("pos_bill", {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED}, {"var_cusid", DR!var_cusid, "var_cusname", DR!var_cusname, "var_pricecode", DR!var_pricecode, "var_cur", DR!var_cur, "var_tel", DR!var_tel, "var_addr", DR!var_addr})
                         End If
 
                     End If
