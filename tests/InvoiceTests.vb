@@ -163,4 +163,22 @@ Public Class InvoiceTests
             Assert.Equal(50.0, GetTable("ame_stock_bal", "dou_qty", , {"var_locid", "=", "MAIN", "AND", "var_iteid", "=", "ARI1"})(0)(0))
         End Using
     End Sub
+
+    ' The prefix's next number already names an invoice: the save stops before it writes lines under that number.
+    <Fact>
+    Public Sub NewInvoice_WhoseNextNumberIsTaken_IsRefused_TheTakenInvoiceKeepsItsLines()
+        Dim Taken As String = GetFunction("AME_FUN_PREFIX_CUSTOM", "P1", "INV", "P2", "AR-POS", "P3", 0)
+        InsertTable("pos_ar_in", "var_id", Taken, "var_status", "Open", "dou_net", 3, "var_create", "ADMIN")
+        InsertTable("pos_ar_in_det", "var_id", Taken, "int_row", 1, "var_item", "ARI2", "num_qty", 2)
+        Dim Kept As Object()
+        Using Frm = NewInvoice("ARI1", 1)
+            Pay(Frm, "ARCASH1", "5")
+            Answer(Sub() Menu(Frm, "M_SAVE"))
+            Assert.Equal("***NEW***", Ctl(Frm, "T_ID").Text)
+        End Using
+        Kept = GetTable("pos_ar_in_det", "var_item", Nothing, {"var_id", "=", Taken}).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray
+        DeleteTable("pos_ar_in_det", "var_id", "=", Taken)
+        DeleteTable("pos_ar_in", "var_id", "=", Taken)
+        Assert.Equal({"ARI2"}, Kept)
+    End Sub
 End Class

@@ -77,6 +77,8 @@ Public Class SaleScreenTests
         Sale("ADMIN", Sub(Frm)
                           Click(Tile(Frm.OTL_GRO.TBL, "TG1"))
                           Assert.Equal({"Table 1", "Table 2", "Table 3", "Table 4"}, Frm.OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(x) x.Visible).Select(Function(x) x.Text))
+                          ' The tiles fill the group's columns and rows row by row: with 5 columns the sixth starts the second row.
+                          Assert.Equal(New TableLayoutPanelCellPosition(0, 1), Frm.OTL.TBL.GetCellPosition(Frm.OTL.TBL.Controls(5)))
                           Threading.Thread.Sleep(1500)
                           ' Another terminal opens a bill on table 2: the poll shows its guests on the tile.
                           InsertTable("pos_bill", "var_otlid", "T02", "int_billid", 1, "var_type", "Dine In", "int_cus_count", 3, "dat_date", Now)
@@ -186,6 +188,27 @@ Public Class SaleScreenTests
         Assert.Equal("C00002", GetTable("pos_bill", "var_cusid", Nothing, {"var_otlid", "=", "T06"})(0)(0))
     End Sub
 
+    ' A customer added on a bill that has one replaces it: name, phone and address.
+    <Fact>
+    Public Sub AddCustomer_ReplacesTheBillsCustomer_AddressToo()
+        InsertTable("pos_otl", "var_id", "T11", "var_name", "Table 11", "var_groupid", "TG2", "int_sort", 7, "tin_inactive", 0)
+        InsertTable("pos_bill", "var_otlid", "T11", "int_billid", 1, "var_type", "Dine In", "var_cusid", "C00002", "var_cusname", "Sok Dara",
+                    "var_tel", "012345678", "var_addr", "12 Riverside", "var_pricecode", "VIP", "var_cur", "USD", "int_cus_count", 1, "tin_print", 0, "dat_date", Now)
+        Sale("ADMIN", Sub(Frm)
+                          Table(Frm, "TG2", "T11")
+                          Click(Ctl(Frm, "B_CUS_ADD"))
+                      End Sub, Function(Dlg)
+                                   If Dlg.Name = "POS_CUS" Then
+                                       Ctl(Dlg, "T_NAME").Text = "Chan Vanna" : Ctl(Dlg, "T_TEL1").Text = "099111222" : Ctl(Dlg, "T_ADDR").Text = "7 Hill Road"
+                                       Click(Ctl(Dlg, "B_OK"))
+                                   Else
+                                       Dlg.DialogResult = DialogResult.OK
+                                   End If
+                                   Return Dlg.Name = "POS_CUS" OrElse Dlg.GetType.Name = "MessageBoxForm"
+                               End Function)
+        Assert.Equal({"Chan Vanna", "099111222", "7 Hill Road"}, GetTable("pos_bill", "var_cusname,var_tel,var_addr", Nothing, {"var_otlid", "=", "T11"})(0).ItemArray)
+    End Sub
+
     <Fact>
     Public Sub ReopenedBill_KeepsItsCustomerAndPriceCodeWhenAnItemIsAdded()
         InsertTable("pos_otl", "var_id", "T07", "var_name", "Table 7", "var_groupid", "TG2", "int_sort", 3, "tin_inactive", 0)
@@ -229,5 +252,20 @@ Public Class SaleScreenTests
                           Click(Ctl(Frm, "popup2").Items(0).Control.Controls.Find("DONE", True)(0))
                       End Sub)
         Assert.Equal("no ice", Lines("T09").Single()("var_desc"))
+    End Sub
+
+    ' The replaced line leaves the bill in memory too, so the bill's total counts the new item alone.
+    <Fact>
+    Public Sub ChangeItem_TheNewItemTakesTheLine_TheBillCountsItAlone()
+        InsertTable("pos_otl", "var_id", "T10", "var_name", "Table 10", "var_groupid", "TG2", "int_sort", 6, "tin_inactive", 0)
+        Sale("ADMIN", Sub(Frm)
+                          Table(Frm, "TG2", "T10")
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
+                          Click(Ctl(Frm, "B_CHA_ITE"))
+                          Click(Tile(Ctl(Frm.ITE, "TBL"), "I002"))
+                          Assert.Equal("5.75", Ctl(Frm, "T_NET").Text)
+                      End Sub)
+        Assert.Equal({"I002"}, Lines("T10").Select(Function(r) r("var_itemid")))
+        Assert.Equal(5.75, Net("T10"))
     End Sub
 End Class
