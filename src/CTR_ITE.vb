@@ -5,7 +5,7 @@ Public Class CTR_ITE
     Public ITE_GRO As String = ""
     Public P_PRICE_CODE As String = ""
     Public P_CUR As String = ""
-    Private Sub CTR_ITE_GRO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CTR_ITE_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Skipped in the designer because loading calls the database.
         If Me.DesignMode Then Exit Sub
         LOAD_PAGE_COUNT()

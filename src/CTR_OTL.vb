@@ -9,7 +9,7 @@ Public Class CTR_OTL
     Public COL_COUNT, PAGE_COUNT, ROW_COUNT As Integer
     Public ITE_GRO As String = ""
     Public Event CLICK_ITE_GRO(ByVal sender As Object, ByVal e As EventArgs)
-    Private Sub CTR_ITE_GRO_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub CTR_OTL_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Keeps the designer from calling the stored procedure.
         If Not DesignMode Then
             LOAD_PAGE_COUNT()

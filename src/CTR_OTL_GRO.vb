@@ -6,7 +6,7 @@ Public Class CTR_OTL_GRO
     ''' <summary>
     ''' Loading is skipped in the designer because it calls the database procedure.
     ''' </summary>
-    Private Sub CTR_ITE_GRO_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub CTR_OTL_GRO_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Me.DesignMode = True Then Exit Sub
         LOAD_PAGE_COUNT()
     End Sub

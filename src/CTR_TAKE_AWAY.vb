@@ -5,7 +5,7 @@ Public Class CTR_TAKE_AWAY
     Public COL_COUNT As Integer
     Public PAGE_COUNT As Integer
     Public ROW_COUNT As Integer
-    Private Sub CTR_ITE_GRO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CTR_TAKE_AWAY_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Me.DesignMode Then
             Exit Sub
         End If

@@ -127,7 +127,7 @@ Public Class POS_AUTH
         End If
     End Sub
 
-    Sub MT_LOC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Sub POS_AUTH_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
 

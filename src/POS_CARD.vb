@@ -674,7 +674,7 @@ Public Class POS_CARD
         End If
     End Sub
 #Region "INPUT TEXTBOX"
-    Private Sub T_BALANCE_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_POINT.KeyPress, T_DISPER.KeyPress
+    Private Sub T_POINT_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_POINT.KeyPress, T_DISPER.KeyPress
         DoubleInput(e, sender)
     End Sub
 #End Region

@@ -8,7 +8,7 @@ Partial Public Class POS_CARD_TRAN
     Public Sub Form_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
     End Sub
-    Public Sub POS_CARD_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Sub POS_CARD_TRAN_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
     Public Sub Button_Click(sender As Object, e As EventArgs) Handles B_CARD_ID1.Click, B_LOC.Click, B_ID.Click, B_CARD_ID2.Click

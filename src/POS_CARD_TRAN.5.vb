@@ -110,7 +110,7 @@ Partial Public Class POS_CARD_TRAN
         End If
     End Sub
 
-    Private Sub C_STATUS_SelectedIndexChanged(sender As Object, e As EventArgs) Handles C_TYPE.SelectedIndexChanged
+    Private Sub C_TYPE_SelectedIndexChanged(sender As Object, e As EventArgs) Handles C_TYPE.SelectedIndexChanged
         ' With no type selected, the second card group is hidden and the discount and service
         ' fields are locked. The total fields keep whatever visibility they had before.
         If C_TYPE.SelectedIndex < 0 Then
@@ -190,7 +190,7 @@ Partial Public Class POS_CARD_TRAN
         End Select
     End Sub
 
-    Private Sub T_BALANCE_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_POINT1.KeyPress
+    Private Sub T_POINT1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_POINT1.KeyPress
         DoubleInput(e, sender)
     End Sub
 
@@ -215,7 +215,7 @@ Partial Public Class POS_CARD_TRAN
         C_PREFIX.Enabled = False
     End Sub
 
-    Private Sub T_VAL_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_AMT.KeyPress, _
+    Private Sub T_AMT_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_AMT.KeyPress, _
         T_DIS_DOL.KeyPress, T_DIS_PER.KeyPress, T_SVC_DOL.KeyPress, T_SVC_PER.KeyPress
         DoubleInput(e, sender)
     End Sub

@@ -256,7 +256,7 @@ Partial Public Class POS_CARD_TYPE
     ''' A typed account code is checked when the field loses focus. A match fills both code and
     ''' name. No match clears both, so a code is never left without its name.
     ''' </summary>
-    Private Sub T_IC_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_ACC_PAY.Leave, _
+    Private Sub T_ACC_PAY_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_ACC_PAY.Leave, _
     T_ACC_POINT.Leave, T_ACC_DIS.Leave, T_ACC_SVC.Leave
 
         ' The flag is consumed here, so only the first Leave after an Enter is skipped.
@@ -396,7 +396,7 @@ Partial Public Class POS_CARD_TYPE
     ''' BTN_GRID follows the attach button of the grid on the selected tab. Other tabs leave it
     ''' unchanged.
     ''' </summary>
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TC.SelectedIndexChanged
+    Private Sub TC_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TC.SelectedIndexChanged
         If TC.SelectedTab Is TP2 Then
             BTN_GRID = DGV_DIS.att_Button
 

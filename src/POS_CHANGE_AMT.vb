@@ -11,7 +11,7 @@ Public Class POS_CHANGE_AMT
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_CHANGE_AMT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LOAD_INV_SUMMARY()
     End Sub
 

@@ -6,7 +6,7 @@ Public Class POS_CHANGE_DIS
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub POS_CHANGE_DIS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TouchKeyboard1.KeyboardControl.Keyboard = NumberKeyboard()
         TouchKeyboard1.FloatingSize = New Size(300, 300)
         TouchKeyboard1.FloatingLocation = New Point(Me.Location.X + Me.Width - 5, Me.Location.Y)
@@ -14,7 +14,7 @@ Public Class POS_CHANGE_DIS
         '================================================CALL LANGUAGES
         Load_Language(Me)
     End Sub
-    Private Sub B_MINUS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click
         Dim SUBTOTAL As Double = ToDouble(T_SUB.Text.Trim, POS_DEC_AMT)
         Dim DISPER As Double = ToDouble(T_DISPER.Text.Trim, POS_DEC_PER)
         Dim DISDOL As Double = ToDouble(T_DISDOL.Text.Trim, POS_DEC_AMT)
@@ -29,7 +29,7 @@ Public Class POS_CHANGE_DIS
         Me.Close()
     End Sub
 
-    Private Sub T_QTY_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_PRICE.KeyPress
+    Private Sub T_PRICE_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_PRICE.KeyPress
         DoubleInput(e, CType(sender, TextBox))
     End Sub
     Private Sub T_DISPER_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_DISPER.Click, T_DISDOL.Click

@@ -20,7 +20,7 @@ Public Class POS_CHANGE_DIS_INV
         DialogResult = Windows.Forms.DialogResult.Cancel
         Close()
     End Sub
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_CHANGE_DIS_INV_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.TouchKeyboard1.KeyboardControl.Keyboard = POS_MODULE.NumberKeyboard
 
         Me.TouchKeyboard1.FloatingSize = New Size(300, 300)
@@ -42,7 +42,7 @@ Public Class POS_CHANGE_DIS_INV
         OLD_PER = ToDouble(T_DISPER.Text.Trim, POS_MODULE.POS_DEC_PER)
         OLD_DOL = ToDouble(T_DISDOL.Text.Trim, POS_MODULE.POS_DEC_AMT)
     End Sub
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         Dim NEW_PER As Double, NEW_DOL As Double
         NEW_PER = ToDouble(T_DISPER.Text.Trim, POS_MODULE.POS_DEC_PER)
         NEW_DOL = ToDouble(T_DISDOL.Text.Trim, POS_MODULE.POS_DEC_AMT)

@@ -8,7 +8,7 @@ Public Class POS_CHANGE_PRICE
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub POS_CHANGE_PRICE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         TouchKeyboard1.KeyboardControl.Keyboard = NumberKeyboard()
         TouchKeyboard1.FloatingSize = New Size(300, 300)
         ' Places the number pad at the dialog's right edge, overlapping it by 5 pixels and level
@@ -20,12 +20,12 @@ Public Class POS_CHANGE_PRICE
         Call Load_Language(Me)
     End Sub
 
-    Private Sub B_MINUS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
-    Private Sub T_QTY_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_PRICE.KeyPress
+    Private Sub T_PRICE_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_PRICE.KeyPress
         CustomModule.DoubleInput(CType(e, System.Windows.Forms.KeyPressEventArgs), DirectCast(sender, System.Windows.Forms.TextBox))
     End Sub
 End Class

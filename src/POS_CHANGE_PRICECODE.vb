@@ -12,7 +12,7 @@ Public Class POS_CHANGE_PRICECODE
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_CHANGE_PRICECODE_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Ceiling keeps a partial last page, so 9 rows give 3 pages; with no rows this is 0 and
         ' every tile is hidden.
         MyPage1.PAGE_COUNT = CInt(Math.Ceiling(DT_Price.Rows.Count / 4))

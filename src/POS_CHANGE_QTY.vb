@@ -12,7 +12,7 @@ Public Class POS_CHANGE_QTY
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_CHANGE_QTY_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TouchKeyboard1.KeyboardControl.Keyboard = NumberKeyboard()
         TouchKeyboard1.FloatingSize = New System.Drawing.Size(300, 300)
         TouchKeyboard1.FloatingLocation = New System.Drawing.Point(Location.X + Width - 5, Location.Y)

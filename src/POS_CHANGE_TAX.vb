@@ -10,7 +10,7 @@ Public Class POS_CHANGE_TAX
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_CHANGE_TAX_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TouchKeyboard1.KeyboardControl.Keyboard = NumberKeyboard()
         TouchKeyboard1.FloatingSize = New Size(300, 300)
         ' Floats the keyboard at the form's right edge, overlapping it by 5 pixels.
@@ -18,7 +18,7 @@ Public Class POS_CHANGE_TAX
         TouchKeyboard1.ShowKeyboard(sender, DevComponents.DotNetBar.Keyboard.TouchKeyboardStyle.Floating)
     End Sub
 
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         Dim ST = ToDouble(T_ST.Text.Trim, POS_DEC_PER)
         Dim VAT = ToDouble(T_VAT.Text.Trim, POS_DEC_PER)
         ' Only the upper bound is checked, and exactly 100 passes. Specific tax is tested first,
@@ -39,7 +39,7 @@ Public Class POS_CHANGE_TAX
     Private Sub T_QTY_KeyPress(sender As Object, e As KeyPressEventArgs)
         DoubleInput(e, CType(sender, TextBox))
     End Sub
-    Private Sub T_DISPER_Enter(sender As Object, e As EventArgs) Handles T_ST.Click, T_VAT.Click, T_ST.Enter, T_VAT.Enter
+    Private Sub T_ST_Enter(sender As Object, e As EventArgs) Handles T_ST.Click, T_VAT.Click, T_ST.Enter, T_VAT.Enter
         If sender Is T_ST Then
             Is_VAT = False
         Else
@@ -47,7 +47,7 @@ Public Class POS_CHANGE_TAX
         End If
         CType(sender, TextBox).SelectAll()
     End Sub
-    Private Sub T_DISPER_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_ST.KeyPress, T_VAT.KeyPress
+    Private Sub T_ST_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_ST.KeyPress, T_VAT.KeyPress
         DoubleInput(e, CType(sender, TextBox))
     End Sub
 

@@ -7,7 +7,7 @@ Public Class POS_CHECK_ADMIN
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub POS_CHECK_ADMIN_Load(sender As Object, e As EventArgs) Handles Me.Load
         TouchKeyboard1.KeyboardControl.Keyboard = CreateDefaultKeyboard()
         TouchKeyboard1.FloatingSize = New Size(770, 310)
         TouchKeyboard1.FloatingLocation = New Point(-6, Screen.PrimaryScreen.Bounds.Height - 344)
@@ -15,7 +15,7 @@ Public Class POS_CHECK_ADMIN
         Load_Language(Me)
     End Sub
 
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         Dim Login As DataTable = CustomClass.CustomModule.GetTable("ame_user T1 INNER JOIN ame_user_app T2 ON T1.var_id = T2.var_id", "T1.var_id,T1.var_name,T1.var_pwd,T2.var_appid", Nothing, {"T1.var_id", "=", T_USER.Text.Trim}, Nothing, Nothing)
         If Login.Rows.Count <= 0 Then
             MsgBox("Invalid User Name", MsgBoxStyle.Exclamation, "WARNING")
@@ -39,10 +39,10 @@ Public Class POS_CHECK_ADMIN
         Me.Close()
     End Sub
 
-    Private Sub T_NAME_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_USER.KeyPress, T_PWD.KeyPress
+    Private Sub T_USER_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_USER.KeyPress, T_PWD.KeyPress
 
         If e.KeyChar = Chr(13) Then
-            B_MINUS_Click(B_OK, Nothing)
+            B_OK_Click(B_OK, Nothing)
         End If
     End Sub
 End Class

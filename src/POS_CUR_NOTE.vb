@@ -92,7 +92,7 @@ Public Class POS_CUR_NOTE
     Public Sub M_SAVE_Click(sender As Object, e As EventArgs) Handles M_SAVE.Click, M_CLOSE.Click
         If sender Is M_SAVE Then MyInsert_Detail() Else Me.Close()
     End Sub
-    Public Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Public Sub POS_CUR_NOTE_Load(sender As Object, e As EventArgs) Handles Me.Load
         CustomModule.MyIcon(Me)
     End Sub
 

@@ -80,7 +80,7 @@ Public Class POS_CUR_SET
         End If
     End Sub
 
-    Public Sub M_SAVE_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Public Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         If sender Is B_OK Then
             MyInsert_Detail()
         Else
@@ -88,7 +88,7 @@ Public Class POS_CUR_SET
         End If
     End Sub
 
-    Public Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Sub POS_CUR_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
 

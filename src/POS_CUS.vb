@@ -13,7 +13,7 @@ Public Class POS_CUS
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub POS_CUS_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         If ACTION = "EDIT" Then
             ' The caller must set T_ID before the form loads. If no row matches, the fields stay
@@ -35,7 +35,7 @@ Public Class POS_CUS
         Load_Language(Me)
     End Sub
 
-    Private Sub B_MINUS_Click(sender As System.Object, e As System.EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As System.Object, e As System.EventArgs) Handles B_OK.Click
 
         If T_NAME.Text.Trim = "" Then
             Loading_Message(MSG_TYPE.ERR, MSG_KEY.INPUTREQUIRED, New String() {})

@@ -38,7 +38,7 @@ Public Class POS_DIALOG
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_DIALOG_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '=== Setup control
         L_FROM.Visible = BOOL_DATE
         ' Hidden pickers still hold a value, which still goes out as P3 and P4.
@@ -84,7 +84,7 @@ Public Class POS_DIALOG
         End Select
         Load_Language(Me)
     End Sub
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         ' MultiSelect is off and selection is full-row, so at most one row is ever selected here.
         If DGV.SelectedRows.Count <= 0 Then
             MsgBox("No Record Selected.", MsgBoxStyle.Exclamation, "WARNING")
@@ -348,8 +348,8 @@ Public Class POS_DIALOG
     ''' Double-clicking a data row acts like pressing B_OK. Header clicks have a RowIndex of -1 and
     ''' are ignored.
     ''' </summary>
-    Private Sub dgvInvoices_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV.CellMouseDoubleClick
-        If e.RowIndex >= 0 Then B_MINUS_Click(B_OK, Nothing)
+    Private Sub DGV_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV.CellMouseDoubleClick
+        If e.RowIndex >= 0 Then B_OK_Click(B_OK, Nothing)
     End Sub
 
     Private Sub T_ID_Click(sender As Object, e As EventArgs) Handles T_ID.Click

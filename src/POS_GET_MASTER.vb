@@ -12,7 +12,7 @@ Public Class POS_GET_MASTER
 #End Region
 
 #Region "Button"
-    Private Sub btnOK_ClickButtonArea(Sender As System.Object, e As System.EventArgs) Handles M_SAVE.Click
+    Private Sub M_SAVE_Click(Sender As System.Object, e As System.EventArgs) Handles M_SAVE.Click
         Try
             ServerConnectionString = GetConnectionString(txtServer2.Text, txtPort2.Text, lblServerDB.Text, txtUserName2.Text, txtPassword2.Text)
 
@@ -111,18 +111,18 @@ Public Class POS_GET_MASTER
         End Try
 
     End Function
-    Private Sub btnX_ClickButtonArea(Sender As System.Object, e As System.EventArgs) Handles M_CLOSE.Click
+    Private Sub M_CLOSE_Click(Sender As System.Object, e As System.EventArgs) Handles M_CLOSE.Click
         Me.Close()
     End Sub
 #End Region
 
 #Region "Textbox"
-    Private Sub txtPin_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtserver1.KeyPress, txtDB1.KeyPress
+    Private Sub txtserver1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtserver1.KeyPress, txtDB1.KeyPress
         If e.KeyChar = Chr(13) Then SendKeys.Send("{TAB}")
     End Sub
 #End Region
 
-    Private Sub frmChangePin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_GET_MASTER_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
 
             MyIcon(Me)

@@ -12,7 +12,7 @@ Public Class POS_INV_LIST
         Me.Close()
     End Sub
 
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_INV_LIST_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If ACTION = "REPRINT" Then
             ' The label is renamed before Load_Language runs, so that call sees "L_TITLE1" for
             ' reprint and "L_TITLE2" for void.
@@ -30,7 +30,7 @@ Public Class POS_INV_LIST
         TouchKeyboard1.ShowKeyboard(sender, CType(2, DevComponents.DotNetBar.Keyboard.TouchKeyboardStyle))
     End Sub
 
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         ' A grid row must be selected. Its var_id is the invoice number used for the log, the
         ' report and the void.
         If DGV.SelectedRows.Count = 0 Then Exit Sub
@@ -221,11 +221,11 @@ Public Class POS_INV_LIST
         Next
     End Sub
 
-    Private Sub dgvInvoices_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV.CellMouseDoubleClick
+    Private Sub DGV_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV.CellMouseDoubleClick
         ' Header clicks have RowIndex -1 and are ignored. A row double-click acts like OK for the
         ' current ACTION.
         If e.RowIndex >= 0 Then
-            B_MINUS_Click(B_OK, Nothing)
+            B_OK_Click(B_OK, Nothing)
         End If
     End Sub
 

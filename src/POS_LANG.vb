@@ -12,7 +12,7 @@ Public Class POS_LANG
     Private B1, B2 As Bitmap
     Private Edited As Boolean
 
-    Public Sub M_SAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click, B_CANCEL.Click
+    Public Sub B_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click, B_CANCEL.Click
         If sender Is B_OK Then
             ' When MyPermission returns True nothing is saved and DialogResult is reset to None so
             ' a modal window stays open.
@@ -69,7 +69,7 @@ Public Class POS_LANG
         End If
     End Sub
 
-    Private Sub MT_GEN_SET_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub POS_LANG_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call MyIcon(Me)
         C_FONT1.Items.Clear()
         C_FONT2.Items.Clear()

@@ -103,13 +103,13 @@ Public Class POS_LAYOUT_SET
     ''' <summary>
     ''' After this runs, B_OK's DialogResult closes the form unless MyInsert_Detail reset it.
     ''' </summary>
-    Sub M_SAVE_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_OK.Click
+    Sub B_OK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_OK.Click
         If sender Is B_OK _
         Then MyInsert_Detail() _
         Else Me.Close()
     End Sub
 
-    Sub MT_GEN_SET_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Sub POS_LAYOUT_SET_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         MyIcon(Me)
     End Sub
 

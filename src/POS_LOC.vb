@@ -24,7 +24,7 @@ Public Class POS_LOC
         T_DIS_ID
         T_CUS
     End Enum
-    Public Sub MT_LOC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Public Sub POS_LOC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         MyIcon(Me)
         Prefix()
     End Sub

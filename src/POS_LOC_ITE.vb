@@ -11,7 +11,7 @@ Public Class POS_LOC_ITE
     Dim WithEvents TXT_GRID As TextBox
 #End Region
 #Region "Form Load"
-    Sub MT_LOC_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Sub POS_LOC_ITE_Load(sender As Object, e As EventArgs) Handles Me.Load
         MyIcon(Me)
         Me.BTN_GRID = DGV.att_Button
         ' Insert_Detail relies on Da(0) and Ds.Tables(0) being the pos_loc_ite adapter and table.

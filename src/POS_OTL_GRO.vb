@@ -234,7 +234,7 @@ Public Class POS_OTL_GRO
         ' therefore do not mark the form as edited.
         If sender.Focused Then Edited = True
     End Sub
-    Sub K_INACTIVE_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles K_INA.CheckedChanged
+    Sub K_INA_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles K_INA.CheckedChanged
         If sender.Focused Then Edited = True
     End Sub
     Sub Form_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
@@ -251,7 +251,7 @@ Public Class POS_OTL_GRO
         End If
     End Sub
 
-    Sub MT_LOC_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Sub POS_OTL_GRO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call MyIcon(Me)
     End Sub
 

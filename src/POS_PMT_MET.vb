@@ -301,7 +301,7 @@ Public Class POS_PMT_MET
         ' box is unfocused, so it does not mark the form as edited.
         If sender.Focused Then Edited = True
     End Sub
-    Public Sub K_INACTIVE_CheckedChanged(sender As Object, e As EventArgs) Handles K_INA.CheckedChanged
+    Public Sub K_INA_CheckedChanged(sender As Object, e As EventArgs) Handles K_INA.CheckedChanged
         If sender.Focused Then Edited = True
     End Sub
     Public Sub Form_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -318,7 +318,7 @@ Public Class POS_PMT_MET
 #End Region
 
 #Region "Dialog"
-    Public Sub MT_LOC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Sub POS_PMT_MET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
     Private Sub T_SORT_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_SORT.KeyPress

@@ -58,7 +58,7 @@ Public Class POS_PRINTER_SET
             End Select
         End If
     End Sub
-    Sub M_SAVE_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles B_OK.Click
+    Sub B_OK_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles B_OK.Click
         If sender Is B_OK Then
             ' Counts of zero or less are refused before anything is written.
             If ToDouble(T_PRINT_COUNT.Text.Trim, 0) <= 0 Then DialogResult = DialogResult.None : MsgBox("Number of Print can't be zero!", vbExclamation, "WARNING") : Exit Sub
@@ -67,11 +67,11 @@ Public Class POS_PRINTER_SET
         Else : Me.Close()
         End If
     End Sub
-    Sub MT_GEN_SET_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles MyBase.Load
+    Sub POS_PRINTER_SET_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
 
-    Private Sub T_OTL_GRO_COL_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_PRINT_COUNT.KeyPress
+    Private Sub T_PRINT_COUNT_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_PRINT_COUNT.KeyPress
         IntegerInput(e, sender)
     End Sub
 End Class

@@ -6,7 +6,7 @@ Public Class POS_PRINT_OPT
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_PRINT_OPT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'INITIALIZE KEYBOARD
         TouchKeyboard1.KeyboardControl.Keyboard = POS_MODULE.NumberKeyboard
         TouchKeyboard1.FloatingSize = New Size(300, 300)
@@ -16,7 +16,7 @@ Public Class POS_PRINT_OPT
         TouchKeyboard1.ShowKeyboard(CType(sender, Control), DevComponents.DotNetBar.Keyboard.TouchKeyboardStyle.Default)
         Load_Language(Me)
     End Sub
-    Private Sub B_MINUS_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_OK.Click
         ' SelectedIndex is -1 until an option is picked, and the dialog then stays open with no
         ' result.
         If C_OPT.SelectedIndex < 0 Then

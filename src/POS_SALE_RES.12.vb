@@ -8,7 +8,7 @@ Partial Public Class POS_SALE_RES
     ''' One handler serves all four buttons. The sender picks which pair of bill columns, percent
     ''' and amount, is edited, and the same pair drives the detail filter and the save.
     ''' </summary>
-    Private Sub L_DIS_Click(sender As Object, e As EventArgs) Handles B_VAT.Click, B_SVC.Click, B_ST.Click, B_DIS.Click
+    Private Sub B_DIS_Click(sender As Object, e As EventArgs) Handles B_VAT.Click, B_SVC.Click, B_ST.Click, B_DIS.Click
         ' CHECK CÓ Ô RƠI KHÔNG
         If IsValid_OTL_or_TAKE_AWAY() Then Exit Sub
         ' LOAD ROWBILL TƯƠNG ỨNG + GÁN GIÁ TRỊ CHO TOTAL + CHẠY FORM CHANGE NGAY TỪ ĐẦU

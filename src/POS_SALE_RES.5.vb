@@ -228,7 +228,7 @@ Partial Class POS_SALE_RES
     ''' <summary>
     ''' Each click flips the main form's menu, side panel and toolbar, giving a full-screen toggle.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles P_FULL.Click
+    Private Sub P_FULL_Click(sender As Object, e As EventArgs) Handles P_FULL.Click
         F.plMenu.Visible = Not F.plMenu.Visible
         F.plLeft.Visible = Not F.plLeft.Visible
         F.TS_MAIN.Visible = Not F.TS_MAIN.Visible
@@ -309,7 +309,7 @@ Partial Class POS_SALE_RES
     ''' Leaving the item screen clears the stored customer details and returns to the table list or
     ''' the take-away list.
     ''' </summary>
-    Private Sub L_BACK_Click(sender As Object, e As EventArgs) Handles L_DONE.Click
+    Private Sub L_DONE_Click(sender As Object, e As EventArgs) Handles L_DONE.Click
         L_DONE.Visible = False
         TBL_ITE.Visible = False
         TBL_CUS.Visible = False

@@ -288,7 +288,7 @@ Public Class POS_SHIFT
 
     Private Sub Form_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     End Sub
-    Private Sub POS_CARD_TYPE_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub POS_SHIFT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         MyIcon(Me)
     End Sub
     Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_LOC.Click, B_ID.Click
@@ -467,7 +467,7 @@ Public Class POS_SHIFT
     ''' BTN_GRID is WithEvents, so reassigning it moves the ButtonInGrid_Click handler to the button
     ''' of the grid now shown.
     ''' </summary>
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TC.SelectedIndexChanged
+    Private Sub TC_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TC.SelectedIndexChanged
         If TC.SelectedTab Is TP1 Then
             BTN_GRID = DGV1.att_Button
         ElseIf TC.SelectedTab Is TP2 Then

@@ -9,7 +9,7 @@ Public Class POS_SHIFT_LIST
     ''' Fills the grid once on open using the empty search box and the pickers' default dates, then
     ''' shows the touch keyboard straight away.
     ''' </summary>
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_SHIFT_LIST_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Call Load_Language(Me)
         ' P2 "SHIFT" selects the shift listing in the shared dialog procedure. P1 is the trimmed
         ' search text, and P3/P4 bound the date range.
@@ -171,7 +171,7 @@ Public Class POS_SHIFT_LIST
     ''' <summary>
     ''' Edit and print share this handler, and sender decides which action runs.
     ''' </summary>
-    Private Sub B_CANCEL_Click(sender As Object, e As EventArgs) Handles B_EDIT.Click, B_PRINT.Click
+    Private Sub B_EDIT_Click(sender As Object, e As EventArgs) Handles B_EDIT.Click, B_PRINT.Click
         'check is record selected
         If DGV.SelectedRows.Count <= 0 Then
             MsgBox("No Record Selected.", MsgBoxStyle.Exclamation, "WARNING")

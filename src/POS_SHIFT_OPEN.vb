@@ -8,7 +8,7 @@ Public Class POS_SHIFT_OPEN
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles B_CANCEL.Click, PictureBox1.Click
         DialogResult = Windows.Forms.DialogResult.Cancel : Close()
     End Sub
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_SHIFT_OPEN_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Load_Language(Me)
         Dim DT As DataTable = GetTable("pos_shift T1", "var_id",,
                                        {"T1.var_uid_in", "=", UID,
@@ -27,7 +27,7 @@ Public Class POS_SHIFT_OPEN
         TouchKeyboard1.FloatingLocation = New Point(Me.Location.X + Me.Width - 5, Me.Location.Y)
         TouchKeyboard1.ShowKeyboard(sender, CType(2, DevComponents.DotNetBar.Keyboard.TouchKeyboardStyle))
     End Sub
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         If MyPermission(FrmRep.POS, Permission.allow_access, UCase(Me.Name)) Then Exit Sub
         Dim _ID As String = GetFunction("AME_FUN_PREFIX_LOOP", "P1", "", "P2", "POS-SHIFT")
         Dim _LOCID As String = ""

@@ -15,7 +15,7 @@ Public Class POS_SPL_BILL
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_SPL_BILL_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         OTL.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", OTL.Name)
         IMG_UNSELECT = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\UNCHECK.PNG")
         IMG_SELECT = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\CHECK.PNG")
@@ -31,7 +31,7 @@ Public Class POS_SPL_BILL
         If Not IsNothing(IMG_SELECT) Then IMG_SELECT.Dispose()
         If Not IsNothing(IMG_UNSELECT) Then IMG_UNSELECT.Dispose()
     End Sub
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         ' Setting DialogResult on a modal form closes it, so no explicit Close is needed here.
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub

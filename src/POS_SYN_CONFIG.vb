@@ -15,7 +15,7 @@ Public Class POS_SYN_CONFIG
     Private clsConfig As clsPOSConfiguration
     Private clsSaveConfig As clsPOSConfiguration
 
-    Private Sub btnApply_ClickButtonArea(Sender As Object, e As EventArgs) Handles M_SAVE.Click
+    Private Sub M_SAVE_Click(Sender As Object, e As EventArgs) Handles M_SAVE.Click
         Try
             Dim connChecked As Boolean = CheckConnection()
 
@@ -66,7 +66,7 @@ Public Class POS_SYN_CONFIG
         End Try
     End Function
 
-    Private Sub frmConfig_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_SYN_CONFIG_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Call CustomModule.MyIcon(Me)
             Call LoadConfigData()
@@ -83,7 +83,7 @@ Public Class POS_SYN_CONFIG
         End If
     End Sub
 
-    Private Sub btnX_ClickButtonArea(Sender As Object, e As EventArgs) Handles M_CLOSE.Click
+    Private Sub M_CLOSE_Click(Sender As Object, e As EventArgs) Handles M_CLOSE.Click
         Me.Close()
     End Sub
 
@@ -113,7 +113,7 @@ Public Class POS_SYN_CONFIG
     End Sub
 #End Region
 
-    Private Sub btnBack_ClickButtonArea(Sender As Object, e As EventArgs) Handles M_TEST.Click
+    Private Sub M_TEST_Click(Sender As Object, e As EventArgs) Handles M_TEST.Click
         Dim connChecked = CheckConnection()
         If connChecked Then
             MsgBox("Connection Success!")

@@ -11,7 +11,7 @@ Public Class POS_TRF_ITE
         If Not IsNothing(IMG_SELECT) Then IMG_SELECT.Dispose()
         If Not IsNothing(IMG_UNSELECT) Then IMG_UNSELECT.Dispose()
     End Sub
-    Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub POS_TRF_ITE_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The source table's DataSet is reloaded when the form opens. Tables(0) holds the bill
         ' masters and Tables(1) the item lines for each bill.
         OTL.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", OTL.Name)
@@ -31,7 +31,7 @@ Public Class POS_TRF_ITE
         End If
         Call Load_Language(Me)
     End Sub
-    Private Sub B_MINUS_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Private Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         If IsNothing(CTR_OTL1.OTL_SELECTED) Then
             MsgBox("No Table Selected!", vbExclamation, "WARNING")
             Exit Sub
