@@ -33,7 +33,7 @@ Namespace CustomClass
             CheckBox = 0 : CHECK_COLUMN = 0
         End Enum
 
-        ' Also slots of ARR_INDEX (AR_IN_POS.4.vb:42, :209).
+        ' Also slots of ARR_INDEX (AR_IN_POS.CopyPost.vb:42, :209).
         Public Enum FrmRep
             None = 0 : No = 0
             FormAccess = 1 : ReportAccess = 2 : Rep_List = 3 : DEFAULT_MODULE_NAME = 4 : Authorize = 5 : FRM_ACC_040 = 6

@@ -125,7 +125,7 @@ Namespace CustomClass
             End Using
         End Sub
 
-        ' field/value pairs; a nested array among them (POS_CARD_TRAN.7.vb:93) is taken as its pairs.
+        ' field/value pairs; a nested array among them (POS_CARD_TRAN.Post.vb:93) is taken as its pairs.
         Public Sub InsertTable(TableName As String, ParamArray FieldValue() As Object)
             Dim Pairs As New List(Of Object)
             For Each V In FieldValue

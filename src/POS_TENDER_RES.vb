@@ -1,6 +1,6 @@
 Imports CustomClass.CustomModule
 ''' <summary>
-''' The restaurant tender that B_TENDER opens (POS_SALE_RES.14.vb): POS_TENDER's payment grid over one
+''' The restaurant tender that B_TENDER opens (POS_SALE_RES.OrderPrintTender.vb): POS_TENDER's payment grid over one
 ''' bill (DT_BILL, its header, and DT_BILL_DET, its lines). The amounts show in the functional
 ''' currency. OK saves the bill as a sale invoice and hands back its id and the print settings.
 ''' </summary>

@@ -1,4 +1,4 @@
-' Stands in for the delivery-task service of POS_SALE_RES.6.vb (Add_Delivery), which cannot be had here: it listens
+' Stands in for the delivery-task service of POS_SALE_RES.Bills.vb (Add_Delivery), which cannot be had here: it listens
 ' on 127.0.0.1 (port from the first argument, else the setting Port), writes each task posted to
 ' /api/deliver/task/add/pos to a file (the second argument, else the setting File) as one tab-separated line (time,
 ' orderId, addr, createBy, x-profile), and answers 200 with a small JSON body. It reads the HTTP request itself,
