@@ -156,14 +156,11 @@ Public Class POS_GET_MASTER
 
         Try
             If IO.File.Exists(FilePath) Then
-                Dim stream As IO.Stream = New IO.FileStream(FilePath, IO.FileMode.Open)
                 Dim BinaryFormat As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 Dim POSConfig As clsPOSConfiguration
-                Try
+                Using stream As IO.Stream = New IO.FileStream(FilePath, IO.FileMode.Open)
                     POSConfig = BinaryFormat.Deserialize(stream)
-                Finally
-                    stream.Close()
-                End Try
+                End Using
 
                 txtServer2.Text = POSConfig.Server
                 txtPort2.Text = POSConfig.Port

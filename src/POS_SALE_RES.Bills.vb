@@ -34,8 +34,6 @@ Partial Public Class POS_SALE_RES
                 Dim responseStream As System.IO.Stream = response.GetResponseStream()
                 Using responseReader As New System.IO.StreamReader(responseStream)
                     Dim result As String = responseReader.ReadToEnd()
-                    responseReader.Close()
-                    responseStream.Close()
                 End Using
             End Using
         Catch ex As Exception

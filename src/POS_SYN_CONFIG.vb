@@ -29,7 +29,6 @@ Public Class POS_SYN_CONFIG
                 Using Stream As Stream = New FileStream(Filename, FileMode.Create)
                     Dim formatter = New BinaryFormatter
                     formatter.Serialize(Stream, clsSaveConfig)
-                    Stream.Close()
                 End Using
                 MsgBox("Configuration Success!")
             ElseIf Not connChecked Then
@@ -130,7 +129,6 @@ Public Class POS_SYN_CONFIG
                 Using Stream As Stream = New FileStream(Filename, FileMode.Open)
                     Dim formatter = New BinaryFormatter
                     clsConfig = CType(formatter.Deserialize(Stream), clsPOSConfiguration)
-                    Stream.Close()
                 End Using
             End If
         Catch ex As Exception
