@@ -156,7 +156,7 @@ Public Class POS_GET_MASTER
 
         Try
             If IO.File.Exists(FilePath) Then
-                Dim BinaryFormat As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                Dim BinaryFormat As New Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New clsPOSConfiguration.Binder}
                 Dim POSConfig As clsPOSConfiguration
                 Using stream As IO.Stream = New IO.FileStream(FilePath, IO.FileMode.Open)
                     POSConfig = BinaryFormat.Deserialize(stream)

@@ -127,7 +127,7 @@ Public Class POS_SYN_CONFIG
         Try
             If File.Exists(Filename) Then
                 Using Stream As Stream = New FileStream(Filename, FileMode.Open)
-                    Dim formatter = New BinaryFormatter
+                    Dim formatter = New BinaryFormatter With {.Binder = New clsPOSConfiguration.Binder}
                     clsConfig = CType(formatter.Deserialize(Stream), clsPOSConfiguration)
                 End Using
             End If

@@ -130,4 +130,17 @@ Public Class clsPOSConfiguration
             Return cNoStockAlert
         End Get
     End Property
+
+    ''' <summary>
+    ''' Lets BinaryFormatter build this class alone when it reads the settings file back, so a
+    ''' replaced file cannot make it build any other type.
+    ''' </summary>
+    Public Class Binder
+        Inherits Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+            If typeName = GetType(clsPOSConfiguration).FullName Then Return GetType(clsPOSConfiguration)
+            Throw New Runtime.Serialization.SerializationException("The settings file holds an unexpected type: " & typeName)
+        End Function
+    End Class
 End Class
