@@ -68,12 +68,16 @@ Public Class POS_CUR_NOTE
             Ds.Tables(0).AcceptChanges() : Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             ' The stored rows are removed first because every grid row is inserted again. The
-            ' saved list always equals the grid.
-            CustomModule.DeleteTable("pos_cur_note")
-            ' Creating the builder gives Da(0) its insert command, even though the variable is
-            ' never read.
-            Dim DT As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
+            ' saved list always equals the grid; in one transaction, so a failed insert leaves
+            ' the stored list as it was.
+            Using Scope As New Transactions.TransactionScope
+                CustomModule.DeleteTable("pos_cur_note")
+                ' Creating the builder gives Da(0) its insert command, even though the variable is
+                ' never read.
+                Dim DT As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
+                Da(0).Update(Ds.Tables(0))
+                Scope.Complete()
+            End Using
             CustomModule.Loading_Message(MSG_TYPE.Information, MSG_KEY.Save_Successfully)
         Catch ex As Exception : CustomModule.Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Catch_Msg, ex.Message)
         End Try

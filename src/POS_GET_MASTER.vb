@@ -51,8 +51,12 @@ Public Class POS_GET_MASTER
                 dt = GET_TABLE(ServerConnectionString, Data.Tables(i).TableName, "*")
                 dt.Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) r.SetAdded())
 
-                CustomClass.CustomModule.DeleteTable(Data.Tables(i).TableName)
-                Adapter(i).Update(dt)
+                ' In one transaction, so a failed insert leaves the local table as it was.
+                Using Scope As New Transactions.TransactionScope
+                    CustomClass.CustomModule.DeleteTable(Data.Tables(i).TableName)
+                    Adapter(i).Update(dt)
+                    Scope.Complete()
+                End Using
                 Dim TblName As String = Data.Tables(i).TableName
 
                 Me.BeginInvoke(Sub()

@@ -164,7 +164,12 @@ Public Class POS_LOC_ITE
                 Exit Sub
             End If
             If Permission_Save() Then Exit Sub
-            Insert_Detail()
+            Try
+                Insert_Detail()
+            Catch ex As Exception
+                Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, {ex.Message})
+                Exit Sub
+            End Try
             MyLog(ModuleType.POS, ActionType.ADD, Me.T_ID.Text.Trim)
             Loading_Message(MSG_TYPE.Save, MSG_KEY.SAVE_COMPLETE, {"POS Stock Location", Me.T_ID.Text.Trim})
         ElseIf sender Is M_IMP Then
@@ -181,7 +186,8 @@ Public Class POS_LOC_ITE
     End Sub
     Sub Insert_Detail()
         ' Saving replaces this location's whole list: the buffer is emptied, refilled from the
-        ' grid, the location's stored rows are deleted and every grid row is inserted again.
+        ' grid, the location's stored rows are deleted and every grid row is inserted again, in
+        ' one transaction, so a failed insert leaves the stored rows as they were.
         Ds.Tables(0).Rows.Clear()
         'New Line
         DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList.ForEach(Sub(r) Ds.Tables(0).Rows.Add({Me.T_ID.Text.Trim, r.Cells(0).Value, r.Cells(2).Value}))
@@ -189,11 +195,14 @@ Public Class POS_LOC_ITE
         ' sends one INSERT per row and none are skipped.
         Ds.Tables(0).AcceptChanges()
         Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
-        DeleteTable("pos_loc_ite", {"var_locid", "=", T_ID.Text.Trim})
-        ' The command builder gives Da(0) its INSERT command from its select statement. Without
-        ' it, Update has no command for the Added rows.
-        Dim oGRA As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
-        Da(0).Update(Ds.Tables(0))
+        Using Scope As New Transactions.TransactionScope
+            DeleteTable("pos_loc_ite", {"var_locid", "=", T_ID.Text.Trim})
+            ' The command builder gives Da(0) its INSERT command from its select statement. Without
+            ' it, Update has no command for the Added rows.
+            Dim oGRA As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
+            Da(0).Update(Ds.Tables(0))
+            Scope.Complete()
+        End Using
     End Sub
     ''' <summary>
     ''' Returning True blocks the save. The end is reached only when every check passes, and VB then

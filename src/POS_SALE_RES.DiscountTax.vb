@@ -254,42 +254,46 @@ Partial Public Class POS_SALE_RES
                 End If
 
                 ' CẬP NHẬT VÀO DB
-                If Me.SALE_STATUS = "Dine In" Then
-                    ' The saved header is deleted first and then inserted again from ROWBILL,
-                    ' rather than updated in place.
-                    DeleteTable("pos_bill", "var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED)
-                ElseIf Me.SALE_STATUS = "Take Away" Then
-                    DeleteTable("pos_bill", "var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED)
-                End If
-                ' The table is emptied so that ROWBILL ends up as its only row, which is the row
-                ' at index 0 used below.
-                DS_BILL.Tables(0).Rows.Clear()
-                DS_BILL.Tables(0).ImportRow(ROWBILL)
-                ' SetAdded is allowed only on an Unchanged row, so AcceptChanges must come first.
-                ' Together they make Update issue an INSERT for the row deleted above, instead of
-                ' an UPDATE or nothing.
-                DS_BILL.Tables(0).AcceptChanges()
-                DS_BILL.Tables(0).Rows(0).SetAdded()
-                ' The builder gives the adapter the INSERT command that Update uses.
-                Dim cmd As New MySqlCommandBuilder(DA_BILL(0))
-                DA_BILL(0).Update(DS_BILL.Tables(0))
+                ' In one transaction, so a failed insert leaves the saved bill as it was.
+                Using Scope As New Transactions.TransactionScope
+                    If Me.SALE_STATUS = "Dine In" Then
+                        ' The saved header is deleted first and then inserted again from ROWBILL,
+                        ' rather than updated in place.
+                        DeleteTable("pos_bill", "var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED)
+                    ElseIf Me.SALE_STATUS = "Take Away" Then
+                        DeleteTable("pos_bill", "var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED)
+                    End If
+                    ' The table is emptied so that ROWBILL ends up as its only row, which is the row
+                    ' at index 0 used below.
+                    DS_BILL.Tables(0).Rows.Clear()
+                    DS_BILL.Tables(0).ImportRow(ROWBILL)
+                    ' SetAdded is allowed only on an Unchanged row, so AcceptChanges must come first.
+                    ' Together they make Update issue an INSERT for the row deleted above, instead of
+                    ' an UPDATE or nothing.
+                    DS_BILL.Tables(0).AcceptChanges()
+                    DS_BILL.Tables(0).Rows(0).SetAdded()
+                    ' The builder gives the adapter the INSERT command that Update uses.
+                    Dim cmd As New MySqlCommandBuilder(DA_BILL(0))
+                    DA_BILL(0).Update(DS_BILL.Tables(0))
 
-                ' Every line of the bill is deleted and inserted again, not only the lines whose
-                ' values changed.
-                DS_BILL.Tables(1).Rows.Clear()
-                If Me.SALE_STATUS = "Dine In" Then
-                    DeleteTable("pos_bill_det", "var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED)
-                    OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(Sub(r) DS_BILL.Tables(1).ImportRow(r))
-                ElseIf Me.SALE_STATUS = "Take Away" Then
-                    DeleteTable("pos_bill_det", "var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED)
-                    TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(Sub(r) DS_BILL.Tables(1).ImportRow(r))
-                End If
-                DS_BILL.Tables(1).AcceptChanges()
-                ' The same AcceptChanges then SetAdded step applies here, so each imported line is
-                ' inserted.
-                DS_BILL.Tables(1).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(r2) r2.SetAdded())
-                cmd = New MySqlCommandBuilder(DA_BILL(1))
-                DA_BILL(1).Update(DS_BILL.Tables(1))
+                    ' Every line of the bill is deleted and inserted again, not only the lines whose
+                    ' values changed.
+                    DS_BILL.Tables(1).Rows.Clear()
+                    If Me.SALE_STATUS = "Dine In" Then
+                        DeleteTable("pos_bill_det", "var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED)
+                        OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = OTL.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(Sub(r) DS_BILL.Tables(1).ImportRow(r))
+                    ElseIf Me.SALE_STATUS = "Take Away" Then
+                        DeleteTable("pos_bill_det", "var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED)
+                        TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r2) CInt(r2("int_billid")) = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList().ForEach(Sub(r) DS_BILL.Tables(1).ImportRow(r))
+                    End If
+                    DS_BILL.Tables(1).AcceptChanges()
+                    ' The same AcceptChanges then SetAdded step applies here, so each imported line is
+                    ' inserted.
+                    DS_BILL.Tables(1).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(r2) r2.SetAdded())
+                    cmd = New MySqlCommandBuilder(DA_BILL(1))
+                    DA_BILL(1).Update(DS_BILL.Tables(1))
+                    Scope.Complete()
+                End Using
 
                 ' LOAD VÀO DATAGRIDVIEW
                 LOAD_DATA_TO_DGV()

@@ -160,7 +160,12 @@ Public Class SetupTests
         Using Frm As New POS.POS_CUR_NOTE
             Dim DGV As DataGridView = Ctl(Frm, "DGV")
             Assert.Equal({"1 Dollar", "note", "USD", 1.0, False, "5 Dollars", "", "USD", 5.0, True}, DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).SelectMany(AddressOf Cells))
+            ' Two coins that share a whole-number id: the save fails and the stored notes stay.
+            DGV.Rows.Add("10 Cents", "", "USD", 0.1, False)
+            DGV.Rows.Add("25 Cents", "", "USD", 0.25, False)
+            Answer(Sub() Menu(Frm, "M_SAVE"))
         End Using
+        Assert.Equal({1, 5}, GetTable("pos_cur_note", "int_id", "int_id", {"var_cur", "=", "USD"}).AsEnumerable.Select(Function(r) CInt(r(0))))
         DeleteTable("pos_cur_note")
     End Sub
 
