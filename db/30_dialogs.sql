@@ -83,7 +83,7 @@ END //
 CREATE PROCEDURE POS_PRO_DIALOG_CARD(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
 BEGIN
   SELECT T1.var_id AS 'ID', COALESCE(T1.var_typeid, '') AS 'Card Type', COALESCE(T1.var_cusid, '') AS 'Customer ID',
-         COALESCE(T2.var_name, '') AS 'Customer Name', COALESCE(T2.var_tel1, '') AS 'Phone 1', T1.dou_amt AS 'Card Balance',
+         COALESCE(T2.var_name, '') AS 'Customer Name', COALESCE(T2.var_tel1, '') AS 'Phone 1', COALESCE(T2.var_tel2, '') AS 'Phone 2', T1.dou_amt AS 'Card Balance',
          T1.dou_point AS 'Card Point', COALESCE(T1.var_cur, '') AS 'Currency'
   FROM pos_card T1 LEFT JOIN ame_mt_cus T2 ON T1.var_cusid = T2.var_id
   WHERE (T1.var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') OR T2.var_name LIKE CONCAT('%', COALESCE(P1, ''), '%'))

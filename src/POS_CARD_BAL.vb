@@ -99,6 +99,9 @@ Public Class POS_CARD_BAL
             ' before any ID is taken or any row is written.
             If InvalidTextBoxDatabase(T_LOC, {"Location ID"}, "ame_mt_loc", "var_id", "var_id", "=", T_LOC.Text.Trim, "AND", "tin_inactive", "=", 0) Then Exit Sub
 
+            ' The balance as stored now, not as shown at load, so a sale or refill on another
+            ' terminal since then is kept.
+            Dim BAL As Double = ToDouble(GetTable("pos_card", "COALESCE(dou_amt,0)", , New Object() {"var_id", "=", CardID})(0)(0), P_DEC_AMT_FOR)
 
             Dim MyID As String
 
@@ -114,10 +117,10 @@ Public Class POS_CARD_BAL
                     End If
 
                     ' dou_funamt is AMT * RATE rounded to P_DEC_AMT_FUN, e.g. 50 * 4100 = 205000.
-                    ' The new card balance is the balance shown at load plus AMT, e.g. 120.50 + 30
-                    ' = 150.50.
+                    ' The new card balance is the stored balance plus AMT, e.g. 120.50 + 30 =
+                    ' 150.50.
                     InsertTable("pos_card_tran", "var_id", MyID, "var_cardid", CardID, "datt_date", Now, "var_type", "Refill", "dou_amt", AMT, "dou_rate", RATE, "dou_funamt", ToDouble(AMT * RATE, P_DEC_AMT_FUN), "var_cardid_to", "", "var_salid", "", "var_empid", uid, "var_locid", T_LOC.Text.Trim, "var_status", "Open", "var_cur", T_BAL.T_2.Text.Trim, "var_desc", T_Remark.Text.Trim)
-                    UpdateTable("pos_card", New Object() {"var_id", "=", CardID}, "dou_amt", ToDouble(ToDouble(T_BAL.T_1.Text.Trim, P_DEC_AMT_FOR) + AMT, P_DEC_AMT_FOR))
+                    UpdateTable("pos_card", New Object() {"var_id", "=", CardID}, "dou_amt", ToDouble(BAL + AMT, P_DEC_AMT_FOR))
                     MsgBox("Refill Card Balance Successful!", MsgBoxStyle.Information, AppMsg)
 
                     DialogResult = Windows.Forms.DialogResult.OK
@@ -128,7 +131,7 @@ Public Class POS_CARD_BAL
 
                 ' The comparison uses rounded values, so refunding exactly the full balance
                 ' (100.00 - 100.00 = 0) is allowed.
-                If ToDouble(ToDouble(T_BAL.T_1.Text.Trim, P_DEC_AMT_FOR) - AMT, P_DEC_AMT_FOR) < 0 Then
+                If ToDouble(BAL - AMT, P_DEC_AMT_FOR) < 0 Then
                     MsgBox("Refund Amount is bigger than Remaining Amount", MsgBoxStyle.Exclamation, AppMsg)
                     T_AMT.T_1.Focus()
                     Exit Sub
@@ -145,7 +148,7 @@ Public Class POS_CARD_BAL
                     ' Money leaving a card is logged with negative dou_amt and dou_funamt; money
                     ' arriving is logged as positive.
                     InsertTable("pos_card_tran", "var_id", MyID, "var_cardid", CardID, "datt_date", Now, "var_type", "Refund", "dou_amt", -AMT, "dou_rate", RATE, "dou_funamt", -ToDouble(AMT * RATE, P_DEC_AMT_FUN), "var_cur", T_BAL.T_2.Text.Trim, "var_cardid_to", "", "var_salid", "", "var_empid", uid, "var_locid", T_LOC.Text.Trim, "var_status", "Open", "var_desc", T_Remark.Text.Trim)
-                    UpdateTable("pos_card", New Object() {"var_id", "=", CardID}, "dou_amt", ToDouble(ToDouble(T_BAL.T_1.Text.Trim, P_DEC_AMT_FOR) - AMT, P_DEC_AMT_FOR))
+                    UpdateTable("pos_card", New Object() {"var_id", "=", CardID}, "dou_amt", ToDouble(BAL - AMT, P_DEC_AMT_FOR))
                     MsgBox("Refund Card Balance Successful!", MsgBoxStyle.Information, AppMsg)
 
                     DialogResult = Windows.Forms.DialogResult.OK
@@ -156,7 +159,7 @@ Public Class POS_CARD_BAL
 
                 ' A transfer follows the same limit as a refund: the source card can reach zero
                 ' but not go below it.
-                If ToDouble(ToDouble(T_BAL.T_1.Text.Trim, P_DEC_AMT_FOR) - AMT, P_DEC_AMT_FOR) < 0 Then
+                If ToDouble(BAL - AMT, P_DEC_AMT_FOR) < 0 Then
                     MsgBox("Transfer Amount is bigger than Remaining Amount", MsgBoxStyle.Exclamation, AppMsg)
                     T_AMT.T_1.Focus()
                     Exit Sub
@@ -212,7 +215,7 @@ Public Class POS_CARD_BAL
                     InsertTable("pos_card_tran", "var_id", TRANS_OUT, "var_cardid", CardID, "datt_date", Now, "var_type", "Transfer Out", "dou_amt", -AMT, "dou_rate", RATE, "dou_funamt", -ToDouble(AMT * RATE, P_DEC_AMT_FUN), "var_cur", T_BAL.T_2.Text.Trim, "var_cardid_to", T_CARD_ID_TO.Text.Trim, "var_salid", "", "var_empid", uid, "var_locid", T_LOC.Text.Trim, "var_status", "Open", "var_id_to", TRANS_IN, "var_desc", T_Remark.Text.Trim)
                     InsertTable("pos_card_tran", "var_id", TRANS_IN, "var_cardid", T_CARD_ID_TO.Text.Trim, "datt_date", Now, "var_type", "Transfer In", "dou_amt", AMT, "dou_rate", RATE, "dou_funamt", ToDouble(AMT * RATE, P_DEC_AMT_FUN), "var_cur", T_BAL.T_2.Text.Trim, "var_cardid_to", CardID, "var_salid", "", "var_empid", uid, "var_locid", T_LOC.Text.Trim, "var_status", "Open", "var_id_to", TRANS_OUT, "var_desc", T_Remark.Text.Trim)
 
-                    UpdateTable("pos_card", New Object() {"var_id", "=", CardID}, "dou_amt", ToDouble(ToDouble(T_BAL.T_1.Text.Trim, P_DEC_AMT_FOR) - AMT, P_DEC_AMT_FOR))
+                    UpdateTable("pos_card", New Object() {"var_id", "=", CardID}, "dou_amt", ToDouble(BAL - AMT, P_DEC_AMT_FOR))
                     ' The target balance is AMT_TO as read during validation plus AMT, e.g. 40.00
                     ' + 25.00 = 65.00.
                     UpdateTable("pos_card", New Object() {"var_id", "=", T_CARD_ID_TO.Text.Trim}, "dou_amt", ToDouble(AMT_TO + AMT, P_DEC_AMT_FOR))
@@ -222,7 +225,6 @@ Public Class POS_CARD_BAL
                     Me.Close()
                 End If
             End If
-            DialogResult = Windows.Forms.DialogResult.OK
         Else
             DialogResult = Windows.Forms.DialogResult.Cancel
         End If

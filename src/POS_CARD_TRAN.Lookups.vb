@@ -29,7 +29,7 @@ Partial Public Class POS_CARD_TRAN
                                 T_CARD_TYPE1.Text = r.Cells("Card Type").Value
                                 T_CUS_ID1.Text = r.Cells("Customer ID").Value
                                 T_CUS_NAME1.Text = r.Cells("Customer Name").Value
-                                T_TEL1.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 1").Value = "", "", " , " & r.Cells("Phone 1").Value)
+                                T_TEL1.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 2").Value = "", "", " , " & r.Cells("Phone 2").Value)
 
                                 ' The balance uses the P_DEC_AMT_FOR decimal setting, while points
                                 ' always use 2 decimals.
@@ -45,7 +45,7 @@ Partial Public Class POS_CARD_TRAN
                                 T_CARD_TYPE2.Text = r.Cells("Card Type").Value
                                 T_CUS_ID2.Text = r.Cells("Customer ID").Value
                                 T_CUS_NAME2.Text = r.Cells("Customer Name").Value
-                                T_TEL2.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 1").Value = "", "", " , " & r.Cells("Phone 1").Value)
+                                T_TEL2.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 2").Value = "", "", " , " & r.Cells("Phone 2").Value)
                                 T_BAL2.T_1.Text = ToDoubleFormat(r.Cells("Card Balance").Value, P_DEC_AMT_FOR)
                                 T_POINT2.Text = ToDoubleFormat(r.Cells("Card Point").Value, 2)
                                 T_CUR.Text = NullOK(r.Cells("Currency").Value)
@@ -212,13 +212,13 @@ Partial Public Class POS_CARD_TRAN
                 T_LOC.Focus()
         End Select
     End Sub
-    Private Sub GetCardTypeDetails()
+    Private Sub GetCardTypeDetails(ID As String)
 
         Dim Acolumns As String
         ' Missing card type values read as 0 rather than DBNull.
         Acolumns = "COALESCE(T1.dou_point,0) AS dou_point,COALESCE(T1.dou_disper,0) AS dou_disper,COALESCE(T1.dou_amt,0) AS dou_amt,COALESCE(T1.tin_adjust,0) AS tin_adjust,COALESCE(T1.tin_adjust_point,0) AS tin_adjust_point"
 
-        Dim T1 As DataTable = GetTable("pos_card_type T1", Acolumns, Nothing, New Object() {"T1.var_id", "=", ""}, Nothing, Nothing)
+        Dim T1 As DataTable = GetTable("pos_card_type T1", Acolumns, Nothing, New Object() {"T1.var_id", "=", ID}, Nothing, Nothing)
         If T1.Rows.Count > 0 Then
             T_BAL1.T_1.Text = ToDouble(T1.Rows(0)("dou_amt"), P_DEC_AMT_FOR)
             T_POINT1.Text = ToDouble(T1.Rows(0)("dou_point"), 2)
@@ -251,14 +251,14 @@ Partial Public Class POS_CARD_TRAN
                     T_LOC.Text = r.Cells(0).Value
                     T_LOC_NAME.Text = r.Cells(1).Value
                 Case CTRL_KEYPRESS.T_TYPE
-                    GetCardTypeDetails()
+                    GetCardTypeDetails(r.Cells(0).Value)
 
                 Case CTRL_KEYPRESS.T_CARD_ID1
                     T_CARD_ID1.Text = r.Cells(0).Value
                     T_CARD_TYPE1.Text = r.Cells("Card Type").Value
                     T_CUS_ID1.Text = r.Cells("Customer ID").Value
                     T_CUS_NAME1.Text = r.Cells("Customer Name").Value
-                    T_TEL1.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 1").Value = "", "", " , " & r.Cells("Phone 1").Value)
+                    T_TEL1.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 2").Value = "", "", " , " & r.Cells("Phone 2").Value)
 
                     T_BAL1.T_1.Text = ToDoubleFormat(r.Cells("Card Balance").Value, P_DEC_AMT_FOR)
                     T_POINT1.Text = ToDoubleFormat(r.Cells("Card Point").Value, 2)
@@ -271,7 +271,7 @@ Partial Public Class POS_CARD_TRAN
                     T_CARD_TYPE2.Text = r.Cells("Card Type").Value
                     T_CUS_ID2.Text = r.Cells("Customer ID").Value
                     T_CUS_NAME2.Text = r.Cells("Customer Name").Value
-                    T_TEL2.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 1").Value = "", "", " , " & r.Cells("Phone 1").Value)
+                    T_TEL2.Text = r.Cells("Phone 1").Value & If(r.Cells("Phone 2").Value = "", "", " , " & r.Cells("Phone 2").Value)
 
                     T_BAL2.T_1.Text = ToDoubleFormat(r.Cells("Card Balance").Value, P_DEC_AMT_FOR)
                     T_POINT2.Text = ToDoubleFormat(r.Cells("Card Point").Value, 2)

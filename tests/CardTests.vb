@@ -24,6 +24,14 @@ Public Class CardTests
         Frm.TextBox_KeyPress(Ctl(Frm, Box), New KeyPressEventArgs(ChrW(13)))
     End Sub
 
+    ' The card lookup that POS.Startup.OpenCardBal opens, answered with Card.
+    Private Shared Sub PickInLookup(Frm As Form, Card As String)
+        Dim Pick As DIALOG = Frm
+        Pick.dgv.ClearSelection()
+        Pick.dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = Card).Selected = True
+        Pick.DialogResult = DialogResult.OK
+    End Sub
+
     Private Shared Function Balance(Card As String) As Double
         Return GetTable("pos_card", "dou_amt", , {"var_id", "=", Card}).Rows(0)(0)
     End Function
@@ -129,10 +137,7 @@ Public Class CardTests
         Dim Said = Answer(Sub() POS.Startup.OpenCardBal(POS.POS_CARD_BAL.ENUM_ACTION.REFILL),
                           Sub(Frm)
                               If TypeOf Frm Is DIALOG Then
-                                  Dim Pick As DIALOG = Frm
-                                  Pick.dgv.ClearSelection()
-                                  Pick.dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "BALPIN").Selected = True
-                                  Pick.DialogResult = DialogResult.OK
+                                  PickInLookup(Frm, "BALPIN")
                               ElseIf Tried Then
                                   Frm.Close()
                               Else
@@ -147,6 +152,48 @@ Public Class CardTests
         Assert.Equal({"Invalid Pin Number!"}, Said)
         Assert.Equal(50.0, Balance("BALPIN"))
         Assert.Equal(0L, GetTable("pos_card_tran", "COUNT(*)", , {"var_cardid", "=", "BALPIN"}).Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub CardBal_NoToTheRefillKeepsItOpen_YesAddsToTheBalanceAsStoredThen()
+        UID = "ADMIN"
+        InsertTable("pos_card", "var_id", "BALNOW", "dou_amt", 100, "var_cur", "USD", "var_pin", New AMESecurity().MyEnc("1111"))
+        Dim Shown As Integer = 0, Asked As Integer = 0
+        Answer(Sub() POS.Startup.OpenCardBal(POS.POS_CARD_BAL.ENUM_ACTION.REFILL),
+               Sub(Frm)
+                   If TypeOf Frm Is DIALOG Then
+                       PickInLookup(Frm, "BALNOW")
+                   ElseIf Frm.GetType.Name = "MessageBoxForm" Then
+                       ' Asked first No, then Yes; then told it is done.
+                       Asked += 1
+                       Frm.DialogResult = If(Asked = 1, DialogResult.No, DialogResult.Yes)
+                   Else
+                       Shown += 1
+                       If Shown = 1 Then
+                           Ctl(Frm, "T_AMT").T_1.Text = "20"
+                           Ctl(Frm, "T_PIN").Text = "1111" : Ctl(Frm, "T_PIN_CONFIRM").Text = "1111"
+                           Ctl(Frm, "T_LOC").Text = "MAIN"
+                           ' A sale on another terminal since the screen loaded.
+                           UpdateTable("pos_card", {"var_id", "=", "BALNOW"}, "dou_amt", 150)
+                       End If
+                       If Shown <= 2 Then Frm.BeginInvoke(Sub() Ctl(Frm, "B_OK").PerformClick()) Else Frm.Close()
+                   End If
+               End Sub, DialogResult.None)
+        Assert.Equal(3, Asked)
+        Assert.Equal(170.0, Balance("BALNOW"))
+        Assert.Equal(1L, GetTable("pos_card_tran", "COUNT(*)", , {"var_cardid", "=", "BALNOW"}).Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub CardTran_EnterInACardBox_FillsTheCardsCustomerAndBothPhones()
+        InsertTable("ame_mt_cus", "var_id", "TELCUS", "var_name", "Two Phones", "var_tel1", "011", "var_tel2", "022", "var_cur", "USD", "tin_inactive", 0)
+        InsertTable("pos_card", "var_id", "TELCARD", "var_cusid", "TELCUS", "dou_amt", 0, "var_cur", "USD")
+        Using Frm As New POS.POS_CARD_TRAN
+            Frm.Show()
+            PickCard(Frm, "T_CARD_ID1", "TELCARD")
+            PickCard(Frm, "T_CARD_ID2", "TELCARD")
+            Assert.Equal({"Two Phones", "011 , 022", "Two Phones", "011 , 022"}, {"T_CUS_NAME1", "T_TEL1", "T_CUS_NAME2", "T_TEL2"}.Select(Function(n) Ctl(Frm, n).Text))
+        End Using
     End Sub
 
     <Fact>
