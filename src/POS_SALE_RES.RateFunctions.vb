@@ -299,33 +299,6 @@ Partial Public Class POS_SALE_RES
             ' rounded.
             noid = ToDouble(noiqty / item_nums, POS_DEC_QTY)
 
-            ' All amounts here are worked out once for quantity 1 (dou_sub = price). They are
-            ' copied unchanged into every new line; the loop changes only qty, print and line
-            ' numbers.
-            r("dou_qty") = 1
-            r("dou_price") = nprice
-            r("dou_sub") = nprice
-
-            r("dou_disper") = ndis
-            r("dou_disdol") = ToDouble(nprice * ndis / 100, POS_DEC_AMT)
-            r("dou_afterdis") = ToDouble(nprice - r("dou_disdol"), POS_DEC_AMT)
-
-            r("dou_taxper1") = ntaxper1
-            r("dou_taxdol1") = ToDouble(
-                r("dou_afterdis") * ntaxper1 / 100, POS_DEC_AMT)
-
-            r("dou_taxper") = ntaxper
-            r("dou_taxdol") = ToDouble(
-                (r("dou_afterdis") + r("dou_taxdol1")) * ntaxper / 100, POS_DEC_AMT)
-
-            r("dou_svcper") = nsvcper
-            r("dou_svcdol") = ToDouble(
-                r("dou_afterdis") * nsvcper / 100, POS_DEC_AMT)
-
-            r("dou_net") = ToDouble(
-                r("dou_afterdis") + r("dou_taxdol1") + r("dou_taxdol") + r("dou_svcdol"),
-                POS_DEC_AMT)
-
 
             For i As Integer = 1 To item_nums
 
@@ -354,6 +327,31 @@ Partial Public Class POS_SALE_RES
                     End If
 
                 End If
+
+                ' The amounts are worked out for this line's quantity (dou_sub = price x qty), so
+                ' qty 4 split in 2 gives two lines of 2 x price.
+                r("dou_price") = nprice
+                r("dou_sub") = ToDouble(nprice * r("dou_qty"), POS_DEC_AMT)
+
+                r("dou_disper") = ndis
+                r("dou_disdol") = ToDouble(r("dou_sub") * ndis / 100, POS_DEC_AMT)
+                r("dou_afterdis") = ToDouble(r("dou_sub") - r("dou_disdol"), POS_DEC_AMT)
+
+                r("dou_taxper1") = ntaxper1
+                r("dou_taxdol1") = ToDouble(
+                    r("dou_afterdis") * ntaxper1 / 100, POS_DEC_AMT)
+
+                r("dou_taxper") = ntaxper
+                r("dou_taxdol") = ToDouble(
+                    (r("dou_afterdis") + r("dou_taxdol1")) * ntaxper / 100, POS_DEC_AMT)
+
+                r("dou_svcper") = nsvcper
+                r("dou_svcdol") = ToDouble(
+                    r("dou_afterdis") * nsvcper / 100, POS_DEC_AMT)
+
+                r("dou_net") = ToDouble(
+                    r("dou_afterdis") + r("dou_taxdol1") + r("dou_taxdol") + r("dou_svcdol"),
+                    POS_DEC_AMT)
 
                 If frm.SALE_STATUS = "Dine In" Then
                     r("int_line") = frm.OTL.OTL_SELECTED.NEW_LINE()
