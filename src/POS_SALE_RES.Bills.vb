@@ -4,8 +4,8 @@ Partial Public Class POS_SALE_RES
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Any exception from the lookup or the request is caught and dropped, so the caller gets no
-    ''' result either way.
+    ''' Any exception from the lookup or the request is caught and shown, so staff know that no
+    ''' delivery task was made; the caller goes on either way.
     ''' </summary>
     Private Sub Add_Delivery(ByVal OrderID As String)
         Try
@@ -37,7 +37,7 @@ Partial Public Class POS_SALE_RES
                 End Using
             End Using
         Catch ex As Exception
-
+            MsgBox("The delivery task was not sent: " & ex.Message, MsgBoxStyle.Critical, "ERROR")
         End Try
     End Sub
 

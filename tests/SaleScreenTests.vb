@@ -135,6 +135,24 @@ Public Class SaleScreenTests
         Assert.Equal({"I001 4", "I003 3"}, Lines("00001").Select(Function(r) r("var_itemid") & " " & r("dou_price")))
         Assert.Empty(Lines("NEW"))
         Assert.Equal({"00001", "Empty", "ADMIN", "pos"}, File.ReadAllLines(Tasks).Single.Split(vbTab).Skip(1))
+        ' With the service down, the next order is still saved, and staff are told that its task was not sent.
+        Dim Errors As Integer = 0
+        Try
+            Config("POS_DELIVERY", "TRUE") : Config("DELIVERY_API", "http://127.0.0.1:8797")
+            Sale("ADMIN", Sub(Frm)
+                              Click(Ctl(Frm, "B_TAKE_AWAY"))
+                              Click(Frm.TBL_TAKE_AWAY.Controls.OfType(Of Panel).First.Controls(0))
+                              Click(Tile(Ctl(Frm.ITE, "TBL"), "I001"))
+                              Click(Ctl(Frm, "L_DONE"))
+                          End Sub, Function(Dlg)
+                                       If Dlg.Text = "ERROR" Then Errors += 1 : Dlg.DialogResult = DialogResult.OK
+                                       Return Dlg.Text = "ERROR"
+                                   End Function)
+        Finally
+            Config("POS_DELIVERY", "FALSE") : Config("DELIVERY_API", "")
+        End Try
+        Assert.Equal(1, Errors)
+        Assert.Single(Lines("00002"))
     End Sub
 
     <Fact>
